@@ -1,11 +1,6 @@
 Partial Public Class form_progedit
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Returns milliseconds since Windows started; only differences between two calls are used.
-    ''' </summary>
-    Private Declare Function timeGetTime Lib "winmm.dll" () As Integer
-
 #Region " Windows Form Designer generated code "
 
 #Region " Vars "

@@ -1,5 +1,4 @@
 Imports System.Text
-Imports System.Text.Encoding
 Imports Microsoft.Win32
 Imports System.DirectoryServices
 Imports System.Math

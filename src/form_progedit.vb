@@ -264,7 +264,6 @@ Partial Public Class form_progedit
     ''' </summary>
     Private t_old_searchstring As String
     'Für Time
-    Private Declare Function timeGetTime Lib "winmm.dll" () As Long
     Private timer_start As Integer
     Private timer_end As Integer
 
