@@ -1,0 +1,82 @@
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Test helper: runs a test on a UI thread with the form created as Main creates it, and answers
+''' every modal dialog the form opens (message boxes, input boxes, file dialogs), so no test waits
+''' on a person. Answers are taken in order from Answers: a DialogResult for a message box, a String
+''' for an input box or a file dialog (typed into it, then confirmed); with none queued, a dialog
+''' gets OK or its default. Each message box text is kept in Messages.
+''' </summary>
+Friend Module Harness
+
+    Public Messages As New List(Of String)
+    Public Answers As New Queue(Of Object)
+    Public Folder As String
+
+    ''' <summary>Runs body with a new, loaded form whose working directory is a fresh folder.</summary>
+    Public Sub WithForm(body As Action(Of form_progedit), Optional ini As String = Nothing)
+        Dim failure As Exception = Nothing
+        Dim ui As New Thread(Sub()
+                                 Try
+                                     Folder = Path.Combine(Path.GetTempPath(), "progedit-" & Guid.NewGuid().ToString("N"))
+                                     Directory.CreateDirectory(Folder)
+                                     Environment.CurrentDirectory = Folder
+                                     If ini IsNot Nothing Then File.WriteAllText("ProgEdit.ini", ini)
+                                     Messages.Clear() : Answers.Clear()
+                                     Dim answerer As New System.Windows.Forms.Timer With {.Interval = 50}
+                                     AddHandler answerer.Tick, AddressOf Answer
+                                     answerer.Start()
+                                     Dim form As New form_progedit
+                                     Try
+                                         form.Show()
+                                         Application.DoEvents()
+                                         body(form)
+                                     Finally
+                                         answerer.Dispose()
+                                         form.Dispose()
+                                     End Try
+                                 Catch ex As Exception
+                                     failure = ex
+                                 End Try
+                             End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        ui.Join()
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    ''' <summary>Path of a file in the test's folder.</summary>
+    Public Function InFolder(name As String) As String
+        Return Path.Combine(Folder, name)
+    End Function
+
+    Private Sub Answer(sender As Object, e As EventArgs)
+        For Each open As Form In Application.OpenForms
+            If Not open.Modal Then Continue For
+            Dim reply As Object = If(Answers.Count > 0, Answers.Dequeue(), Nothing)
+            Dim text As FieldInfo = open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            If text IsNot Nothing Then
+                Messages.Add(CStr(text.GetValue(open)))
+                open.DialogResult = If(reply Is Nothing, DialogResult.OK, CType(reply, DialogResult))
+            Else
+                Dim box As Control = FindInput(open)
+                If reply IsNot Nothing AndAlso box IsNot Nothing Then box.Text = CStr(reply)
+                If open.AcceptButton IsNot Nothing Then open.AcceptButton.PerformClick() Else open.DialogResult = DialogResult.OK
+            End If
+            Return
+        Next
+    End Sub
+
+    Private Function FindInput(parent As Control) As Control
+        For Each c As Control In parent.Controls
+            If TypeOf c Is TextBox OrElse TypeOf c Is ComboBox Then Return c
+            Dim inner As Control = FindInput(c)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+End Module
