@@ -180,7 +180,7 @@ Partial Public Class form_progedit
             Case "PREMIERE_SPORT_INTERACTIVE" : All_Channel_after_add(count_channels_with_added_channel).m_Service_Type = SERVICE_TYPE.PREMIERE_SPORT_INTERACTIVE
             Case "DATA1" : All_Channel_after_add(count_channels_with_added_channel).m_Service_Type = SERVICE_TYPE.DATA1
             Case "KIOSQUE" : All_Channel_after_add(count_channels_with_added_channel).m_Service_Type = SERVICE_TYPE.KIOSQUE
-            Case "RADIO " : All_Channel_after_add(count_channels_with_added_channel).m_Service_Type = SERVICE_TYPE.RADIO
+            Case "RADIO" : All_Channel_after_add(count_channels_with_added_channel).m_Service_Type = SERVICE_TYPE.RADIO
             Case "RADIO1" : All_Channel_after_add(count_channels_with_added_channel).m_Service_Type = SERVICE_TYPE.RADIO1
         End Select
         ' For list positions 18 to 127, the position itself is stored as the service type code and

@@ -203,7 +203,7 @@ Partial Public Class form_progedit
                 t_Service_Type.SelectedIndex = 136
             ElseIf servicetype = "KIOSQUE" Then
                 t_Service_Type.SelectedIndex = 137
-            ElseIf servicetype = "RADIO " Then
+            ElseIf servicetype = "RADIO" Then
                 t_Service_Type.SelectedIndex = 138
             ElseIf servicetype = "RADIO1" Then
                 t_Service_Type.SelectedIndex = 139

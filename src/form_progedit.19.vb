@@ -161,7 +161,7 @@ Partial Public Class form_progedit
 				Case "KIOSQUE"
 					Channel(ind).m_Service_Type = SERVICE_TYPE.KIOSQUE
 					
-				Case "RADIO "
+				Case "RADIO"
 					Channel(ind).m_Service_Type = SERVICE_TYPE.RADIO
 					
 				Case "RADIO1"
@@ -263,7 +263,7 @@ Partial Public Class form_progedit
 				Case "KIOSQUE"
 					t_Service_Type.SelectedIndex = 137
 					
-				Case "RADIO "
+				Case "RADIO"
 					t_Service_Type.SelectedIndex = 138
 					
 				Case "RADIO1"
