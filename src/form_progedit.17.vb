@@ -138,6 +138,7 @@ Partial Public Class form_progedit
             ' m_CurrentAudio picks the audio stream whose PID is shown. It must be a valid index
             ' into m_LngStreams, or this line throws.
             Items(i - 1).SubItems.Add(Channel(i).m_LngStreams(Convert.ToInt16(Channel(i).m_CurrentAudio)).m_Pid.ToString("D5"))
+            Items(i - 1).SubItems.Add(Convert.ToInt16(Channel(i).m_Service_Type).ToString("D3"))
             Items(i - 1).SubItems.Add(Channel(i).m_Action.ToString)
 
             ' A default or zero value also matches Nothing here and is shown as "No".
