@@ -54,7 +54,7 @@ Partial Public Class form_progedit
 		ElseIf cap2service_automatic = 1 Then 
 			If t_cap.Enabled = True Then
 				Channel(ind).m_Caption = t_cap.Text & New String(Chr(0), 64 - Len(t_cap.Text))
-				Channel(ind).m_ServiceLabel = t_cap.Text & New String(Chr(0), 64 - Len(t_cap.Text))
+				Channel(ind).m_ServiceLabel = VB.Left(t_cap.Text, 32) & New String(Chr(0), 32 - Len(VB.Left(t_cap.Text, 32)))
 			Else
 				' With the caption field disabled, the stored caption is still copied, so the two
 				' labels always match afterwards.
@@ -62,7 +62,7 @@ Partial Public Class form_progedit
 			End If
 		ElseIf cap2service_automatic = 2 Then 
 			If t_serv.Enabled = True Then
-				Channel(ind).m_Caption = t_serv.Text & New String(Chr(0), 32 - Len(t_serv.Text))
+				Channel(ind).m_Caption = t_serv.Text & New String(Chr(0), 64 - Len(t_serv.Text))
 				Channel(ind).m_ServiceLabel = t_serv.Text & New String(Chr(0), 32 - Len(t_serv.Text))
 			Else
 				Channel(ind).m_Caption = Channel(ind).m_ServiceLabel
