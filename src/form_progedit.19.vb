@@ -175,8 +175,8 @@ Partial Public Class form_progedit
 			End If
 		Else
 			' The reverse mapping shows that list positions equal numeric service types: named
-			' values run 0 to 17, then DOWNLOAD starts at 128. A stored value with no matching
-			' name leaves the selection as it was.
+			' values run 0 to 17, then DOWNLOAD starts at 128, and 18 to 127 select their own
+			' position. Any other stored value with no matching name leaves the selection as it was.
 			service_type_sts = Channel(ind).m_Service_Type.ToString()
 			Select Case service_type_sts
 				Case "RESERVED"
@@ -270,8 +270,8 @@ Partial Public Class form_progedit
 					t_Service_Type.SelectedIndex = 139
 					
 			End Select
-			If t_Service_Type.SelectedIndex > 17 And t_Service_Type.SelectedIndex < 128 Then
-				Channel(ind).m_Service_Type = t_Service_Type.SelectedIndex
+			If Channel(ind).m_Service_Type > 17 And Channel(ind).m_Service_Type < 128 Then
+				t_Service_Type.SelectedIndex = Channel(ind).m_Service_Type
 			End If
 		End If
 		
