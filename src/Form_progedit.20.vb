@@ -289,20 +289,20 @@ Partial Public Class form_progedit
         If t_CurAPID.SelectedIndex < 0 Then t_CurAPID.SelectedIndex = 0
         All_Channel_after_add(count_channels_with_added_channel).m_CurrentAudio = Convert.ToByte(t_CurAPID.SelectedIndex)
 
-        ' With no stream selected, or on import, filling starts at stream 0 and the add is treated
-        ' as an import.
+        ' ind is 0 while the streams are filled, so stepping t_LngStreams leaves the typed stream
+        ' fields in place instead of reloading them from the selected channel.
+        Dim ind_selected As Integer = ind
+        ind = 0
+        ' With no stream selected, or on import, filling starts at stream 0.
         If t_LngStreams.SelectedIndex < 0 Or lookslikeanimport = True Then
             t_LngStreams.SelectedIndex = 0
             lookslikeanimport = True
         End If
 
-        ' Allocates indices 0..40, and the loop fills 0..39.
+        ' Allocates indices 0..40, and the loop fills 0..39, starting at the selected stream and
+        ' wrapping round to the one before it.
         ReDim All_Channel_after_add(count_channels_with_added_channel).m_LngStreams(40)
         For i As Integer = 0 To 39
-            ' Each assignment raises t_LngStreams.SelectedIndexChanged. When ind is not 0, that
-            ' handler refills the stream fields from Channel(ind), so those reloaded values are
-            ' what this loop copies into the new entry.
-            t_LngStreams.SelectedIndex = i
             If o_audio.Checked = True Then All_Channel_after_add(count_channels_with_added_channel).m_LngStreams(t_LngStreams.SelectedIndex).m_StreamType = ChrW(1)
             If o_sub.Checked = True Then All_Channel_after_add(count_channels_with_added_channel).m_LngStreams(t_LngStreams.SelectedIndex).m_StreamType = ChrW(2)
             If o_ttext.Checked = True Then All_Channel_after_add(count_channels_with_added_channel).m_LngStreams(t_LngStreams.SelectedIndex).m_StreamType = ChrW(3)
@@ -315,9 +315,9 @@ Partial Public Class form_progedit
             If o_sub.Checked = False And o_ttext.Checked = False And o_AC3.Checked = False And o_CA.Checked = False And o_dvbBin.Checked = False Then
                 o_audio.Checked = True
             End If
-            ' On import only stream 0 keeps the form values. Every later stream is stored with
+            ' Only the selected stream keeps the form values. Every other stream is stored with
             ' zero PIDs and a blank language.
-            If lookslikeanimport = True And t_LngStreams.SelectedIndex > 0 Then
+            If i > 0 Then
                 t_stype.Text = "0"
                 t_ancpid.Text = "0"
                 t_apid.Text = "0"
@@ -339,8 +339,11 @@ Partial Public Class form_progedit
 
             If t_LngStreams.SelectedIndex < 39 Then
                 t_LngStreams.SelectedIndex = t_LngStreams.SelectedIndex + 1
+            Else
+                t_LngStreams.SelectedIndex = 0
             End If
         Next
+        ind = ind_selected
         t_LngStreams.SelectedIndex = -1
 
         ' update item count
@@ -372,7 +375,8 @@ Partial Public Class form_progedit
 
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles t_LngStreams.SelectedIndexChanged
         RetrieveLSType()
-        ' ind 0 means no channel is loaded, so the stream fields are left as they are.
+        ' ind 0 means no channel is loaded (or Add is filling the streams), so the stream fields
+        ' are left as they are.
         If ind = 0 Then Exit Sub
 
         t_stype.Text = Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_SubType.ToString
