@@ -240,8 +240,8 @@ Partial Public Class form_progedit
 
         If e.KeyData = Keys.F1 Then
             bt_help_Click(sender, e)
-        ElseIf e.KeyData = 13112 Then
-            Dim int As Object = e.KeyData - 131111
+        ElseIf e.KeyData = 131120 Then
+            Dim int As Object = e.KeyData - 131110
             column_sorter(int)
         ElseIf e.KeyData >= 131121 And e.KeyData <= 131129 Then
             Dim int As Object = e.KeyData - 131120
