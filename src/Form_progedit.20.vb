@@ -296,7 +296,6 @@ Partial Public Class form_progedit
         ' With no stream selected, or on import, filling starts at stream 0.
         If t_LngStreams.SelectedIndex < 0 Or lookslikeanimport = True Then
             t_LngStreams.SelectedIndex = 0
-            lookslikeanimport = True
         End If
 
         ' Allocates indices 0..40, and the loop fills 0..39, starting at the selected stream and
