@@ -41,9 +41,9 @@ Partial Public Class form_progedit
 
         ' set focus to the newest entry
 
-        Dim count_sel As Integer = Convert.ToInt32(Header.m_ItemCount) - 1
+        Dim count_sel As Integer = listview_channel.FindItemWithText(Convert.ToInt32(Header.m_ItemCount).ToString("D6")).Index
 
-        ' count_sel is -1 only when the header reports no items.
+        ' count_sel is the row of the item whose text is the new entry's index, wherever the sort put it.
         If count_sel > -1 Then
             ' With MultiSelect off, selecting this item clears any other selection, so
             ' SelectedItems(0) below is this item. MultiSelect is restored afterwards.

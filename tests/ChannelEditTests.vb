@@ -207,6 +207,11 @@ Public Class ChannelEditTests
                      Assert.Equal("Beta,Gamma,Alpha", Column(f, Caption))
                      KeyUp(f, Keys.Control Or Keys.D4)
                      Assert.Equal("Alpha,Beta,Gamma", Column(f, Caption))
+                     ' A channel added to the sorted list is the one selected afterwards.
+                     f.t_cap.Text = "Delta"
+                     KeyUp(f, Keys.Control Or Keys.V)
+                     Assert.Equal("Alpha,Beta,Delta,Gamma", Column(f, Caption))
+                     Assert.Equal("Delta", Selected(f))
                  End Sub)
     End Sub
 
