@@ -224,8 +224,7 @@ Partial Public Class form_progedit
         ' The program exits only when command-line mode, export and exit-after are all set. Exit
         ' Sub skips the rest of Load.
         If Start_CommandLineModus > 0 And Start_CommandExport > 0 And Start_ExitAfterCommandLine > 0 Then
-            Application.ExitThread()
-            Application.Exit()
+            BeginInvoke(New MethodInvoker(AddressOf Application.ExitThread))
             Exit Sub
         End If
 
