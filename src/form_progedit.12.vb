@@ -92,7 +92,7 @@ Partial Public Class form_progedit
 
                 For b = 1 To CType(Header.m_ItemCount, Integer)
                     Dim ps As Integer = 0
-                    If Not Channel(b).m_StructSize Or Channel(b).m_StructSize = 0 Then
+                    If Channel(b).m_StructSize = 0 Then
                         Channel(b).m_StructSize = empty_m_StructSize
                     End If
                     ' ps counts the bytes written for this record so far. It decides which
@@ -412,9 +412,9 @@ Partial Public Class form_progedit
                             asdfg = chanSortCopy(ActualChannel).m_Action.ToString
                             ServiceLabelUsed = CType(chanSortCopy(ActualChannel).m_Action, Short)
                             ' The action attribute is added only for a positive m_Action. Its
-                            ' value is the lowercased text of the service type.
+                            ' value is the lowercased text of the action.
                             If ServiceLabelUsed > 0 Then
-                                asdfg = " action=""" & LCase(chanSortCopy(ActualChannel).m_Service_Type.ToString) & """"
+                                asdfg = " action=""" & LCase(chanSortCopy(ActualChannel).m_Action.ToString) & """"
                             Else
                                 asdfg = ""
                             End If
@@ -471,7 +471,7 @@ Partial Public Class form_progedit
                             asdfg = chanSortCopy(ActualChannel).m_Action.ToString
                             ServiceLabelUsed = CType(chanSortCopy(ActualChannel).m_Action, Short)
                             If ServiceLabelUsed > 0 Then
-                                asdfg = " action=""" & LCase(chanSortCopy(ActualChannel).m_Service_Type.ToString) & """"
+                                asdfg = " action=""" & LCase(chanSortCopy(ActualChannel).m_Action.ToString) & """"
                             Else
                                 asdfg = ""
                             End If
