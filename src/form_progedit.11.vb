@@ -174,7 +174,7 @@ Partial Public Class form_progedit
 
                 stream.Read(tempByte128, 0, 4)
                 Pos += 4
-                Channel(c).m_LngStreams(i).m_Language = UnicodeLib.GetString(tempByte128)
+                Channel(c).m_LngStreams(i).m_Language = UnicodeLib.GetString(tempByte128, 0, 4)
 
                 tempByte = New Byte(3) {}
 

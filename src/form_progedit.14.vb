@@ -119,8 +119,8 @@ Partial Public Class form_progedit
                 fp.Read(BytesDummy, 0, 4)
                 fp.Read(BytesDummy, 0, 4)
                 TempInt = BitConverter.ToInt32(BytesDummy, 0)
-                ' every record occupies at least 867 bytes of the file
-                If TempInt < 0 OrElse CLng(TempInt) * 867 > fp.Length - fp.Position Then
+                ' every record occupies at least 863 bytes of the file
+                If TempInt < 0 OrElse CLng(TempInt) * 863 > fp.Length - fp.Position Then
                     MsgBox("File has an error - Wrong item count in file!", 16)
                     fp.Close()
                     GroupBox_ChannelProperties.Show()
@@ -141,8 +141,8 @@ Partial Public Class form_progedit
                 For c_counter = c_counter_begin To c_counter_end
                     ' l counts the bytes consumed from this record and is compared with
                     ' m_StructSize to decide which optional fields follow. The fixed fields come
-                    ' to 865 bytes, and either branch of the size test below adds 2, giving the
-                    ' 867-byte minimum used in the item-count check above.
+                    ' to 861 bytes, and either branch of the size test below adds 2, giving the
+                    ' 863-byte minimum used in the item-count check above.
                     l = 0
                     ' The buffer is recreated whenever reads switch to a narrower width. The
                     ' 2-byte fields are converted with ToUInt32, which also takes bytes 2 and 3,
@@ -222,7 +222,7 @@ Partial Public Class form_progedit
                         Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_SubType = BytesDummy(0)
                         fp.Read(bytes, 0, 4)
                         l = l + 4
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_Language = (UnicodeLib.GetString(bytes))
+                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_Language = (UnicodeLib.GetString(bytes, 0, 4))
                         ReDim BytesDummy(3)
                         fp.Read(BytesDummy, 0, 2)
                         l = l + 2
@@ -284,11 +284,6 @@ Partial Public Class form_progedit
                     fp.Read(BytesDummy, 0, 4)
                     l = l + 4
                     Channel(c_counter).m_IsCanUpdate = BitConverter.ToBoolean(BytesDummy, 0)
-                    fp.Read(BytesDummy, 0, 4)
-                    l = l + 4
-                    ' Both 4-byte words must be consumed to keep the layout aligned. m_Ratio ends
-                    ' up with the second one.
-                    Channel(c_counter).m_Ratio = BitConverter.ToUInt32(BytesDummy, 0)
                     fp.Read(BytesDummy, 0, 4)
                     l = l + 4
                     Channel(c_counter).m_Ratio = BitConverter.ToUInt32(BytesDummy, 0)
@@ -371,7 +366,7 @@ Partial Public Class form_progedit
 
                     ' Whatever m_StructSize still covers is kept raw in m_Prog. Reading exactly
                     ' m_StructSize - l bytes leaves the stream at the start of the next record.
-                    ' With every optional field present l reaches 888, so a record of exactly that
+                    ' With every optional field present l reaches 884, so a record of exactly that
                     ' size has nothing left over.
                     If Channel(c_counter).m_StructSize > l Then
                         ReDim Channel(c_counter).m_Prog(0 To Channel(c_counter).m_StructSize - l)
