@@ -85,7 +85,12 @@ Partial Public Class form_progedit
         ' Matching runs over entries 1 through m_ItemCount, so there is nothing to overwrite until
         ' a list is loaded.
         If Convert.ToInt32(Header.m_ItemCount) < 1 Then
+            fs.Close()
+            GroupBox_ChannelProperties.Show()
+            listview_channel.Show()
+            listview_channel.Focus()
             MsgBox("No channels in list - Load channel list before you can overwrite channelnames !")
+            stat_bad()
             Exit Sub
         End If
 

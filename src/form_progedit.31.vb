@@ -211,7 +211,7 @@ Partial Public Class form_progedit
             empty_m_StructSize = Int(l_structure.Text)
         End If
 
-        If Int(ChannelTree(1).m_StructSize) > -1 And Int(ChannelTree(startindexer).m_ChannelsCount) > -1 Then
+        If Int(ChannelTree(1).m_StructSize) > -1 And Int(ChannelTree(1).m_ChannelsCount) > -1 Then
             If Err.Number = 0 Then
                 On Error GoTo 0
                 ' Tree file length is the header, plus one folder record per folder, plus the
