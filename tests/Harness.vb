@@ -72,7 +72,7 @@ Friend Module Harness
 
     Private Function FindInput(parent As Control) As Control
         For Each c As Control In parent.Controls
-            If TypeOf c Is TextBox OrElse TypeOf c Is ComboBox Then Return c
+            If TypeOf c Is TextBox OrElse (TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle <> ComboBoxStyle.DropDownList) Then Return c
             Dim inner As Control = FindInput(c)
             If inner IsNot Nothing Then Return inner
         Next
