@@ -89,7 +89,7 @@ Public Class ChannelListTests
         Answers.Enqueue(path)
     End Sub
 
-    ''' <summary>The first stream's language of channel i, as the form keeps it.</summary>
+    ''' <summary>The first stream's language of channel i, read from the field: Mono's t_lng stops at the first NUL.</summary>
     Private Shared Function Language(f As form_progedit, i As Integer) As String
         Dim list = CType(GetType(form_progedit).GetField("Channel", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), form_progedit.TChannelInfoStruct())
         Return Encoding.UTF8.GetString(Encoding.Unicode.GetBytes(list(i).m_LngStreams(0).m_Language))
