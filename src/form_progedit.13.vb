@@ -467,8 +467,8 @@ Partial Public Class form_progedit
         End Select
 
         ' This runs after every format, so ChannelTree(1) must exist even for xml and txt. The ID
-        ' shown here is Header.m_ID in decimal, not the tree ID shown earlier in hex.
-        l_ID_Tree.Text = "ID:" & Header.m_ID.ToString
+        ' shown here is the tree ID in decimal, not in hex as shown earlier.
+        l_ID_Tree.Text = "ID:" & HeaderTree.m_ID.ToString
         l_structure_tree.Text = ChannelTree(1).m_StructSizePerFolder.ToString
         l_structure_treeperchannel.Text = "/ " & ChannelTree(1).m_StructSizePerChannel.ToString
         l_Version_Tree.Text = (HeaderTree.m_Version).ToString

@@ -255,11 +255,11 @@ Partial Public Class form_progedit
                                 Dim k As Integer = 0
                                 dateiba.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
-                                ChannelTree(i).m_ChannelsInTree(j).m_TID = BitConverter.ToUInt32(buffer4, 0)
+                                ChannelTree(i).m_ChannelsInTree(j).m_TID = BitConverter.ToUInt16(buffer4, 0)
 
                                 dateiba.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
-                                ChannelTree(i).m_ChannelsInTree(j).m_SID = BitConverter.ToUInt32(buffer4, 0)
+                                ChannelTree(i).m_ChannelsInTree(j).m_SID = BitConverter.ToUInt16(buffer4, 0)
 
                                 dateiba.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
@@ -271,7 +271,7 @@ Partial Public Class form_progedit
 
                                 dateiba.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
-                                ChannelTree(i).m_ChannelsInTree(j).m_NID = BitConverter.ToUInt32(buffer4, 0)
+                                ChannelTree(i).m_ChannelsInTree(j).m_NID = BitConverter.ToUInt16(buffer4, 0)
 
                                 dateiba.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
@@ -287,7 +287,7 @@ Partial Public Class form_progedit
                                     ChannelTree(i).m_ChannelsInTree(j).m_DeviceID_m_SubID = BitConverter.ToUInt32(buffer4, 0)
                                 End If
                                 If k + 1 <= ChannelsTotalperFolder Then
-                                    dateiba.Read(buffer4, 0, 1)
+                                    buffer4 = New Byte(3) {} : dateiba.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                     ChannelTree(i).m_ChannelsInTree(j).m_DeviceID_m_Type = BitConverter.ToUInt16(buffer4, 0)
                                 End If

@@ -1,0 +1,128 @@
+Imports System.Reflection
+Imports System.Text
+
+''' <summary>
+''' Channel tree jobs in tree mode ("Mode:" button): open, save, new, folders, moving channels,
+''' header settings, versions and sizes. Every test makes its own small list.dat and .tree files.
+''' </summary>
+Public Class ChannelTreeTests
+
+    ' List channel n: caption "Ch n", TID 1100 + n, SID 200 + n, SatPos 192, LNB 1, NID 1, PCR 0,
+    ' Freq below (high bytes differ per channel), device SubID 256.
+    Private Shared Function Freq(n As Integer) As Integer
+        Return 11836000 + n * 65536
+    End Function
+
+    ''' <summary>Writes list.dat with channels 1..count (886-byte records), opens it, then turns to tree mode.</summary>
+    Private Shared Sub OpenList(f As form_progedit, count As Integer)
+        Dim ms As New MemoryStream, w As New BinaryWriter(ms)
+        w.Write(&H22DFBC3B) : w.Write(114) : w.Write(20) : w.Write(20 + 886 * count) : w.Write(count)
+        For n = 1 To count
+            Dim r(885) As Byte
+            For Each p In {({0, 886}), ({2, 1100 + n}), ({4, 200 + n}), ({6, 192}), ({8, 1}), ({10, 1}), ({864, 1})}
+                BitConverter.GetBytes(CUShort(p(1))).CopyTo(r, p(0))
+            Next
+            BitConverter.GetBytes(Freq(n)).CopyTo(r, 14)
+            Encoding.Unicode.GetBytes("Ch " & n).CopyTo(r, 18)
+            w.Write(r)
+        Next
+        File.WriteAllBytes(InFolder("list.dat"), ms.ToArray())
+        f.t_FileName.Text = InFolder("list.dat")
+        f.bt_Open.PerformClick()
+        f.bt_Manager_chanel_tree.PerformClick()
+    End Sub
+
+    ''' <summary>A .tree file as ProgDVB writes it; folders as "News:1,3|Sport:2|Empty:" (list channel numbers).</summary>
+    Private Shared Function TreeBytes(version As Integer, spec As String) As Byte()
+        Dim hs = {2188, 2206, 2222}(version - 105), rs = {16, 29, 33}(version - 105)
+        Dim body As New MemoryStream, b As New BinaryWriter(body)
+        For Each fo In spec.Split("|"c)
+            Dim chans = Array.ConvertAll(fo.Split(":"c)(1).Split({","c}, StringSplitOptions.RemoveEmptyEntries), AddressOf Integer.Parse)
+            b.Write(136 + rs * chans.Length) : b.Write(Caption(fo.Split(":"c)(0))) : b.Write(chans.Length)
+            For Each n In chans
+                For Each v In {1100 + n, 200 + n, 192, 1, 1, 0}
+                    b.Write(CUShort(v))
+                Next
+                b.Write(Freq(n))
+                If rs > 16 Then b.Write(256) : b.Write(New Byte(rs - 21) {})
+            Next
+        Next
+        Dim ms As New MemoryStream, w As New BinaryWriter(ms)
+        w.Write(&H42DFBC3A) : w.Write(version) : w.Write(hs) : w.Write(CInt(hs + body.Length)) : w.Write(spec.Split("|"c).Length)
+        For Each v In {1, 0, 1, 1, 1}
+            w.Write(v)
+        Next
+        w.Write(Caption("Favs")) : w.Write(New Byte(1999) {}) : w.Write(0) : w.Write(2) : w.Write(1) : w.Write(0) : w.Write(1)
+        If version > 105 Then w.Write(CShort(1)) : w.Write(CShort(192)) : w.Write(CByte(1)) : w.Write(256)
+        w.Write(New Byte(hs - CInt(ms.Length) - 1) {})
+        w.Write(body.ToArray())
+        Return ms.ToArray()
+    End Function
+
+    Private Shared Function Caption(s As String) As Byte()
+        Return Encoding.Unicode.GetBytes(s.PadRight(64, ChrW(0)))
+    End Function
+
+    ''' <summary>The tree as shown, without NUL padding: "Folder: ch, ch | Folder2: ch".</summary>
+    Private Shared Function Shown(f As form_progedit) As String
+        Dim parts As New List(Of String)
+        For Each fo As TreeNode In f.TreeView_ChannelTree.Nodes(0).Nodes
+            Dim chans As New List(Of String)
+            For Each c As TreeNode In fo.Nodes
+                chans.Add(c.Text.TrimEnd(ChrW(0)))
+            Next
+            parts.Add(fo.Text.TrimEnd(ChrW(0)) & ": " & String.Join(", ", chans))
+        Next
+        Return String.Join(" | ", parts)
+    End Function
+
+    Private Shared Sub OpenTree(f As form_progedit, name As String)
+        f.t_FileName_channeltree.Text = InFolder(name)
+        f.bt_Open_channeltree.PerformClick()
+    End Sub
+
+    Private Shared Sub SaveTree(f As form_progedit, name As String)
+        f.t_FileName_channeltree.Text = InFolder(name)
+        f.bt_Save_channeltree.PerformClick()
+    End Sub
+
+    ''' <summary>Selects the tree node at these child indices below the root.</summary>
+    Private Shared Sub Pick(f As form_progedit, ParamArray path As Integer())
+        Dim n = f.TreeView_ChannelTree.Nodes(0)
+        For Each k In path
+            n = n.Nodes(k)
+        Next
+        f.TreeView_ChannelTree.SelectedNode = n
+    End Sub
+
+    Private Shared Sub PickList(f As form_progedit, ParamArray chans As Integer())
+        For Each it As ListViewItem In f.listview_channel.Items
+            it.Selected = Array.IndexOf(chans, CInt(it.Text)) >= 0
+        Next
+    End Sub
+
+    ''' <summary>Clicks a check box or label as the user does (they have no PerformClick).</summary>
+    Private Shared Sub Click(c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    <Theory>
+    <InlineData(107)>
+    <InlineData(105)>
+    Public Sub TreeOpensMatchedToTheListAndSavesTheSameBytes(version As Integer)
+        WithForm(Sub(f)
+                     OpenList(f, 4)
+                     Dim data = TreeBytes(version, "News:1,3|Sport:2,9")
+                     File.WriteAllBytes(InFolder("a.tree"), data)
+                     OpenTree(f, "a.tree")
+                     Assert.Equal("News: Ch 1, Ch 3 | Sport: Ch 2, Not found in channel list -> 0192_01_12425824_00209_01109_00001_00000", Shown(f))
+                     Pick(f, 0, 1)
+                     Assert.Equal(3, CInt(f.listview_channel.SelectedItems(0).Text))
+                     SaveTree(f, "b.tree")
+                     Assert.Equal(data, File.ReadAllBytes(InFolder("b.tree")))
+                     Assert.Equal({"ID:1121958970", CStr(version)}, {f.l_ID_Tree.Text, f.l_Version_Tree.Text})
+                     Assert.Empty(Messages)
+                 End Sub)
+    End Sub
+
+End Class
