@@ -258,10 +258,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                     Dim DestinationNode As TreeNode
                     SourceNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(IC - 1)
                     DestinationNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(IC - 1)
-                    ' TreeNodeCollection.Remove detaches a node from whatever parent it has,
-                    ' so calling it on the root collection still takes the channel out of its
-                    ' folder.
-                    TreeView_ChannelTree.Nodes(0).Nodes.Remove(DestinationNode)
+                    DestinationNode.Remove()
                     TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Insert(IC - 2, DestinationNode)
                     TreeView_ChannelTree.SelectedNode = SourceNode
                 End If
@@ -363,7 +360,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Add(New TreeNode(TempString))
                         Dim SourceNode As TreeNode = TreeView_ChannelTree.SelectedNode
                         Dim DestinationNode As TreeNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Count - 1)
-                        TreeView_ChannelTree.Nodes(0).Nodes.Remove(DestinationNode)
+                        DestinationNode.Remove()
                         ' The new node is moved from the end of the folder's children to index
                         ' 0, matching slot 1 in the array.
                         TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Insert(0, DestinationNode)
@@ -401,7 +398,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                     Dim DestinationNode As TreeNode
                     SourceNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(IC - 1)
                     DestinationNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(IC - 1)
-                    TreeView_ChannelTree.Nodes(0).Nodes.Remove(DestinationNode)
+                    DestinationNode.Remove()
                     TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Insert(IC, DestinationNode)
                     'Move down one or more nodes.
                     TreeView_ChannelTree.SelectedNode = SourceNode

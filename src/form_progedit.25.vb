@@ -10,7 +10,7 @@ Partial Public Class form_progedit
 
     ''' <summary>
     ''' Adds every channel selected in the list view to the folder picked in the tree. A channel
-    ''' node inserts at its own position and pushes it down; a folder node inserts near its end. The
+    ''' node inserts at its own position and pushes it down; a folder node appends at its end. The
     ''' ChannelTree record and the tree view are updated together.
     ''' </summary>
     Private Sub bt_right_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_right.Click
@@ -47,7 +47,7 @@ Partial Public Class form_progedit
             If entries_count_old < 1 Then
                 selected_node_entry = 1
             Else
-                selected_node_entry = entries_count_old
+                selected_node_entry = entries_count_old + 1
             End If
             sub_node = False
         End If
@@ -107,9 +107,9 @@ Partial Public Class form_progedit
             ' The selection is saved here and restored after the move.
             temp_store_node = TreeView_ChannelTree.SelectedNode
             NewTreeView_Node = TreeView_ChannelTree.Nodes(0).Nodes((selected_node_folder - 1)).Nodes((TreeView_ChannelTree.Nodes(0).Nodes((selected_node_folder - 1)).Nodes.Count - 1))
-            TreeView_ChannelTree.Nodes(0).Nodes.Remove(NewTreeView_Node)
+            NewTreeView_Node.Remove()
             If sub_node = False Then
-                TreeView_ChannelTree.Nodes(0).Nodes(selected_node_folder - 1).Nodes.Insert(selected_node_entry, NewTreeView_Node)
+                TreeView_ChannelTree.Nodes(0).Nodes(selected_node_folder - 1).Nodes.Insert(selected_node_entry - 1, NewTreeView_Node)
             Else
                 ' For a channel selection, the 1-based entry minus 1 is that channel's own 0-based
                 ' position, so the new node goes in front of it.
@@ -195,9 +195,11 @@ Partial Public Class form_progedit
             sub_node = False
         End If
         If sub_node = True Then
+            For i = 1 To Header.m_ItemCount
+                If Channel(i).m_ID.m_SatPosition = ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_SatPosition And Channel(i).m_ID.m_SID = ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_SID And Channel(i).m_ID.m_TID = ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_TID And Channel(i).m_ID.m_NID = ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_NID Then Channel(i).m_ChInTree = "???"
+            Next
             ' i is the new channel count and also the new upper bound of the 1-based entry array.
             i = ChannelTree(selected_node_folder).m_ChannelsCount - 1
-            Channel(Convert.ToInt32(listview_channel.SelectedItems(0).Text)).m_ChInTree = "???"
             ChannelTree(selected_node_folder).m_ChannelsCount = i
             ChannelTree(selected_node_folder).m_StructSize = ChannelTree(selected_node_folder).m_StructSize - 16
             Dim temp(1) As TChannelTreeInfoStruct
@@ -413,7 +415,7 @@ Partial Public Class form_progedit
         Dim NewTreeView_Node As TreeNode
 
         NewTreeView_Node = TreeView_ChannelTree.Nodes(0).Nodes(TreeView_ChannelTree.Nodes(0).Nodes.Count - 1)
-        TreeView_ChannelTree.Nodes.Remove(NewTreeView_Node)
+        NewTreeView_Node.Remove()
         ' Tree position selected_node_folder - 1 matches array slot selected_node_folder.
         TreeView_ChannelTree.Nodes(0).Nodes.Insert(selected_node_folder - 1, NewTreeView_Node)
 

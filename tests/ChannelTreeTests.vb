@@ -63,7 +63,7 @@ Public Class ChannelTreeTests
         Return Encoding.Unicode.GetBytes(s.PadRight(64, ChrW(0)))
     End Function
 
-    ''' <summary>The tree as shown, without NUL padding: "Folder: ch, ch | Folder2: ch".</summary>
+    ''' <summary>The tree as shown, without NUL padding: "Folder: ch, ch | Folder2: ch | Empty:".</summary>
     Private Shared Function Shown(f As form_progedit) As String
         Dim parts As New List(Of String)
         For Each fo As TreeNode In f.TreeView_ChannelTree.Nodes(0).Nodes
@@ -71,7 +71,7 @@ Public Class ChannelTreeTests
             For Each c As TreeNode In fo.Nodes
                 chans.Add(c.Text.TrimEnd(ChrW(0)))
             Next
-            parts.Add(fo.Text.TrimEnd(ChrW(0)) & ": " & String.Join(", ", chans))
+            parts.Add((fo.Text.TrimEnd(ChrW(0)) & ": " & String.Join(", ", chans)).TrimEnd())
         Next
         Return String.Join(" | ", parts)
     End Function
@@ -121,6 +121,37 @@ Public Class ChannelTreeTests
                      SaveTree(f, "b.tree")
                      Assert.Equal(data, File.ReadAllBytes(InFolder("b.tree")))
                      Assert.Equal({"ID:1121958970", CStr(version)}, {f.l_ID_Tree.Text, f.l_Version_Tree.Text})
+                     Assert.Empty(Messages)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NewTreeWithFoldersAndMovedChannelsSavesInTheShownOrder()
+        WithForm(Sub(f)
+                     OpenList(f, 4)
+                     Answers.Enqueue("Mine")
+                     f.bt_treefolder_new.PerformClick()
+                     Pick(f, 0) : f.t_treefolder.Text = "Second" : f.bt_treefolder_add.PerformClick()
+                     Assert.Equal("Second: | New Folder:", Shown(f))
+                     Pick(f, 0) : PickList(f, 1, 2) : f.bt_right.PerformClick()
+                     Pick(f, 0) : PickList(f, 3) : f.bt_right.PerformClick()
+                     Assert.Equal("Second: Ch 1, Ch 2, Ch 3 | New Folder:", Shown(f))
+                     Pick(f, 0, 2) : f.bt_up.PerformClick()
+                     Pick(f, 0, 0) : f.bt_down.PerformClick()
+                     Pick(f, 0, 2) : f.bt_down.PerformClick()
+                     Assert.Equal("Second: Ch 3, Ch 1 | New Folder: Ch 2", Shown(f))
+                     ' Ch 3 leaves the tree while the list has Ch 4 selected.
+                     Pick(f, 0, 0) : PickList(f, 4) : f.bt_left.PerformClick()
+                     Pick(f, 1) : f.t_treefolder.Text = "Third" : f.bt_treefolder_change.PerformClick()
+                     Pick(f, 1) : f.t_treefolder.Text = "Gone" : f.bt_treefolder_add.PerformClick()
+                     Assert.Equal("Second: Ch 1 | Gone: | Third: Ch 2", Shown(f))
+                     Pick(f, 1) : f.bt_left.PerformClick()
+                     Answers.Enqueue("Renamed") : Click(f.la_caption_Tree)
+                     SaveTree(f, "n.tree") : OpenTree(f, "n.tree")
+                     Assert.Equal("Second: Ch 1 | Third: Ch 2", Shown(f))
+                     Assert.Equal("Renamed", f.l_caption_Tree.Text.TrimEnd(ChrW(0)))
+                     Dim inTree = From it As ListViewItem In f.listview_channel.Items Order By CInt(it.Text) Select it.SubItems(it.SubItems.Count - 1).Text
+                     Assert.Equal({"Yes", "Yes", "???", "No"}, inTree.ToArray())
                      Assert.Empty(Messages)
                  End Sub)
     End Sub
