@@ -335,6 +335,8 @@ Partial Public Class form_progedit
                                 'map tmp and ChannelTree to fix size per channel - must be the same for all spacer and channels...
                                 empty_m_StructSize_TreePerChannel = Int(ChannelTree(i).m_StructSizePerChannel)
                             Next
+                        Else
+                            ChannelTree(i).m_StructSizePerChannel = empty_m_StructSize_TreePerChannel
                         End If
                         ' Bytes the folder declares beyond what was parsed are kept unparsed in
                         ' m_Prog. The size check comes first, so a corrupt m_StructSize cannot

@@ -156,4 +156,19 @@ Public Class ChannelTreeTests
                  End Sub)
     End Sub
 
+    <Fact>
+    Public Sub EmptyFolderOfASavedNewTreeTakesAChannelAndSavesAtItsLength()
+        WithForm(Sub(f)
+                     OpenList(f, 2)
+                     Answers.Enqueue("Mine")
+                     f.bt_treefolder_new.PerformClick()
+                     SaveTree(f, "e.tree") : OpenTree(f, "e.tree")
+                     Pick(f, 0) : PickList(f, 2) : f.bt_right.PerformClick()
+                     SaveTree(f, "f.tree")
+                     Assert.Equal(2222 + 136 + 33, New FileInfo(InFolder("f.tree")).Length)
+                     OpenTree(f, "f.tree")
+                     Assert.Equal("New Folder: Ch 2", Shown(f))
+                 End Sub)
+    End Sub
+
 End Class
