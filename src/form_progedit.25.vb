@@ -348,12 +348,12 @@ Partial Public Class form_progedit
                 ChannelTree(1).m_StructSize = empty_m_StructSize_TreePerFolder
                 ChannelTree(1).m_StructSizePerFolder = empty_m_StructSize_TreePerFolder
                 ChannelTree(1).m_StructSizePerChannel = empty_m_StructSize_TreePerChannel
-                If Len(LTrim(bt_treefolder_change.Text)) = 0 Then
+                If Len(LTrim(t_treefolder.Text)) = 0 Then
                     ' Captions are stored as 64 characters, padded with NUL characters. Example:
                     ' "New Folder" is 10 characters, so 54 NULs are added.
                     ChannelTree(1).m_Caption = ("New Folder" & New String(vbNullChar, 64 - Len("New Folder")))
                 Else
-                    ChannelTree(1).m_Caption = (bt_treefolder_change.Text & New String(vbNullChar, (64 - Len(bt_treefolder_change.Text))))
+                    ChannelTree(1).m_Caption = (t_treefolder.Text & New String(vbNullChar, (64 - Len(t_treefolder.Text))))
                 End If
                 ChannelTree(1).m_ChannelsCount = 0
                 ' A new folder has only slot 0, meaning zero channels.

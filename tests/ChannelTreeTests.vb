@@ -33,7 +33,7 @@ Public Class ChannelTreeTests
     End Sub
 
     ''' <summary>A .tree file as ProgDVB writes it; folders as "News:1,3|Sport:2|Empty:" (list channel numbers).</summary>
-    Private Shared Function TreeBytes(version As Integer, spec As String) As Byte()
+    Private Shared Function TreeBytes(version As Integer, spec As String, Optional title As String = "Favs") As Byte()
         Dim hs = {2188, 2206, 2222}(version - 105), rs = {16, 29, 33}(version - 105)
         Dim body As New MemoryStream, b As New BinaryWriter(body)
         For Each fo In spec.Split("|"c)
@@ -52,7 +52,7 @@ Public Class ChannelTreeTests
         For Each v In {1, 0, 1, 1, 1}
             w.Write(v)
         Next
-        w.Write(Caption("Favs")) : w.Write(New Byte(1999) {}) : w.Write(0) : w.Write(2) : w.Write(1) : w.Write(0) : w.Write(1)
+        w.Write(Caption(title)) : w.Write(New Byte(1999) {}) : w.Write(0) : w.Write(2) : w.Write(1) : w.Write(0) : w.Write(1)
         If version > 105 Then w.Write(CShort(1)) : w.Write(CShort(192)) : w.Write(CByte(1)) : w.Write(256)
         w.Write(New Byte(hs - CInt(ms.Length) - 1) {})
         w.Write(body.ToArray())
@@ -168,6 +168,18 @@ Public Class ChannelTreeTests
                      Assert.Equal(2222 + 136 + 33, New FileInfo(InFolder("f.tree")).Length)
                      OpenTree(f, "f.tree")
                      Assert.Equal("New Folder: Ch 2", Shown(f))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FolderAddedToATreeEmptiedOfFoldersIsNamedFromTheFolderBoxNotTheButton()
+        WithForm(Sub(f)
+                     OpenList(f, 1)
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "Only:1", Space(64)))
+                     OpenTree(f, "a.tree")
+                     Pick(f, 0) : f.bt_left.PerformClick()
+                     Pick(f) : f.bt_treefolder_add.PerformClick()
+                     Assert.Equal("New Folder:", Shown(f))
                  End Sub)
     End Sub
 
