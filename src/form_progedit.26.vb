@@ -12,6 +12,7 @@ Partial Public Class form_progedit
             ' Any answer but Yes leaves the tree type and all controls as they were.
             If answer <> MsgBoxResult.Yes Then
                 ' User chose No.
+                c_type_dyn.Checked = False : c_type_fav.Checked = (HeaderTree.m_Type = LIST_TYPE.LT_FAVORITES)
             Else
                 ' User chose Yes.
                 c_type_dyn.Checked = True

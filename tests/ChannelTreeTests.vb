@@ -183,4 +183,25 @@ Public Class ChannelTreeTests
                  End Sub)
     End Sub
 
+    <Fact>
+    Public Sub HeaderSettingsAreSavedAndADynamicTreeIsReadOnly()
+        WithForm(Sub(f)
+                     OpenList(f, 1)
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "News:1"))
+                     OpenTree(f, "a.tree")
+                     Answers.Enqueue(DialogResult.No) : f.c_type_dyn.PerformClick()
+                     Assert.Equal({True, False}, {f.c_type_fav.Checked, f.c_type_dyn.Checked})
+                     Answers.Enqueue(DialogResult.Yes) : f.c_type_dyn.PerformClick()
+                     Pick(f, 0) : PickList(f, 1) : f.bt_right.PerformClick()
+                     Click(f.c_deleterequest_Tree) : Click(f.c_shownumber_Tree) : Click(f.c_localnumber_Tree) : Click(f.c_channeltype_Radio)
+                     f.ComboBox_Group.SelectedIndex = 4 : f.ComboBox_Sort.SelectedIndex = 0
+                     SaveTree(f, "b.tree")
+                     Dim h = File.ReadAllBytes(InFolder("b.tree"))
+                     Assert.Equal({0, 1, 1, 0, 1, -1, 4, 1, 0}, Array.ConvertAll({20, 24, 28, 32, 36, 2172, 2176, 2180, 2184}, Function(o) BitConverter.ToInt32(h, o)))
+                     Assert.Equal(2222 + 136 + 33, h.Length)
+                     Assert.Equal(3, Messages.Count)
+                     Assert.StartsWith("*Dynamic channel list trees* are *readonly* !", Messages(2))
+                 End Sub)
+    End Sub
+
 End Class
