@@ -250,6 +250,7 @@ Partial Public Class form_progedit
     Private Sub bt_OpenExplore_channeltree_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_OpenExplore_channeltree.Click
         Dim t_str As String
         t_str = t_FileName_channeltree.Text
+        t_FileName_channeltree.Text = ""
         bt_Explore_channeltree_Click(sender, e)
         If t_FileName_channeltree.Text <> "" Then bt_Open_channeltree_Click(sender, e)
         t_FileName_channeltree.Text = t_str

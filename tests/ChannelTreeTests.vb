@@ -204,4 +204,25 @@ Public Class ChannelTreeTests
                  End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TreeSavedAsXmlAndTxtAndOpenedAgainThroughTheDialogs()
+        WithForm(Sub(f)
+                     OpenList(f, 3)
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "News:1,3|Sport:2"))
+                     OpenTree(f, "a.tree")
+                     Answers.Enqueue(InFolder("x.xml")) : f.bt_SaveExplore_channeltree.PerformClick()
+                     SaveTree(f, "x.txt")
+                     Assert.Equal("News;Ch 1;" & vbLf & "News;Ch 3;" & vbLf & "Sport;Ch 2;" & vbLf, File.ReadAllText(InFolder("x.txt")))
+                     Assert.Contains("<channel serviceID=""00cb"" name=""Ch 3"" tsid=""044f"" onid=""0001"" sat=""192""/>", File.ReadAllText(InFolder("x.xml")))
+                     f.t_FileName_channeltree.Text = InFolder("a.tree")
+                     Answers.Enqueue(InFolder("x.xml")) : f.bt_OpenExplore_channeltree.PerformClick()
+                     Assert.Equal("News: Ch 1, Ch 3 | Sport: Ch 2", Shown(f))
+                     ' Cancelled Open As opens nothing, not even the name in the box.
+                     f.t_FileName_channeltree.Text = InFolder("missing.tree")
+                     Answers.Enqueue(DialogResult.Cancel) : f.bt_OpenExplore_channeltree.PerformClick()
+                     Assert.Equal(InFolder("missing.tree"), f.t_FileName_channeltree.Text)
+                     Assert.Empty(Messages)
+                 End Sub, "start_exportseparator=;" & vbLf & "start_exportfield=Bouqet_Name" & vbLf & "start_exportfield=Caption" & vbLf)
+    End Sub
+
 End Class

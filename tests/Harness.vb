@@ -7,8 +7,9 @@ Imports System.Threading
 ''' Test helper: runs a test on a UI thread with the form created as Main creates it, and answers
 ''' every modal dialog the form opens (message boxes, input boxes, file dialogs), so no test waits
 ''' on a person. Answers are taken in order from Answers: a DialogResult for a message box, a String
-''' for an input box or a file dialog (typed into it, then confirmed); with none queued, a dialog
-''' gets OK or its default. Each message box text is kept in Messages.
+''' for an input box or a file dialog (typed into it, then confirmed), or a DialogResult that closes
+''' it (e.g. Cancel); with none queued, a dialog gets OK or its default. Each message box text is
+''' kept in Messages.
 ''' </summary>
 Friend Module Harness
 
@@ -61,6 +62,8 @@ Friend Module Harness
             If text IsNot Nothing Then
                 Messages.Add(CStr(text.GetValue(open)))
                 open.DialogResult = If(reply Is Nothing, DialogResult.OK, CType(reply, DialogResult))
+            ElseIf TypeOf reply Is DialogResult Then
+                open.DialogResult = CType(reply, DialogResult)
             Else
                 Dim box As Control = FindInput(open)
                 If reply IsNot Nothing AndAlso box IsNot Nothing Then box.Text = CStr(reply)
@@ -72,7 +75,8 @@ Friend Module Harness
 
     Private Function FindInput(parent As Control) As Control
         For Each c As Control In parent.Controls
-            If TypeOf c Is TextBox OrElse TypeOf c Is ComboBox Then Return c
+            ' A drop-down list (the file type box of Mono's file dialogs) takes no typed text.
+            If TypeOf c Is TextBox OrElse (TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle <> ComboBoxStyle.DropDownList) Then Return c
             Dim inner As Control = FindInput(c)
             If inner IsNot Nothing Then Return inner
         Next
