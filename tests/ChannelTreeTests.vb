@@ -225,4 +225,33 @@ Public Class ChannelTreeTests
                  End Sub, "start_exportseparator=;" & vbLf & "start_exportfield=Bouqet_Name" & vbLf & "start_exportfield=Caption" & vbLf)
     End Sub
 
+    <Fact>
+    Public Sub ConverterAndVersionStructureHeaderSizeLabelsSaveTheOlderLayouts()
+        WithForm(Sub(f)
+                     OpenList(f, 1)
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "News:1|Sport:1"))
+                     OpenTree(f, "a.tree")
+                     Answers.Enqueue("3") : f.bt_VerConverterLabelTree.PerformClick()
+                     SaveTree(f, "b.tree")
+                     Assert.Equal(TreeBytes(106, "News:1|Sport:1"), File.ReadAllBytes(InFolder("b.tree")))
+                     Answers.Enqueue("105") : Click(f.l_struktversion_tree)
+                     Answers.Enqueue("136") : Answers.Enqueue("16") : Click(f.l_structure_changer_Tree)
+                     Answers.Enqueue("2188") : Click(f.l_SizeID_Tree)
+                     SaveTree(f, "c.tree")
+                     Assert.Equal(TreeBytes(105, "News:1|Sport:1"), File.ReadAllBytes(InFolder("c.tree")))
+                     Assert.Equal({"105", "2188", "136", "/ 16"}, {f.l_Version_Tree.Text, f.l_headersize_tree.Text, f.l_structure_tree.Text, f.l_structure_treeperchannel.Text})
+                     Assert.Empty(Messages)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChannelListNamedAsATreeIsRefusedForItsId()
+        WithForm(Sub(f)
+                     OpenList(f, 1)
+                     File.Copy(InFolder("list.dat"), InFolder("a.tree"))
+                     OpenTree(f, "a.tree")
+                     Assert.Equal({"File has an error - Wrong or unknown header-ID in file!", "Error while loading!"}, Messages.ToArray())
+                 End Sub)
+    End Sub
+
 End Class
