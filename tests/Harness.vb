@@ -31,6 +31,11 @@ Friend Module Harness
                                      AddHandler answerer.Tick, AddressOf Answer
                                      answerer.Start()
                                      Dim form As New form_progedit
+                                     ' Mono's file dialogs hang on OK when the folder they remember (~/.mono/mwf_config)
+                                     ' is gone, so they start in the test's folder.
+                                     For Each d In New FileDialog() {form.OpenFileDialog1, form.OpenFileDialog2, form.OpenFileDialog3, form.OpenFileDialog4, form.ImportFileDialog, form.SaveFileDialog1, form.SaveFileDialog3}
+                                         d.InitialDirectory = Folder
+                                     Next
                                      Try
                                          form.Show()
                                          Application.DoEvents()
