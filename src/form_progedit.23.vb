@@ -255,11 +255,11 @@ Partial Public Class form_progedit
                                 Dim k As Integer = 0
                                 dateiba.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
-                                ChannelTree(i).m_ChannelsInTree(j).m_TID = BitConverter.ToUInt32(buffer4, 0)
+                                ChannelTree(i).m_ChannelsInTree(j).m_TID = BitConverter.ToUInt16(buffer4, 0)
 
                                 dateiba.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
-                                ChannelTree(i).m_ChannelsInTree(j).m_SID = BitConverter.ToUInt32(buffer4, 0)
+                                ChannelTree(i).m_ChannelsInTree(j).m_SID = BitConverter.ToUInt16(buffer4, 0)
 
                                 dateiba.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
@@ -271,7 +271,7 @@ Partial Public Class form_progedit
 
                                 dateiba.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
-                                ChannelTree(i).m_ChannelsInTree(j).m_NID = BitConverter.ToUInt32(buffer4, 0)
+                                ChannelTree(i).m_ChannelsInTree(j).m_NID = BitConverter.ToUInt16(buffer4, 0)
 
                                 dateiba.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
@@ -287,7 +287,7 @@ Partial Public Class form_progedit
                                     ChannelTree(i).m_ChannelsInTree(j).m_DeviceID_m_SubID = BitConverter.ToUInt32(buffer4, 0)
                                 End If
                                 If k + 1 <= ChannelsTotalperFolder Then
-                                    dateiba.Read(buffer4, 0, 1)
+                                    buffer4 = New Byte(3) {} : dateiba.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                     ChannelTree(i).m_ChannelsInTree(j).m_DeviceID_m_Type = BitConverter.ToUInt16(buffer4, 0)
                                 End If
@@ -335,6 +335,8 @@ Partial Public Class form_progedit
                                 'map tmp and ChannelTree to fix size per channel - must be the same for all spacer and channels...
                                 empty_m_StructSize_TreePerChannel = Int(ChannelTree(i).m_StructSizePerChannel)
                             Next
+                        Else
+                            ChannelTree(i).m_StructSizePerChannel = empty_m_StructSize_TreePerChannel
                         End If
                         ' Bytes the folder declares beyond what was parsed are kept unparsed in
                         ' m_Prog. The size check comes first, so a corrupt m_StructSize cannot

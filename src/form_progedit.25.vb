@@ -10,7 +10,7 @@ Partial Public Class form_progedit
 
     ''' <summary>
     ''' Adds every channel selected in the list view to the folder picked in the tree. A channel
-    ''' node inserts at its own position and pushes it down; a folder node inserts near its end. The
+    ''' node inserts at its own position and pushes it down; a folder node appends at its end. The
     ''' ChannelTree record and the tree view are updated together.
     ''' </summary>
     Private Sub bt_right_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_right.Click
@@ -47,7 +47,7 @@ Partial Public Class form_progedit
             If entries_count_old < 1 Then
                 selected_node_entry = 1
             Else
-                selected_node_entry = entries_count_old
+                selected_node_entry = entries_count_old + 1
             End If
             sub_node = False
         End If
@@ -107,9 +107,9 @@ Partial Public Class form_progedit
             ' The selection is saved here and restored after the move.
             temp_store_node = TreeView_ChannelTree.SelectedNode
             NewTreeView_Node = TreeView_ChannelTree.Nodes(0).Nodes((selected_node_folder - 1)).Nodes((TreeView_ChannelTree.Nodes(0).Nodes((selected_node_folder - 1)).Nodes.Count - 1))
-            TreeView_ChannelTree.Nodes(0).Nodes.Remove(NewTreeView_Node)
+            NewTreeView_Node.Remove()
             If sub_node = False Then
-                TreeView_ChannelTree.Nodes(0).Nodes(selected_node_folder - 1).Nodes.Insert(selected_node_entry, NewTreeView_Node)
+                TreeView_ChannelTree.Nodes(0).Nodes(selected_node_folder - 1).Nodes.Insert(selected_node_entry - 1, NewTreeView_Node)
             Else
                 ' For a channel selection, the 1-based entry minus 1 is that channel's own 0-based
                 ' position, so the new node goes in front of it.
@@ -195,9 +195,11 @@ Partial Public Class form_progedit
             sub_node = False
         End If
         If sub_node = True Then
+            For i = 1 To Header.m_ItemCount
+                If Channel(i).m_ID.m_SatPosition = ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_SatPosition And Channel(i).m_ID.m_SID = ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_SID And Channel(i).m_ID.m_TID = ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_TID And Channel(i).m_ID.m_NID = ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_NID Then Channel(i).m_ChInTree = "???"
+            Next
             ' i is the new channel count and also the new upper bound of the 1-based entry array.
             i = ChannelTree(selected_node_folder).m_ChannelsCount - 1
-            Channel(Convert.ToInt32(listview_channel.SelectedItems(0).Text)).m_ChInTree = "???"
             ChannelTree(selected_node_folder).m_ChannelsCount = i
             ChannelTree(selected_node_folder).m_StructSize = ChannelTree(selected_node_folder).m_StructSize - 16
             Dim temp(1) As TChannelTreeInfoStruct
@@ -248,6 +250,7 @@ Partial Public Class form_progedit
     Private Sub bt_OpenExplore_channeltree_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_OpenExplore_channeltree.Click
         Dim t_str As String
         t_str = t_FileName_channeltree.Text
+        t_FileName_channeltree.Text = ""
         bt_Explore_channeltree_Click(sender, e)
         If t_FileName_channeltree.Text <> "" Then bt_Open_channeltree_Click(sender, e)
         t_FileName_channeltree.Text = t_str
@@ -346,12 +349,12 @@ Partial Public Class form_progedit
                 ChannelTree(1).m_StructSize = empty_m_StructSize_TreePerFolder
                 ChannelTree(1).m_StructSizePerFolder = empty_m_StructSize_TreePerFolder
                 ChannelTree(1).m_StructSizePerChannel = empty_m_StructSize_TreePerChannel
-                If Len(LTrim(bt_treefolder_change.Text)) = 0 Then
+                If Len(LTrim(t_treefolder.Text)) = 0 Then
                     ' Captions are stored as 64 characters, padded with NUL characters. Example:
                     ' "New Folder" is 10 characters, so 54 NULs are added.
                     ChannelTree(1).m_Caption = ("New Folder" & New String(vbNullChar, 64 - Len("New Folder")))
                 Else
-                    ChannelTree(1).m_Caption = (bt_treefolder_change.Text & New String(vbNullChar, (64 - Len(bt_treefolder_change.Text))))
+                    ChannelTree(1).m_Caption = (t_treefolder.Text & New String(vbNullChar, (64 - Len(t_treefolder.Text))))
                 End If
                 ChannelTree(1).m_ChannelsCount = 0
                 ' A new folder has only slot 0, meaning zero channels.
@@ -413,7 +416,7 @@ Partial Public Class form_progedit
         Dim NewTreeView_Node As TreeNode
 
         NewTreeView_Node = TreeView_ChannelTree.Nodes(0).Nodes(TreeView_ChannelTree.Nodes(0).Nodes.Count - 1)
-        TreeView_ChannelTree.Nodes.Remove(NewTreeView_Node)
+        NewTreeView_Node.Remove()
         ' Tree position selected_node_folder - 1 matches array slot selected_node_folder.
         TreeView_ChannelTree.Nodes(0).Nodes.Insert(selected_node_folder - 1, NewTreeView_Node)
 
