@@ -1,5 +1,4 @@
 Imports System.Linq
-Imports System.Reflection
 Imports System.Text
 
 ''' <summary>Editing channels in a loaded list: select, add, modify, delete, search, sort, streams, field tools.</summary>
@@ -10,23 +9,22 @@ Public Class ChannelEditTests
     ' Writes a .dat of 886-byte records. Record i: SID 100 + i, frequency 10000 + i, channel number
     ' 10 - i, video PID 500 + i, two audio streams with PIDs 200 + i and 300 + i.
     Private Shared Sub Load(f As form_progedit, ParamArray captions() As String)
-        Using w As New BinaryWriter(File.Create(InFolder("list.dat")))
-            w.Write(&H22DFBC3BUI) : w.Write(114UI) : w.Write(20UI) : w.Write(CUInt(20 + 886 * captions.Length)) : w.Write(CUInt(captions.Length))
-            For i = 1 To captions.Length
-                Dim r(885) As Byte
-                BitConverter.GetBytes(886S).CopyTo(r, 0)
-                BitConverter.GetBytes(CShort(100 + i)).CopyTo(r, 4)
-                BitConverter.GetBytes(10000 + i).CopyTo(r, 14)
-                Encoding.Unicode.GetBytes(captions(i - 1)).CopyTo(r, 18)
-                Encoding.Unicode.GetBytes("S" & captions(i - 1)).CopyTo(r, 146)
-                BitConverter.GetBytes(CShort(500 + i)).CopyTo(r, 338)
-                r(349) = 1 : BitConverter.GetBytes(CShort(200 + i)).CopyTo(r, 359)
-                r(361) = 1 : BitConverter.GetBytes(CShort(300 + i)).CopyTo(r, 371)
-                r(829) = 2
-                BitConverter.GetBytes(10 - i).CopyTo(r, 847)
-                w.Write(r)
-            Next
-        End Using
+        Dim recs As New List(Of Byte())
+        For i = 1 To captions.Length
+            Dim r(885) As Byte
+            BitConverter.GetBytes(886S).CopyTo(r, 0)
+            BitConverter.GetBytes(CShort(100 + i)).CopyTo(r, 4)
+            BitConverter.GetBytes(10000 + i).CopyTo(r, 14)
+            Encoding.Unicode.GetBytes(captions(i - 1)).CopyTo(r, 18)
+            Encoding.Unicode.GetBytes("S" & captions(i - 1)).CopyTo(r, 146)
+            BitConverter.GetBytes(CShort(500 + i)).CopyTo(r, 338)
+            r(349) = 1 : BitConverter.GetBytes(CShort(200 + i)).CopyTo(r, 359)
+            r(361) = 1 : BitConverter.GetBytes(CShort(300 + i)).CopyTo(r, 371)
+            r(829) = 2
+            BitConverter.GetBytes(10 - i).CopyTo(r, 847)
+            recs.Add(r)
+        Next
+        File.WriteAllBytes(InFolder("list.dat"), Dat(recs.ToArray()))
         f.t_FileName.Text = InFolder("list.dat")
         f.bt_Open.PerformClick()
     End Sub
@@ -40,21 +38,8 @@ Public Class ChannelEditTests
         f.listview_channel.Items(rows(0)).Focused = True
     End Sub
 
-    ''' <summary>Raises a protected On... event method of a control (key presses, label clicks).</summary>
-    Private Shared Sub Raise(c As Control, name As String, e As EventArgs)
-        c.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
-    End Sub
-
-    Private Shared Sub KeyUp(c As Control, k As Keys)
-        Raise(c, "OnKeyUp", New KeyEventArgs(k))
-    End Sub
-
     Private Shared Sub Enter(c As Control)
         Raise(c, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
-    End Sub
-
-    Private Shared Sub Click(c As Control)
-        Raise(c, "OnClick", EventArgs.Empty)
     End Sub
 
     ''' <summary>One column of the list, top to bottom, as "a,b,c".</summary>

@@ -18,14 +18,6 @@ Public Class ChannelListTests
         Return b
     End Function
 
-    ''' <summary>A .dat file: the 20-byte header (version 114) and the records.</summary>
-    Friend Shared Function Dat(ParamArray recs As Byte()()) As Byte()
-        Dim ms As New MemoryStream, w As New BinaryWriter(ms)
-        w.Write(&H22DFBC3B) : w.Write(114) : w.Write(20) : w.Write(20 + recs.Sum(Function(r) r.Length)) : w.Write(recs.Length)
-        For Each r In recs : w.Write(r) : Next
-        Return ms.ToArray()
-    End Function
-
     Private Shared Function Write(name As String, data As Byte()) As String
         File.WriteAllBytes(InFolder(name), data)
         Return InFolder(name)
@@ -39,15 +31,6 @@ Public Class ChannelListTests
     Private Shared Function Col(f As form_progedit, row As Integer, c As Integer) As String
         Return f.listview_channel.Items(row).SubItems(c).Text.TrimEnd(ChrW(0))
     End Function
-
-    ''' <summary>Clicks a label (or any control) through its protected OnClick.</summary>
-    Private Shared Sub Click(c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-    End Sub
-
-    Private Shared Sub Press(f As form_progedit, k As Keys)
-        GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(k)})
-    End Sub
 
     ''' <summary>One .sdx line in its fixed columns (name split over columns 44 and 116).</summary>
     Private Shared Function Sdx(name As String, sid As Integer) As String
@@ -83,12 +66,6 @@ Public Class ChannelListTests
         vbTab & vbTab & vbTab & "<channel service_id=""0002"" action=""add"" name=""Neu"" service_type=""01""/>" & vbLf &
         vbTab & vbTab & "</transponder>" & vbLf & vbTab & "</sat>" & vbLf & "</zapit>" & vbLf
 
-    ''' <summary>Queues a file name for the next file dialog, which starts in the test folder.</summary>
-    Private Shared Sub Answer(d As FileDialog, path As String)
-        d.InitialDirectory = Folder
-        Answers.Enqueue(path)
-    End Sub
-
     ''' <summary>The first stream's language of channel i, read from the field: Mono's t_lng stops at the first NUL.</summary>
     Private Shared Function Language(f As form_progedit, i As Integer) As String
         Dim list = CType(GetType(form_progedit).GetField("Channel", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), form_progedit.TChannelInfoStruct())
@@ -103,7 +80,7 @@ Public Class ChannelListTests
     Public Sub OpenFillsListHeaderLabelsAndLanguage()
         WithForm(Sub(f)
                      f.t_FileName.Text = Write("a.dat", Dat(Rec(886, 1, "Das Erste"), Rec(886, 2, "ZDF")))
-                     Press(f, Keys.Control Or Keys.O)
+                     KeyUp(f, Keys.Control Or Keys.O)
                      Assert.Empty(Messages)
                      Assert.Equal({"Das Erste", "ZDF"}, Captions(f))
                      Assert.Equal({"ID:22DFBC3B", "114", "20", "886", "2", "/ 1792"}, {f.l_ID.Text, f.l_Version.Text, f.l_headersize.Text, f.l_structure.Text, f.lbl_Items.Text, f.l_fileposition.Text})
@@ -133,7 +110,7 @@ Public Class ChannelListTests
         File.WriteAllBytes(a, data)
         WithForm(Sub(f)
                      f.t_FileName.Text = InFolder("b.dat")
-                     Press(f, Keys.Control Or Keys.S)
+                     KeyUp(f, Keys.Control Or Keys.S)
                      Assert.Equal(data, File.ReadAllBytes(InFolder("b.dat")))
                      Open(f, InFolder("b.dat"))
                      Assert.Equal({"Eins", "Zwei", "Drei"}, Captions(f))
@@ -146,14 +123,14 @@ Public Class ChannelListTests
         WithForm(Sub(f)
                      Dim a = Write("a.dat", Dat(Rec(886, 1, "Eins")))
                      f.t_FileName.Text = "keep.dat"
-                     Answer(f.OpenFileDialog2, a)
+                     Answers.Enqueue(a)
                      f.bt_OpenExplore.PerformClick()
                      Assert.Equal({"Eins"}, Captions(f))
                      Assert.Equal("keep.dat", f.t_FileName.Text)
-                     Answer(f.SaveFileDialog1, InFolder("b.dat"))
+                     Answers.Enqueue(InFolder("b.dat"))
                      f.bt_SaveExplore.PerformClick()
                      Assert.Equal(File.ReadAllBytes(a), File.ReadAllBytes(InFolder("b.dat")))
-                     Answer(f.OpenFileDialog1, a)
+                     Answers.Enqueue(a)
                      f.bt_Explore.PerformClick()
                      Assert.Equal(a, f.t_FileName.Text)
                  End Sub)
@@ -163,7 +140,7 @@ Public Class ChannelListTests
     Public Sub XmlImportSavesBackAsXmlAndAsTxtExport()
         Dim ini = "start_exportseparator=;" & vbLf & "start_exportfield=#" & vbLf & "start_exportfield=Caption" & vbLf & "start_exportfield=SID" & vbLf & "start_exportfield=Action" & vbLf
         WithForm(Sub(f)
-                     Answer(f.ImportFileDialog, Write("a.xml", Encoding.UTF8.GetBytes(Zapit)))
+                     Answers.Enqueue(Write("a.xml", Encoding.UTF8.GetBytes(Zapit)))
                      f.bt_Import.PerformClick()
                      Assert.Equal({"Neu"}, Captions(f))
                      f.t_FileName.Text = InFolder("b.xml")
@@ -197,7 +174,7 @@ Public Class ChannelListTests
                      Dim data As Byte() = If(ext = "dat", Dat(Rec(884, 2, "Zwei"), Rec(884, 3, "Drei")),
                          If(ext = "sdx", Encoding.ASCII.GetBytes(Sdx("Zwei", 2) & vbCrLf & Sdx("Drei bis Neun", 3) & vbCrLf),
                          If(ext = "dvb", Dvb("Zwei", 2).Concat(Dvb("Drei", 3)).ToArray(), {})))
-                     Answer(f.ImportFileDialog, Write("b." & ext, data))
+                     Answers.Enqueue(Write("b." & ext, data))
                      f.bt_Import.PerformClick()
                      Assert.True(f.listview_channel.Visible)
                      If ext = "chl" Then
@@ -218,7 +195,7 @@ Public Class ChannelListTests
         WithForm(Sub(f)
                      Open(f, Write("a.dat", Dat(Rec(886, 1, "Eins"), Rec(886, 2, "Zwei"))))
                      Dim table = If(ext = "txt", "# index NID TID SID sat provider name" & vbLf & "7 1 1019 2 1 ""Prov"" ""Neu""" & vbLf, Zapit)
-                     Answer(f.OpenFileDialog4, Write("n." & ext, Encoding.ASCII.GetBytes(table)))
+                     Answers.Enqueue(Write("n." & ext, Encoding.ASCII.GetBytes(table)))
                      f.bt_overwritenames.PerformClick()
                      Assert.Equal({"Eins", "Neu"}, Captions(f))
                      Assert.Equal(If(ext = "txt", "Prov", "ARD"), Col(f, 1, 6))
@@ -229,7 +206,7 @@ Public Class ChannelListTests
     Public Sub OverwriteNamesWithNoListEndsLikeTheOtherErrors()
         WithForm(Sub(f)
                      Dim table = Write("n.txt", Encoding.ASCII.GetBytes("7 1 1019 2 1 ""Prov"" ""Neu"""))
-                     Answer(f.OpenFileDialog4, table)
+                     Answers.Enqueue(table)
                      f.bt_overwritenames.PerformClick()
                      Assert.Equal({"No channels in list - Load channel list before you can overwrite channelnames !"}, Messages.ToArray())
                      Assert.True(f.listview_channel.Visible AndAlso f.GroupBox_ChannelProperties.Visible)
@@ -296,7 +273,7 @@ Public Class ChannelListTests
     Public Sub AutoNumberMakesTheListOrderTheChannelOrder()
         WithForm(Sub(f)
                      Open(f, Write("a.dat", Dat(Rec(886, 1, "Zwei"), Rec(886, 2, "Drei"), Rec(886, 3, "Eins"))))
-                     GetType(ListView).GetMethod("OnColumnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.listview_channel, {New ColumnClickEventArgs(4)})
+                     Raise(f.listview_channel, "OnColumnClick", New ColumnClickEventArgs(4))
                      f.bt_auto_no.PerformClick()
                      f.t_FileName.Text = InFolder("b.dat")
                      f.bt_Save.PerformClick()

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Text
 
 ''' <summary>
@@ -15,8 +14,7 @@ Public Class ChannelTreeTests
 
     ''' <summary>Writes list.dat with channels 1..count (886-byte records), opens it, then turns to tree mode.</summary>
     Private Shared Sub OpenList(f As form_progedit, count As Integer)
-        Dim ms As New MemoryStream, w As New BinaryWriter(ms)
-        w.Write(&H22DFBC3B) : w.Write(114) : w.Write(20) : w.Write(20 + 886 * count) : w.Write(count)
+        Dim recs As New List(Of Byte())
         For n = 1 To count
             Dim r(885) As Byte
             For Each p In {({0, 886}), ({2, 1100 + n}), ({4, 200 + n}), ({6, 192}), ({8, 1}), ({10, 1}), ({864, 1})}
@@ -24,9 +22,9 @@ Public Class ChannelTreeTests
             Next
             BitConverter.GetBytes(Freq(n)).CopyTo(r, 14)
             Encoding.Unicode.GetBytes("Ch " & n).CopyTo(r, 18)
-            w.Write(r)
+            recs.Add(r)
         Next
-        File.WriteAllBytes(InFolder("list.dat"), ms.ToArray())
+        File.WriteAllBytes(InFolder("list.dat"), Dat(recs.ToArray()))
         f.t_FileName.Text = InFolder("list.dat")
         f.bt_Open.PerformClick()
         f.bt_Manager_chanel_tree.PerformClick()
@@ -99,11 +97,6 @@ Public Class ChannelTreeTests
         For Each it As ListViewItem In f.listview_channel.Items
             it.Selected = Array.IndexOf(chans, CInt(it.Text)) >= 0
         Next
-    End Sub
-
-    ''' <summary>Clicks a check box or label as the user does (they have no PerformClick).</summary>
-    Private Shared Sub Click(c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
 
     <Theory>

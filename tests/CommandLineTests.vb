@@ -5,16 +5,13 @@ Public Class CommandLineTests
 
     ''' <summary>A channel list (version 114, 886-byte records) of {SID, video PID, audio PID, caption} rows; TID = NID = 1.</summary>
     Private Shared Sub WriteList(file As String, ParamArray rows As Object()())
-        Using w As New BinaryWriter(System.IO.File.Create(file))
-            For Each v In {&H22DFBC3B, 114, 20, 20 + 886 * rows.Length, rows.Length} : w.Write(CUInt(v)) : Next
-            For Each r In rows
-                Dim b(885) As Byte
-                Dim at As Integer() = {0, 2, 4, 10, 338, 359}, v As Object() = {886, 1, r(0), 1, r(1), r(2)}
-                For k As Integer = 0 To 5 : BitConverter.GetBytes(CUShort(v(k))).CopyTo(b, at(k)) : Next
-                Text.Encoding.Unicode.GetBytes(CStr(r(3))).CopyTo(b, 18)
-                w.Write(b)
-            Next
-        End Using
+        System.IO.File.WriteAllBytes(file, Dat(Array.ConvertAll(rows, Function(r)
+                                                                         Dim b(885) As Byte
+                                                                         Dim at As Integer() = {0, 2, 4, 10, 338, 359}, v As Object() = {886, 1, r(0), 1, r(1), r(2)}
+                                                                         For k As Integer = 0 To 5 : BitConverter.GetBytes(CUShort(v(k))).CopyTo(b, at(k)) : Next
+                                                                         Text.Encoding.Unicode.GetBytes(CStr(r(3))).CopyTo(b, 18)
+                                                                         Return b
+                                                                     End Function)))
     End Sub
 
     ''' <summary>A version 107 tree with one folder "Fav" holding the channels of the given SIDs (TID = NID = 1).</summary>
@@ -109,7 +106,7 @@ Public Class CommandLineTests
                      Diagnostics.Process.Start("chmod", "+x " & InFolder("viewer")).WaitForExit()
                      Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", InFolder("viewer"))
                      Try
-                         GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.F1)})
+                         KeyUp(f, Keys.F1)
                          For i As Integer = 1 To 100
                              If File.Exists(InFolder("viewed")) Then Exit For
                              Thread.Sleep(50)

@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports System.Reflection
 Imports System.Threading
 
@@ -57,6 +58,28 @@ Friend Module Harness
     ''' <summary>Path of a file in the test's folder.</summary>
     Public Function InFolder(name As String) As String
         Return Path.Combine(Folder, name)
+    End Function
+
+    ''' <summary>Raises a protected On... event method of a control, as the user's key press or click does.</summary>
+    Public Sub Raise(c As Control, name As String, e As EventArgs)
+        c.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+    End Sub
+
+    Public Sub KeyUp(c As Control, k As Keys)
+        Raise(c, "OnKeyUp", New KeyEventArgs(k))
+    End Sub
+
+    ''' <summary>Clicks a check box or label as the user does (they have no PerformClick).</summary>
+    Public Sub Click(c As Control)
+        Raise(c, "OnClick", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>A .dat file: the 20-byte header (version 114) and the records.</summary>
+    Public Function Dat(ParamArray recs As Byte()()) As Byte()
+        Dim ms As New MemoryStream, w As New BinaryWriter(ms)
+        w.Write(&H22DFBC3B) : w.Write(114) : w.Write(20) : w.Write(20 + recs.Sum(Function(r) r.Length)) : w.Write(recs.Length)
+        For Each r In recs : w.Write(r) : Next
+        Return ms.ToArray()
     End Function
 
     Private Sub Answer(sender As Object, e As EventArgs)
