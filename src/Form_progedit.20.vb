@@ -62,7 +62,7 @@ Partial Public Class form_progedit
         channellisttree_OK4loading = False
 
         ' Any other header ID is overwritten with this fixed value whenever a channel is added.
-        If Convert.ToInt32(Header.m_ID) <> &H22DFBC3B Then
+        If Header.m_ID <> &H22DFBC3B Then
             Header.m_ID = &H22DFBC3B
         End If
         ' A zero version or header size is replaced with the empty-list defaults before being
@@ -348,11 +348,10 @@ Partial Public Class form_progedit
         ' update item count
         Header.m_ItemCount = count_existing_channels + 1
 
-        ' On the first add, Channel(1) is recreated so that the file length below has a record
-        ' size. Channel is then replaced by the new array.
+        ' On the first add, the new entry becomes Channel(1), which gives the record size to the
+        ' whole list, so it gets the default size. Channel is then replaced by the new array.
         If (count_existing_channels = 0) Then '   ' avoid (1) (correctly ReDim "Channel " for the first time)
-            ReDim Channel(1)
-            Channel(1).m_StructSize = empty_m_StructSize
+            All_Channel_after_add(1).m_StructSize = empty_m_StructSize
         End If
 
         ' update header information

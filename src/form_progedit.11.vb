@@ -32,7 +32,7 @@ Partial Public Class form_progedit
         Header.m_ID = BitConverter.ToUInt32(tempByte, 0)
         ' The file must start with this ID. Any other value closes the file and returns before
         ' Channel or the change flag is touched.
-        If Convert.ToInt32(Header.m_ID) <> 585088059 Then
+        If Header.m_ID <> 585088059 Then
             MsgBox("File has an error - Wrong or unknown header-ID in file!", MsgBoxStyle.Critical)
             stream.Close()
             Return False
@@ -51,7 +51,10 @@ Partial Public Class form_progedit
         stream.Read(tempByte, 0, 4)
         Header.m_ItemCount = BitConverter.ToUInt32(tempByte, 0)
 
-        ' A corrupt item count is capped by the bytes left after the 20-byte header, so ReDim
+        ' The records start at m_HeaderSize. A larger header is skipped.
+        If stream.Position < Header.m_HeaderSize Then stream.Position = Header.m_HeaderSize
+
+        ' A corrupt item count is capped by the bytes left after the header, so ReDim
         ' cannot allocate a huge array. Example: a count of 1,000,000 with 500 bytes left gives
         ' 500.
         If Convert.ToInt64(Header.m_ItemCount) > stream.Length - stream.Position Then

@@ -14,7 +14,7 @@ Partial Public Class form_progedit
     Public Sub SaveChannel()
         Dim b As Integer, C As Integer
         Dim bytval(3), bytval16(1) As Byte
-        Dim ID As Integer
+        Dim ID As Long
         Dim bFileStream As System.IO.FileStream
         Dim extension As String
         Dim nullarray(127) As Byte
@@ -61,7 +61,7 @@ Partial Public Class form_progedit
 
             Case "dat"
                 If CType(Header.m_Version, Integer) < 1 Then Exit Sub
-                ID = CType(Header.m_ID, Integer)
+                ID = CType(Header.m_ID, Long)
                 Me.l_ID.Text = "ID:" & Hex(ID).ToString
 
                 ' The colour only marks the ID. The file is written either way.
@@ -89,6 +89,10 @@ Partial Public Class form_progedit
 
                 bytval = System.BitConverter.GetBytes(Header.m_ItemCount)
                 bFileStream.Write(bytval, 0, 4)
+                ' Zero padding up to m_HeaderSize makes the first record start at m_HeaderSize.
+                While bFileStream.Position < Header.m_HeaderSize
+                    bFileStream.WriteByte(0)
+                End While
 
                 For b = 1 To CType(Header.m_ItemCount, Integer)
                     Dim ps As Integer = 0

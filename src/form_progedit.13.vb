@@ -57,9 +57,9 @@ Partial Public Class form_progedit
         Select Case typeTree
             Case "tree"
                 '######################### tree
-                Dim ID As Integer
+                Dim ID As Long
                 Dim count_channel As Integer
-                ID = Convert.ToInt32(HeaderTree.m_ID)
+                ID = Convert.ToInt64(HeaderTree.m_ID)
                 l_ID_Tree.Text = "ID:" & Hex(ID).ToString
                 ' A wrong ID only turns the label red; saving goes on either way.
                 If ID <> &H42DFBC3A Then l_ID_Tree.ForeColor = Color.Red Else l_ID_Tree.ForeColor = Color.Green

@@ -90,7 +90,7 @@ Partial Public Class form_progedit
 
         ' The text formats carry no header, so ID, version and header size get defaults here. A
         ' .dat import replaces the ID with the one read from the file.
-        If Convert.ToInt32(Header.m_ID) <> &H22DFBC3B Then Header.m_ID = Convert.ToUInt32(&H22DFBC3B)
+        If Header.m_ID <> &H22DFBC3B Then Header.m_ID = Convert.ToUInt32(&H22DFBC3B)
         If Convert.ToInt32(Header.m_Version) < 1 Then Header.m_Version = Convert.ToUInt32(empty_m_Version)
         If Convert.ToInt32(Header.m_HeaderSize) < 1 Then Header.m_HeaderSize = Convert.ToUInt32(empty_HeaderSize)
         ' Imports append, so new entries start after the current item count.
@@ -103,7 +103,7 @@ Partial Public Class form_progedit
                 '-----------------------------------------------------------------------------------------------
                 fp.Read(BytesDummy, 0, 4)
                 Header.m_ID = BitConverter.ToUInt32(BytesDummy, 0)
-                If Convert.ToInt32(Header.m_ID) <> &H22DFBC3B Then
+                If Header.m_ID <> &H22DFBC3B Then
                     MsgBox("File has an error - Wrong or unknown header-ID in file!", 16)
                     fp.Close()
                     GroupBox_ChannelProperties.Show()
@@ -113,12 +113,15 @@ Partial Public Class form_progedit
                     Exit Sub
                 End If
                 ' The three words after the ID are read past. Version and header size are not
-                ' taken from the file, so the values set above stay in effect.
+                ' taken from the file, so the values set above stay in effect. The file's header
+                ' size only tells where its records start.
                 fp.Read(BytesDummy, 0, 4)
                 fp.Read(BytesDummy, 0, 4)
+                Dim HeaderSizeInFile As Integer = BitConverter.ToInt32(BytesDummy, 0)
                 fp.Read(BytesDummy, 0, 4)
                 fp.Read(BytesDummy, 0, 4)
                 TempInt = BitConverter.ToInt32(BytesDummy, 0)
+                If fp.Position < HeaderSizeInFile Then fp.Position = HeaderSizeInFile
                 ' every record occupies at least 863 bytes of the file
                 If TempInt < 0 OrElse CLng(TempInt) * 863 > fp.Length - fp.Position Then
                     MsgBox("File has an error - Wrong item count in file!", 16)

@@ -12,12 +12,12 @@ Partial Public Class form_progedit
 
     Sub Display(ByVal Sort_Update As Boolean)
         Dim i As Integer
-        Dim sid As Integer
+        Dim sid As Long
         Dim TEMP As Integer
         Dim Items() As ListViewItem
 
         If bt_auto_no.Visible = True Then bt_auto_no.Visible = False
-        sid = CInt(Header.m_ID)
+        sid = CLng(Header.m_ID)
 
         l_ID.Text = "ID:" & Hex(sid).ToString
         ' The colour only marks the ID. The rest of the display runs either way.
@@ -173,7 +173,7 @@ Partial Public Class form_progedit
 
 
     Sub DisplayTree(ByVal Sort_Update As Boolean)
-        Dim Sid As Integer = CInt(HeaderTree.m_ID)
+        Dim Sid As Long = CLng(HeaderTree.m_ID)
         l_ID_Tree.Text = "ID:" & Hex(Sid).ToString
         ' The list file is checked against its own ID value, which differs from the channel
         ' file's.

@@ -65,7 +65,7 @@ Partial Public Class form_progedit
 				Channel(ind).m_Caption = t_serv.Text & New String(Chr(0), 64 - Len(t_serv.Text))
 				Channel(ind).m_ServiceLabel = t_serv.Text & New String(Chr(0), 32 - Len(t_serv.Text))
 			Else
-				Channel(ind).m_Caption = Channel(ind).m_ServiceLabel
+				Channel(ind).m_Caption = Channel(ind).m_ServiceLabel & New String(Chr(0), 64 - Len(Channel(ind).m_ServiceLabel))
 			End If
 		End If
 		If t_net.Enabled = True Then

@@ -57,7 +57,7 @@ Partial Public Class form_progedit
                 ' BitConverter uses the machine's byte order, little-endian on x86 and x64.
                 HeaderTree.m_ID = BitConverter.ToUInt32(buffer4, 0)
                 ' Any other ID stops the load before the rest of the header is read.
-                If Convert.ToInt32(HeaderTree.m_ID) <> 1121958970 Then
+                If HeaderTree.m_ID <> 1121958970 Then
                     MsgBox("File has an error - Wrong or unknown header-ID in file!", 16)
                     Return False
                 End If
@@ -190,6 +190,9 @@ Partial Public Class form_progedit
                     End If
                     ' Folders are stored from index 1, and index 0 is unused.
                     ReDim ChannelTree(Convert.ToInt32(HeaderTree.m_ItemCount))
+                    ' Until a channel record is read, the per-channel size is the one of the tree's
+                    ' version: 16 for 105, 29 for 106, 33 from 107 on.
+                    empty_m_StructSize_TreePerChannel = If(HeaderTree.m_Version > 106, 33, If(HeaderTree.m_Version > 105, 29, 16))
                     For i = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
                         ' Reading stops at end of file or past m_FileLength, so fewer folders than
                         ' m_ItemCount may be filled.
@@ -355,6 +358,11 @@ Partial Public Class form_progedit
                         If dateiba.Length() = dateiba.Position Then
                             Exit For
                         End If
+                    Next
+                    ' Empty folders take the per-channel size the tree's channels are read with,
+                    ' also those read before the first channel.
+                    For i = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
+                        If ChannelTree(i).m_ChannelsCount = 0 Then ChannelTree(i).m_StructSizePerChannel = empty_m_StructSize_TreePerChannel
                     Next
                     l_structure_tree.Text = CType(ChannelTree(1).m_StructSizePerFolder, System.String)
                     l_structure_tree.Refresh()

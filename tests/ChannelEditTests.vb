@@ -245,6 +245,13 @@ Public Class ChannelEditTests
                      f.t_FileName.Text = InFolder("out.dat")
                      f.bt_Save.PerformClick()
                      Assert.Equal("From Service", SavedCaption(File.ReadAllBytes(InFolder("out.dat")), 1))
+                     ' With the service field off (two selected), the stored label fills the caption.
+                     Pick(f, 0, 1)
+                     f.bt_Modify.PerformClick()
+                     f.bt_Save.PerformClick()
+                     Dim saved = File.ReadAllBytes(InFolder("out.dat"))
+                     Assert.Equal(20 + 3 * 886, saved.Length)
+                     Assert.Equal({"From Service", "SGamma", "Alpha"}, {SavedCaption(saved, 1), SavedCaption(saved, 2), SavedCaption(saved, 3)})
                      ' Capt. >>> Serv. copies the caption into the 32-character service label.
                      Pick(f, 1)
                      Click(f.l_cap2service)
@@ -262,6 +269,19 @@ Public Class ChannelEditTests
                      f.bt_Modify.PerformClick()
                      Assert.Equal("00101,00102,00123", Column(f, SID))
                      Assert.Equal("239.001.002.003", f.listview_channel.Items(2).SubItems(MultiCast).Text)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FirstChannelAddedToTheEmptyListSavesAHeaderThatFitsTheFile()
+        WithForm(Sub(f)
+                     f.t_cap.Text = "Solo"
+                     f.bt_Add.PerformClick()
+                     f.t_FileName.Text = InFolder("x.dat")
+                     f.bt_Save.PerformClick()
+                     Dim b = File.ReadAllBytes(InFolder("x.dat"))
+                     Assert.Equal(b.Length, BitConverter.ToInt32(b, 12))
+                     Assert.Equal("Solo", SavedCaption(b, 1))
                  End Sub)
     End Sub
 

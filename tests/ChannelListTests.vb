@@ -90,13 +90,27 @@ Public Class ChannelListTests
     End Sub
 
     <Fact>
-    Public Sub OpenRefusesAFileWithTheWrongID()
+    Public Sub OpenAndImportRefuseAFileWithAWrongID()
         WithForm(Sub(f)
                      Dim data = Dat(Rec(886, 1, "Eins"))
                      data(0) = 0
                      Open(f, Write("a.dat", data))
                      Assert.Equal({"File has an error - Wrong or unknown header-ID in file!", "Error while loading!"}, Messages.ToArray())
                      Assert.Equal("Error", f.l_workstat.Text)
+                     ' An ID of 0x80000000 or more gets the same message.
+                     data(3) = &HFF
+                     Open(f, Write("b.dat", data))
+                     Answers.Enqueue(InFolder("b.dat"))
+                     f.bt_Import.PerformClick()
+                     Assert.Equal(5, Messages.Count)
+                     Assert.Equal("File has an error - Wrong or unknown header-ID in file!", Messages(4))
+                     ' The wrong ID stays in the header: add, sort and save go on, and the save writes it.
+                     f.bt_Add.PerformClick()
+                     Open(f, InFolder("b.dat"))
+                     Raise(f.listview_channel, "OnColumnClick", New ColumnClickEventArgs(4))
+                     f.t_FileName.Text = InFolder("c.dat")
+                     f.bt_Save.PerformClick()
+                     Assert.Equal(&HFFDFBC00UI, BitConverter.ToUInt32(File.ReadAllBytes(InFolder("c.dat")), 0))
                  End Sub)
     End Sub
 
@@ -249,6 +263,26 @@ Public Class ChannelListTests
                      Click(f.l_structure_changer)
                      Assert.StartsWith("Your input : -> 800 <- is not valid.", Messages.Single())
                      Assert.Equal("868", f.l_structure.Text)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ListSavedWithALargerHeaderOpensAndImportsAgain()
+        WithForm(Sub(f)
+                     Open(f, Write("a.dat", Dat(Rec(886, 1, "Eins"), Rec(886, 2, "Zwei"))))
+                     Answers.Enqueue("24")
+                     Click(f.l_SizeID)
+                     f.t_FileName.Text = InFolder("b.dat")
+                     f.bt_Save.PerformClick()
+                     Dim b = File.ReadAllBytes(InFolder("b.dat"))
+                     Assert.Equal({24, 24 + 2 * 886, 0}, {BitConverter.ToInt32(b, 8), BitConverter.ToInt32(b, 12), BitConverter.ToInt32(b, 20)})
+                     Assert.Equal(24 + 2 * 886, b.Length)
+                     Open(f, InFolder("b.dat"))
+                     Assert.Equal({"Eins", "Zwei"}, Captions(f))
+                     Answers.Enqueue(InFolder("b.dat"))
+                     f.bt_Import.PerformClick()
+                     Assert.Equal({"Eins", "Zwei", "Eins", "Zwei"}, Captions(f))
+                     Assert.Empty(Messages)
                  End Sub)
     End Sub
 

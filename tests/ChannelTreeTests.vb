@@ -170,6 +170,25 @@ Public Class ChannelTreeTests
     End Sub
 
     <Fact>
+    Public Sub EmptyFoldersTakeTheRecordSizeOfTheirTree()
+        WithForm(Sub(f)
+                     OpenList(f, 2)
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(105, "Empty:|News:1"))
+                     OpenTree(f, "a.tree")
+                     Assert.Equal("/ 16", f.l_structure_treeperchannel.Text)
+                     Pick(f, 0) : PickList(f, 2) : f.bt_right.PerformClick()
+                     SaveTree(f, "b.tree")
+                     Assert.Equal(TreeBytes(105, "Empty:2|News:1"), File.ReadAllBytes(InFolder("b.tree")))
+                     ' A tree with no channel at all: the size of its version.
+                     File.WriteAllBytes(InFolder("c.tree"), TreeBytes(106, "Empty:"))
+                     OpenTree(f, "c.tree")
+                     Pick(f, 0) : PickList(f, 1) : f.bt_right.PerformClick()
+                     SaveTree(f, "d.tree")
+                     Assert.Equal(TreeBytes(106, "Empty:1"), File.ReadAllBytes(InFolder("d.tree")))
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FolderAddedToATreeEmptiedOfFoldersIsNamedFromTheFolderBoxNotTheButton()
         WithForm(Sub(f)
                      OpenList(f, 1)
@@ -249,7 +268,13 @@ Public Class ChannelTreeTests
                      OpenList(f, 1)
                      File.Copy(InFolder("list.dat"), InFolder("a.tree"))
                      OpenTree(f, "a.tree")
-                     Assert.Equal({"File has an error - Wrong or unknown header-ID in file!", "Error while loading!"}, Messages.ToArray())
+                     ' An ID of 0x80000000 or more too; the tree opened before still saves.
+                     File.WriteAllBytes(InFolder("b.tree"), TreeBytes(107, "News:1"))
+                     OpenTree(f, "b.tree")
+                     File.WriteAllBytes(InFolder("c.tree"), {&HFF, &HFF, &HFF, &HFF})
+                     OpenTree(f, "c.tree")
+                     SaveTree(f, "d.tree")
+                     Assert.Equal({"File has an error - Wrong or unknown header-ID in file!", "Error while loading!", "File has an error - Wrong or unknown header-ID in file!", "Error while loading!"}, Messages.ToArray())
                  End Sub)
     End Sub
 
