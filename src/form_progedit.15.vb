@@ -374,6 +374,13 @@ Partial Public Class form_progedit
         stat_done()
     End Sub
 
+    Private Sub listview_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles listview_channel.VisibleChanged, ListView_doublechannelerrors.VisibleChanged
+        ' Columns rebuilt while a list was hidden get their header row laid out again once it
+        ' shows (Mono lays it out only on an update or a resize).
+        Dim list As ListView = CType(sender, ListView)
+        If list.Visible Then list.BeginUpdate() : list.EndUpdate()
+    End Sub
+
     Private Sub listview_channel_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles listview_channel.ColumnClick
         ' A file length of 0 means no list is loaded, so there is nothing to sort.
         If Convert.ToInt32(Header.m_FileLength) = 0 Then Exit Sub

@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.Linq
 Imports System.Reflection
 Imports System.Text
@@ -283,6 +284,28 @@ Public Class ChannelListTests
                      f.bt_Import.PerformClick()
                      Assert.Equal({"Eins", "Zwei", "Eins", "Zwei"}, Captions(f))
                      Assert.Empty(Messages)
+                 End Sub)
+    End Sub
+
+    ''' <summary>Whether the column names of a list's header row are on the screen (dark text pixels).</summary>
+    Private Shared Function HeaderShows(list As ListView) As Boolean
+        Application.DoEvents()
+        Dim r = list.RectangleToScreen(New Rectangle(100, 0, 300, 16))
+        Using bmp As New Bitmap(r.Width, r.Height), g = Graphics.FromImage(bmp)
+            g.CopyFromScreen(r.Location, Point.Empty, r.Size)
+            Return Enumerable.Range(0, r.Width * r.Height).Any(Function(i) bmp.GetPixel(i Mod r.Width, i \ r.Width).GetBrightness() < 0.3)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub ColumnHeadersShowAfterOpenAddAndTheDoubleCheck()
+        WithForm(Sub(f)
+                     Open(f, Write("a.dat", Dat(Rec(886, 1, "Eins"), Rec(886, 1, "Eins B"))))
+                     Assert.True(HeaderShows(f.listview_channel))
+                     f.bt_Add.PerformClick()
+                     Assert.True(HeaderShows(f.listview_channel))
+                     f.dblChannelCheckbox.Checked = True
+                     Assert.True(HeaderShows(f.ListView_doublechannelerrors))
                  End Sub)
     End Sub
 
