@@ -354,7 +354,7 @@ Partial Public Class form_progedit
                     ' "New Folder" is 10 characters, so 54 NULs are added.
                     ChannelTree(1).m_Caption = ("New Folder" & New String(vbNullChar, 64 - Len("New Folder")))
                 Else
-                    ChannelTree(1).m_Caption = (t_treefolder.Text & New String(vbNullChar, (64 - Len(t_treefolder.Text))))
+                    ChannelTree(1).m_Caption = Mid(t_treefolder.Text & New String(vbNullChar, 64), 1, 64)
                 End If
                 ChannelTree(1).m_ChannelsCount = 0
                 ' A new folder has only slot 0, meaning zero channels.
@@ -391,7 +391,7 @@ Partial Public Class form_progedit
         System.Array.Copy(ChannelTree, temp, selected_node_folder)
 
         ReDim temp(selected_node_folder).m_ChannelsInTree(ii)
-        temp(selected_node_folder).m_Caption = t_treefolder.Text & New String(vbNullChar, (64 - Len(t_treefolder.Text)))
+        temp(selected_node_folder).m_Caption = Mid(t_treefolder.Text & New String(vbNullChar, 64), 1, 64)
         temp(selected_node_folder).m_StructSizePerFolder = empty_m_StructSize_TreePerFolder
         temp(selected_node_folder).m_StructSizePerChannel = empty_m_StructSize_TreePerChannel
         If Int(l_structure_tree.Text) > 0 Then
@@ -454,7 +454,7 @@ Partial Public Class form_progedit
         End If
         ' The tree view shows the unpadded text, while the record keeps the 64-character
         ' NUL-padded form.
-        ChannelTree(i).m_Caption = t_treefolder.Text & New String(vbNullChar, (64 - Len(t_treefolder.Text)))
+        ChannelTree(i).m_Caption = Mid(t_treefolder.Text & New String(vbNullChar, 64), 1, 64)
     End Sub
 
 
@@ -466,7 +466,7 @@ Partial Public Class form_progedit
         Dim t_str As String
         t_str = InputBox("Please input the new name of channellist tree ", "Channel list tree name Changer", l_caption_Tree.Text)
         If t_str = vbNullString Then Exit Sub
-        HeaderTree.m_Caption = t_str & New String(vbNullChar, (64 - Len(t_str)))
+        HeaderTree.m_Caption = Mid(t_str & New String(vbNullChar, 64), 1, 64)
         ' Names shorter than 5 characters get 5 leading NULs so both Mid calls have enough
         ' characters. Example: "TV" becomes 7 characters, and Last4 is two NULs followed by "TV".
         If Len(t_str) < 5 Then t_str = New String(vbNullChar, 5) & t_str

@@ -266,9 +266,8 @@ Partial Public Class form_progedit
         c_channeltype_TV.Checked = True
         c_channeltype_Radio.Checked = True
         c_channeltype_Other.Checked = True
-        ' The caption is padded with NUL characters to 64. A name longer than 64 characters makes
-        ' the count negative, and New String throws.
-        HeaderTree.m_Caption = t + New String(ControlChars.NullChar, 64 - Len(t))
+        ' The caption is padded with NUL characters to 64; a longer name is cut to 64.
+        HeaderTree.m_Caption = Mid(t + New String(ControlChars.NullChar, 64), 1, 64)
         ' Names shorter than 5 characters get five NULs in front, so the Mid calls below always
         ' have enough characters. For example, "TV" becomes 7 characters, Last4 becomes NUL NUL
         ' "TV", and Last5 becomes NUL NUL NUL "TV".

@@ -278,4 +278,19 @@ Public Class ChannelTreeTests
                  End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TreeAndFolderNamesLongerThan64AreCutTo64()
+        WithForm(Sub(f)
+                     OpenList(f, 1)
+                     Dim name = New String("x"c, 60) & "-long-name"
+                     Answers.Enqueue("N" & name) : f.bt_treefolder_new.PerformClick()
+                     Assert.Equal(("N" & name).Substring(0, 64), f.TreeView_ChannelTree.Nodes(0).Text)
+                     Answers.Enqueue("T" & name) : Click(f.la_caption_Tree)
+                     Pick(f, 0) : f.t_treefolder.Text = "C" & name : f.bt_treefolder_change.PerformClick()
+                     Pick(f, 0) : f.t_treefolder.Text = "A" & name : f.bt_treefolder_add.PerformClick()
+                     SaveTree(f, "n.tree") : OpenTree(f, "n.tree")
+                     Assert.Equal({"T", "A", "C"}.Select(Function(c) (c & name).Substring(0, 64)), {f.l_caption_Tree.Text, f.TreeView_ChannelTree.Nodes(0).Nodes(0).Text, f.TreeView_ChannelTree.Nodes(0).Nodes(1).Text})
+                 End Sub)
+    End Sub
+
 End Class
