@@ -467,8 +467,9 @@ Partial Public Class form_progedit
         If (input = "") Then Exit Sub
         input = Str2Int(input)
 
-        If Int(input) < 20 Then
-            MsgBox("Your input : -> " & input & " <- is not valid." & Chr(10) & "Only digits are allowed and must in minimum 20 or bigger !", 64 + 0, "ProgEdit - HeaderSize Changer for channellist")
+        ' The header size passes through Int16 below and in empty_HeaderSize_Tree.
+        If Int(input) < 20 Or Int(input) > 32767 Then
+            MsgBox("Your input : -> " & input & " <- is not valid." & Chr(10) & "Only digits are allowed and must in minimum 20 and at most 32767 !", 64 + 0, "ProgEdit - HeaderSize Changer for channellist")
             Exit Sub
         End If
 

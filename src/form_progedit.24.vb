@@ -83,10 +83,9 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                 ' From here on errors are no longer skipped, so a failing conversion raises
                 ' instead of leaving half-updated folders.
                 On Error GoTo 0
-                ' The file length starts as header size plus per-folder size times folder
-                ' count. It reads ChannelTree(1) as it stood before the loop below. Example:
-                ' header 100, 136 per folder, 2 folders gives 372.
-                HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + (Convert.ToInt32(ChannelTree(1).m_StructSizePerFolder) * Convert.ToInt32(HeaderTree.m_ItemCount)))
+                ' The file length starts as header size plus the new per-folder size times
+                ' folder count. Example: header 100, 136 per folder, 2 folders gives 372.
+                HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + (Int(Answer) * Convert.ToInt32(HeaderTree.m_ItemCount)))
                 For a = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
                     ' Folder size is per-folder size plus per-channel size times channel
                     ' count. Example: 136 + 33 * 4 channels = 268.
@@ -104,7 +103,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                 l_structure_treeperchannel.Text = "/ " & Answer1
                 empty_m_StructSize_TreePerChannel = Int(Answer1)    'Remember the input to be use for same structure edits
             Else
-                HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + (Convert.ToInt32(ChannelTree(1).m_StructSizePerFolder) * Convert.ToInt32(HeaderTree.m_ItemCount)))
+                HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + (Int(Answer) * Convert.ToInt32(HeaderTree.m_ItemCount)))
                 For a = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
                     ChannelTree(a).m_StructSize = Int(Answer) + (Int(Answer1) * Int(ChannelTree(a).m_ChannelsCount))
                     ChannelTree(a).m_StructSizePerFolder = Int(Answer)

@@ -293,4 +293,18 @@ Public Class ChannelTreeTests
                  End Sub)
     End Sub
 
+    <Fact>
+    Public Sub StructureChangeShowsTheLengthWithTheNewFolderSizeAndHeaderSizeStaysAnInt16()
+        WithForm(Sub(f)
+                     OpenList(f, 3)
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "News:1,3|Sport:2"))
+                     OpenTree(f, "a.tree")
+                     Answers.Enqueue("140") : Answers.Enqueue("33") : Click(f.l_structure_changer_Tree)
+                     Assert.Equal("/ " & (2222 + 2 * 140 + 3 * 33), f.l_fileposition_Tree.Text)
+                     Answers.Enqueue("40000") : Click(f.l_SizeID_Tree)
+                     Assert.Equal("2222", f.l_headersize_tree.Text)
+                     Assert.Equal("Your input : -> 40000 <- is not valid." & vbLf & "Only digits are allowed and must in minimum 20 and at most 32767 !", Messages.Single())
+                 End Sub)
+    End Sub
+
 End Class
