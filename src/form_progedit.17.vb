@@ -313,7 +313,12 @@ Partial Public Class form_progedit
         ' Nothing is added to the list when the header reports no entries.
         If CInt(HeaderTree.m_ItemCount) > 0 Then
             k = 0
-            ReDim Items(CInt(ChannelTree(i).m_ChannelsCount))
+            ' One row per channel of every entry.
+            For i = 1 To CInt(HeaderTree.m_ItemCount)
+                k = k + CInt(ChannelTree(i).m_ChannelsCount)
+            Next
+            ReDim Items(k - 1)
+            k = 0
             ' Flattens the tree: each channel inside each entry becomes its own row. The entry's
             ' number and caption are repeated on every one of its rows.
             For i = 1 To CInt(HeaderTree.m_ItemCount)
@@ -339,10 +344,9 @@ Partial Public Class form_progedit
             listview_tree_channel_in.Items.AddRange(Items)
         End If
 
-        ' ind_tree is a 1-based row number. It is capped by the entry count from the header, not
-        ' by the number of rows built above.
+        ' ind_tree is a 1-based row number, capped by the number of rows built above.
         If ind_tree > 0 Then
-            Dim ind_tree1 As Integer = CInt(HeaderTree.m_ItemCount)
+            Dim ind_tree1 As Integer = listview_tree_channel_in.Items.Count
             If ind_tree >= ind_tree1 Then ind_tree = ind_tree1
             listview_tree_channel_in.Focus()
             listview_tree_channel_in.Select()

@@ -307,4 +307,20 @@ Public Class ChannelTreeTests
                  End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TreeListHasARowForEveryChannelOfEveryFolder()
+        WithForm(Sub(f)
+                     OpenList(f, 3)
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "News:1,3|Sport:2"))
+                     OpenTree(f, "a.tree")
+                     f.DisplayTree_List(False)
+                     Assert.Equal({"News", "News", "Sport"}, (From it As ListViewItem In f.listview_tree_channel_in.Items Select it.SubItems(2).Text.TrimEnd(ChrW(0))).ToArray())
+                     ' More folders than rows: the row kept from the tree shown before is capped by the rows.
+                     File.WriteAllBytes(InFolder("b.tree"), TreeBytes(107, "A:|B:|C:1"))
+                     OpenTree(f, "b.tree")
+                     f.DisplayTree_List(False)
+                     Assert.Equal(1, f.listview_tree_channel_in.Items.Count)
+                 End Sub)
+    End Sub
+
 End Class
