@@ -179,9 +179,9 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         TempString = TreeView_ChannelTree.SelectedNode.Text
                         tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount) - 1
                         ChannelTree(I2).m_ChannelsCount = Convert.ToInt32(tmp)
-                        ' The source folder's m_StructSize drops by a fixed 16 for the removed
-                        ' channel.
-                        ChannelTree(I2).m_StructSize -= 16
+                        ' The source folder's m_StructSize drops by one per-channel record for
+                        ' the removed channel.
+                        ChannelTree(I2).m_StructSize -= ChannelTree(I2).m_StructSizePerChannel
                         ReDim ChannelTreeHelp(1).m_ChannelsInTree(tmp)
 
                         ReDim ChannelTreeHelp1(1).m_ChannelsInTree(1)
@@ -211,6 +211,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         ' channels become 6, with the new one at slot 6.
                         tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount) + 1
                         ChannelTree(I2).m_ChannelsCount = Convert.ToInt32(tmp)
+                        ChannelTree(I2).m_StructSize += ChannelTree(I2).m_StructSizePerChannel
                         ReDim ChannelTree(I2).m_ChannelsInTree(tmp)
 
                         Array.Copy(ChannelTreeHelp(1).m_ChannelsInTree, 1, ChannelTree(I2).m_ChannelsInTree, 1, tmp - 1)
@@ -323,7 +324,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         TempString = TreeView_ChannelTree.SelectedNode.Text
                         tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount) - 1
                         ChannelTree(I2).m_ChannelsCount = Convert.ToInt32(tmp)
-                        ChannelTree(I2).m_StructSize -= 16
+                        ChannelTree(I2).m_StructSize -= ChannelTree(I2).m_StructSizePerChannel
                         ReDim ChannelTreeHelp(1).m_ChannelsInTree(tmp)
 
                         ReDim ChannelTreeHelp1(1).m_ChannelsInTree(1)
@@ -348,6 +349,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         ' 2..tmp.
                         tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount) + 1
                         ChannelTree(I2).m_ChannelsCount = Convert.ToInt32(tmp)
+                        ChannelTree(I2).m_StructSize += ChannelTree(I2).m_StructSizePerChannel
                         ReDim ChannelTree(I2).m_ChannelsInTree(tmp)
 
                         ' Two elements, slots 0 and 1, are copied from the scratch array,

@@ -201,7 +201,7 @@ Partial Public Class form_progedit
             ' i is the new channel count and also the new upper bound of the 1-based entry array.
             i = ChannelTree(selected_node_folder).m_ChannelsCount - 1
             ChannelTree(selected_node_folder).m_ChannelsCount = i
-            ChannelTree(selected_node_folder).m_StructSize = ChannelTree(selected_node_folder).m_StructSize - 16
+            ChannelTree(selected_node_folder).m_StructSize = ChannelTree(selected_node_folder).m_StructSize - ChannelTree(selected_node_folder).m_StructSizePerChannel
             Dim temp(1) As TChannelTreeInfoStruct
             ReDim temp(1).m_ChannelsInTree(i)
             ' Keeps slots 0 to entry - 1, then closes the gap. Example: 4 entries, deleting entry
