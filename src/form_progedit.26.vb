@@ -187,12 +187,15 @@ Partial Public Class form_progedit
                 End If
                 For i = 0 To Header.m_ItemCount - 1
                     ' Each listview_channel row text is an index into Channel. A tree entry
-                    ' matches a channel when NID, SID and TID are all equal.
-                    If Channel(CInt(listview_channel.Items(i).Text)).m_ID.m_NID = ChannelTree(n2pos).m_ChannelsInTree(cpos).m_NID _
+                    ' matches a channel when NID, SID and TID are all equal. The test is kept in
+                    ' t first, so a failing one is skipped as no match.
+                    t = False
+                    t = Channel(CInt(listview_channel.Items(i).Text)).m_ID.m_NID = ChannelTree(n2pos).m_ChannelsInTree(cpos).m_NID _
                         And _
                         Channel(CInt(listview_channel.Items(i).Text)).m_ID.m_SID = ChannelTree(n2pos).m_ChannelsInTree(cpos).m_SID _
                         And _
-                        Channel(CInt(listview_channel.Items(i).Text)).m_ID.m_TID = ChannelTree(n2pos).m_ChannelsInTree(cpos).m_TID Then
+                        Channel(CInt(listview_channel.Items(i).Text)).m_ID.m_TID = ChannelTree(n2pos).m_ChannelsInTree(cpos).m_TID
+                    If t Then
                         search.Add(i)
                         ' Setting i to the item count ends the loop after the first match, so
                         ' search holds at most one row.
