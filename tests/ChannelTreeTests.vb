@@ -278,4 +278,49 @@ Public Class ChannelTreeTests
                  End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TreeAndFolderNamesLongerThan64AreCutTo64()
+        WithForm(Sub(f)
+                     OpenList(f, 1)
+                     Dim name = New String("x"c, 60) & "-long-name"
+                     Answers.Enqueue("N" & name) : f.bt_treefolder_new.PerformClick()
+                     Assert.Equal(("N" & name).Substring(0, 64), f.TreeView_ChannelTree.Nodes(0).Text)
+                     Answers.Enqueue("T" & name) : Click(f.la_caption_Tree)
+                     Pick(f, 0) : f.t_treefolder.Text = "C" & name : f.bt_treefolder_change.PerformClick()
+                     Pick(f, 0) : f.t_treefolder.Text = "A" & name : f.bt_treefolder_add.PerformClick()
+                     SaveTree(f, "n.tree") : OpenTree(f, "n.tree")
+                     Assert.Equal({"T", "A", "C"}.Select(Function(c) (c & name).Substring(0, 64)), {f.l_caption_Tree.Text, f.TreeView_ChannelTree.Nodes(0).Nodes(0).Text, f.TreeView_ChannelTree.Nodes(0).Nodes(1).Text})
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StructureChangeShowsTheLengthWithTheNewFolderSizeAndHeaderSizeStaysAnInt16()
+        WithForm(Sub(f)
+                     OpenList(f, 3)
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "News:1,3|Sport:2"))
+                     OpenTree(f, "a.tree")
+                     Answers.Enqueue("140") : Answers.Enqueue("33") : Click(f.l_structure_changer_Tree)
+                     Assert.Equal("/ " & (2222 + 2 * 140 + 3 * 33), f.l_fileposition_Tree.Text)
+                     Answers.Enqueue("40000") : Click(f.l_SizeID_Tree)
+                     Assert.Equal("2222", f.l_headersize_tree.Text)
+                     Assert.Equal("Your input : -> 40000 <- is not valid." & vbLf & "Only digits are allowed and must in minimum 20 and at most 32767 !", Messages.Single())
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TreeListHasARowForEveryChannelOfEveryFolder()
+        WithForm(Sub(f)
+                     OpenList(f, 3)
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "News:1,3|Sport:2"))
+                     OpenTree(f, "a.tree")
+                     f.DisplayTree_List(False)
+                     Assert.Equal({"News", "News", "Sport"}, (From it As ListViewItem In f.listview_tree_channel_in.Items Select it.SubItems(2).Text.TrimEnd(ChrW(0))).ToArray())
+                     ' More folders than rows: the row kept from the tree shown before is capped by the rows.
+                     File.WriteAllBytes(InFolder("b.tree"), TreeBytes(107, "A:|B:|C:1"))
+                     OpenTree(f, "b.tree")
+                     f.DisplayTree_List(False)
+                     Assert.Equal(1, f.listview_tree_channel_in.Items.Count)
+                 End Sub)
+    End Sub
+
 End Class
