@@ -167,10 +167,10 @@ Partial Public Class form_progedit
                                (Convert.ToInt32(Channel(w).m_ID.m_TID) = progBoxID) And _
                                (Convert.ToInt32(Channel(w).m_ID.m_SID) = progHoleID) Then
 
-                                ' Names are padded with NUL to exactly 64 characters for the
-                                ' caption and 32 for the provider label.
-                                Channel(w).m_Caption = progProgName & New String(Chr(0), 64 - Len(progProgName))
-                                Channel(w).m_ProviderLabel = progProviderLabel & New String(Chr(0), 32 - Len(progProviderLabel))
+                                ' Names are cut or padded with NUL to exactly 64 characters for
+                                ' the caption and 32 for the provider label.
+                                Channel(w).m_Caption = Mid(progProgName, 1, 64) & New String(Chr(0), 64 - Len(Mid(progProgName, 1, 64)))
+                                Channel(w).m_ProviderLabel = Mid(progProviderLabel, 1, 32) & New String(Chr(0), 32 - Len(Mid(progProviderLabel, 1, 32)))
                                 Exit For
 
                             End If
@@ -253,7 +253,7 @@ Partial Public Class form_progedit
                                (System.Convert.ToInt32(Channel(w).m_ID.m_TID) = System.Convert.ToInt32(pos_bracket_last)) And _
                                (System.Convert.ToInt32(Channel(w).m_ID.m_SID) = System.Convert.ToInt32(progServiceID)) Then
 
-                                Channel(w).m_Caption = channel_name & New String(Chr(0), 64 - Len(channel_name))
+                                Channel(w).m_Caption = Mid(channel_name, 1, 64) & New String(Chr(0), 64 - Len(Mid(channel_name, 1, 64)))
                                 Exit For
                             End If
                         Next w
@@ -264,7 +264,6 @@ Partial Public Class form_progedit
 
                             lbl_Items.Text = CType(w, String)
                             Header.m_FileLength = Header.m_FileLength
-                            Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_FileLength) + Convert.ToInt32(fs.Position))
                             l_fileposition.Text = "/ " & Convert.ToString(Header.m_FileLength)
 
                             l_fileposition.Refresh()

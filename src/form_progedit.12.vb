@@ -38,13 +38,13 @@ Partial Public Class form_progedit
         If CType(Header.m_ItemCount, Integer) = 0 Then Exit Sub
         If UBound(Channel) < 1 Then Exit Sub
         ' The format is chosen from the last four characters of the file name, ignoring case.
-        If InStr(LCase(Mid(Me.t_FileName.Text, Len(Me.t_FileName.Text) - 3, 4)), ".dat") Then
+        If InStr(LCase(Strings.Right(Me.t_FileName.Text, 4)), ".dat") Then
             extension = "dat"
         Else
-            If InStr(LCase(Mid(Me.t_FileName.Text, Len(Me.t_FileName.Text) - 3, 4)), ".xml") Then
+            If InStr(LCase(Strings.Right(Me.t_FileName.Text, 4)), ".xml") Then
                 extension = "xml"
             Else
-                If InStr(LCase(Mid(Me.t_FileName.Text, Len(Me.t_FileName.Text) - 3, 4)), ".txt") Then
+                If InStr(LCase(Strings.Right(Me.t_FileName.Text, 4)), ".txt") Then
                     extension = "txt"
                 Else
                     MsgBox("File >" & t_FileName.Text & "< not supported !")
@@ -60,7 +60,7 @@ Partial Public Class form_progedit
         Select Case extension
 
             Case "dat"
-                If CType(Header.m_Version, Integer) < 1 Then Exit Sub
+                If CType(Header.m_Version, Integer) < 1 Then bFileStream.Close() : Exit Sub
                 ID = CType(Header.m_ID, Long)
                 Me.l_ID.Text = "ID:" & Hex(ID).ToString
 
@@ -332,6 +332,7 @@ Partial Public Class form_progedit
                                 Err.Clear()
                                 bFileStream.WriteByte(0)
                             End If
+                            On Error GoTo 0
                         Next
                     End If
 
@@ -386,10 +387,9 @@ Partial Public Class form_progedit
                         tmppos = CType(chanSortCopy(b).m_ID.m_SatPosition, Integer)
                         m = CType(chanSortCopy(b).m_ID.m_SID, Integer)
 
-                        ' A record replaces the current pick only when its LNB and satellite
-                        ' position are not larger and its frequency is strictly smaller. Of
-                        ' records with equal frequency, the first one found is kept.
-                        If (LNBInt <= minlnb) And (tmppos <= minSatPosition) And (freqInt < minFreq) Then
+                        ' The pick is the smallest record by LNB, then satellite position, then
+                        ' frequency. Of records equal in all three, the first one found is kept.
+                        If (LNBInt < minlnb) Or (LNBInt = minlnb And (tmppos < minSatPosition Or (tmppos = minSatPosition And freqInt < minFreq))) Then
                             minlnb = LNBInt
                             minSatPosition = tmppos
                             minFreq = freqInt
@@ -450,7 +450,7 @@ Partial Public Class form_progedit
                                     Dim SatPos As Double = CType(chanSortCopy(ActualChannel).m_ID.m_SatPosition, Short) / 10
                                     nextSatellite = "Satelite " & SatPos.ToString & " °"
                                 Else
-                                    nextSatellite = Replace(chanSortCopy(ActualChannel).m_NetworkName.ToString, Chr(0), "")
+                                    nextSatellite = Str2Neutrino(Replace(chanSortCopy(ActualChannel).m_NetworkName.ToString, Chr(0), ""))
                                 End If
 
                                 str = vbTab & "<sat " & "name=""" & nextSatellite & """" & " diseqc=" & """" & lastlnb & """" & ">" & Chr(10)

@@ -98,6 +98,7 @@ Partial Public Class form_progedit
 
 
         '-----------------------------------------------------------------------------------------------
+        Try
         Select Case status
             Case "dat"
                 '-----------------------------------------------------------------------------------------------
@@ -631,12 +632,11 @@ Partial Public Class form_progedit
                         Channel(c_counter).m_Level = BytesDummy(0)
                         Channel(c_counter).m_ChannelNumber = BytesDummy(0)
                         Channel(c_counter).m_IsCanUpdate = True
-                        Channel(c_counter).m_bAdultChannel = True
+                        Channel(c_counter).m_bAdultChannel = False
 
                         Channel(c_counter).m_bIsAvcVideo = True
                         Channel(c_counter).m_bIsDVB_S2 = True
 
-                        Channel(c_counter).m_FEC = -1
                         Channel(c_counter).m_Ratio = Convert.ToUInt32(0)
 
                         Channel(c_counter).m_ServiceLabel = ("ProgEdit" + New String(ControlChars.NullChar, 32 - Len("ProgEdit")))
@@ -682,7 +682,7 @@ Partial Public Class form_progedit
                 ReDim Preserve Channel(0 To 100000)
                 While reader.Peek <> -1
                     c_caption = reader.ReadLine()
-                    cmp_diseqc = Convert.ToInt16(Mid(c_caption, 9, 2))
+                    cmp_diseqc = Convert.ToInt16(Str2Int(Mid(c_caption, 9, 2)))
 
                     'dreambox neutrino sources...
                     c_caption = c_caption + "                                                                                                                                                                                                                                              "
@@ -846,9 +846,8 @@ Partial Public Class form_progedit
                         Channel(c_counter).m_FEC = Convert.ToInt16(fecinner)
                         Channel(c_counter).m_ID.m_Freq = Convert.ToInt32(Freq)
                         Channel(c_counter).m_ID.m_LNB = Convert.ToUInt16(diseqc)
-                        ' The satellite name is padded to 32 characters with nulls. A longer name
-                        ' makes the count negative and New String raises.
-                        Channel(c_counter).m_NetworkName = sat_name + New String(ControlChars.NullChar, 32 - Len(sat_name)) 'Channel #43
+                        ' The satellite name is cut or padded to 32 characters with nulls.
+                        Channel(c_counter).m_NetworkName = Mid(sat_name, 1, 32) + New String(ControlChars.NullChar, 32 - Len(Mid(sat_name, 1, 32))) 'Channel #43
                         Channel(c_counter).m_ID.m_NID = Convert.ToUInt32(onid)
                         Channel(c_counter).m_Polar = Convert.ToInt32(Polarization)
                         Channel(c_counter).m_SybleRate = Convert.ToInt32(Symbol_Rate)
@@ -882,9 +881,8 @@ Partial Public Class form_progedit
                         c_caption = Mid(c_caption, InStr(1, LCase(c_caption), " service_type=" + ControlChars.Quote) + 15, Len(c_caption))
                         Service_ID = Convert.ToInt32(Mid(c_caption, 1, InStr(1, c_caption, ControlChars.Quote) - 1), 16)
 
-                        ' The caption is padded the same way to 64 characters, and a name over 64
-                        ' characters raises.
-                        Channel(c_counter).m_Caption = c_ServiceLabel + New String(ControlChars.NullChar, 64 - Len(c_ServiceLabel))
+                        ' The caption is cut or padded the same way to 64 characters.
+                        Channel(c_counter).m_Caption = Mid(c_ServiceLabel, 1, 64) + New String(ControlChars.NullChar, 64 - Len(Mid(c_ServiceLabel, 1, 64)))
 
                         Channel(c_counter).m_ID.m_SID = Convert.ToUInt32(TempInt)
                         Channel(c_counter).m_Service_Type = Convert.ToInt16(Service_ID)
@@ -957,6 +955,15 @@ Partial Public Class form_progedit
                 Exit Sub
 
         End Select
+        Catch ex As Exception
+            fp.Close()
+            GroupBox_ChannelProperties.Show()
+            listview_channel.Show()
+            listview_channel.Focus()
+            MsgBox("File reading error !" + vbLf + "Can it be that the file is corrupted ?")
+            stat_bad()
+            Exit Sub
+        End Try
         fp.Close()
         ' Channel(1) is read here and below, so at least one item must exist after the import.
         ' With none, the index is out of range.

@@ -390,10 +390,11 @@ Partial Public Class form_progedit
         ' From here to the end of the method, a failing statement is skipped and the next one
         ' runs. A bad entry therefore leaves a row partly filled instead of stopping the display.
         On Error Resume Next
-        ReDim Items(ChannelError.Length)
+        ReDim Items(ChannelError.Length - 2)
         bt_ListView_doublechannelerrors.Enabled = True
 
-        ' ChannelError is read from index 1, so slot 0 is never shown.
+        ' ChannelError is read from index 1, so slot 0 is never shown and Items has one row per
+        ' pair.
         For i = 1 To ChannelError.Length - 1
 
             k = k + 1

@@ -89,6 +89,8 @@ Partial Public Class form_progedit
                     str1 = "&amp;"
                 Case 39
                     str1 = "&apos;"
+                Case 60
+                    str1 = "&lt;"
                 Case 62
                     str1 = "&gt;"
                 Case 34

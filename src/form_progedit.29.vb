@@ -122,6 +122,8 @@ Partial Public Class form_progedit
         Next
         listview_channel.MultiSelect = True
         DontFillOut_Fields = False
+        ' Slot 0, the template channel, keeps its place.
+        Channel_Temp(0) = Channel(0)
         ReDim Channel(Convert.ToInt16(Header.m_ItemCount))
         ' Copies m_ItemCount + 1 elements starting at index 0, so slot 0 is taken from
         ' Channel_Temp as well.

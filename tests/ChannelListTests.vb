@@ -37,7 +37,7 @@ Public Class ChannelListTests
     Private Shared Function Sdx(name As String, sid As Integer) As String
         Dim s As New StringBuilder(New String(" "c, 120))
         Dim put = Sub(col As Integer, v As String) s.Remove(col - 1, v.Length).Insert(col - 1, v)
-        put(9, "00") : put(29, "T") : put(34, "011836000") : put(43, "0") : put(44, Left(name, 8)) : put(52, "0192")
+        put(9, "SA") : put(29, "T") : put(34, "011836000") : put(43, "0") : put(44, Left(name, 8)) : put(52, "0192")
         put(70, "27500") : put(75, "3") : put(88, sid.ToString("D5")) : put(93, "00001") : put(98, "01019") : put(116, Mid(name, 9))
         Return s.ToString()
     End Function
@@ -67,10 +67,13 @@ Public Class ChannelListTests
         vbTab & vbTab & vbTab & "<channel service_id=""0002"" action=""add"" name=""Neu"" service_type=""01""/>" & vbLf &
         vbTab & vbTab & "</transponder>" & vbLf & vbTab & "</sat>" & vbLf & "</zapit>" & vbLf
 
+    Private Shared Function Channels(f As form_progedit) As form_progedit.TChannelInfoStruct()
+        Return CType(GetType(form_progedit).GetField("Channel", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), form_progedit.TChannelInfoStruct())
+    End Function
+
     ''' <summary>The first stream's language of channel i, read from the field: Mono's t_lng stops at the first NUL.</summary>
     Private Shared Function Language(f As form_progedit, i As Integer) As String
-        Dim list = CType(GetType(form_progedit).GetField("Channel", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), form_progedit.TChannelInfoStruct())
-        Return Encoding.UTF8.GetString(Encoding.Unicode.GetBytes(list(i).m_LngStreams(0).m_Language))
+        Return Encoding.UTF8.GetString(Encoding.Unicode.GetBytes(Channels(f)(i).m_LngStreams(0).m_Language))
     End Function
 
     Private Shared Function Captions(f As form_progedit) As String()
@@ -168,6 +171,26 @@ Public Class ChannelListTests
     End Sub
 
     <Fact>
+    Public Sub XmlSaveEscapesNamesAndWritesEachSatelliteOnce()
+        ' LNB 0 at 12000 MHz, LNB 1 at 11000 MHz, LNB 0 at 12500 MHz
+        Dim recs = {Rec(886, 1, "Tom & Jerry <1>"), Rec(886, 2, "Zwei"), Rec(886, 3, "Drei")}, lnb = {0, 1, 0}, freq = {12000000, 11000000, 12500000}
+        For i = 0 To 2
+            BitConverter.GetBytes(CUShort(lnb(i))).CopyTo(recs(i), 8)
+            BitConverter.GetBytes(freq(i)).CopyTo(recs(i), 14)
+            Array.Clear(recs(i), 274, 64)
+            Encoding.Unicode.GetBytes(If(lnb(i) = 0, "Sat ""A"" & <B>", "Two")).CopyTo(recs(i), 274)
+        Next
+        WithForm(Sub(f)
+                     Open(f, Write("a.dat", Dat(recs)))
+                     f.t_FileName.Text = InFolder("b.xml")
+                     f.bt_Save.PerformClick()
+                     Dim sats = Xml.Linq.XDocument.Load(InFolder("b.xml")).Root.Elements("sat").ToArray()
+                     Assert.Equal({"Sat ""A"" & <B>", "Two"}, sats.Select(Function(e) e.Attribute("name").Value))
+                     Assert.Equal({"Tom & Jerry <1>", "Drei"}, sats(0).Descendants("channel").Select(Function(e) e.Attribute("name").Value))
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub NewListEmptiesTheList()
         WithForm(Sub(f)
                      Open(f, Write("a.dat", Dat(Rec(886, 1, "Eins"))))
@@ -197,9 +220,22 @@ Public Class ChannelListTests
                          Assert.Equal({"Eins"}, Captions(f))
                      Else
                          Assert.Equal({"Eins", "Zwei", If(ext = "sdx", "Drei bis Neun", "Drei")}, Captions(f))
-                         Assert.Equal({"00003", "01019", "00001"}, {Col(f, 2, 14), Col(f, 2, 15), Col(f, 2, 16)})
+                         Assert.Equal({"00003", "01019", "00001", "False"}, {Col(f, 2, 14), Col(f, 2, 15), Col(f, 2, 16), Col(f, 2, 22)})
                          If ext = "dat" Then Assert.Equal("deu" & ChrW(0), Language(f, 3))
                      End If
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ImportOfAMalformedFileEndsLikeTheOtherErrors()
+        WithForm(Sub(f)
+                     Open(f, Write("a.dat", Dat(Rec(886, 1, "Eins"))))
+                     Answers.Enqueue(Write("b.xml", Encoding.UTF8.GetBytes(Zapit.Replace("0002", "zz"))))
+                     f.bt_Import.PerformClick()
+                     Assert.Equal({"File reading error !" & vbLf & "Can it be that the file is corrupted ?"}, Messages.ToArray())
+                     Assert.True(f.listview_channel.Visible AndAlso f.GroupBox_ChannelProperties.Visible)
+                     Assert.Equal("Error", f.l_workstat.Text)
+                     Assert.Equal({"Eins"}, Captions(f))
                  End Sub)
     End Sub
 
@@ -208,12 +244,15 @@ Public Class ChannelListTests
     <InlineData("xml")>
     Public Sub OverwriteNamesFromATable(ext As String)
         WithForm(Sub(f)
-                     Open(f, Write("a.dat", Dat(Rec(886, 1, "Eins"), Rec(886, 2, "Zwei"))))
-                     Dim table = If(ext = "txt", "# index NID TID SID sat provider name" & vbLf & "7 1 1019 2 1 ""Prov"" ""Neu""" & vbLf, Zapit)
+                     ' The matched channel is the 100th, and the names are longer than their fields.
+                     Open(f, Write("a.dat", Dat(Enumerable.Range(1, 100).Select(Function(i) Rec(886, If(i = 100, 2, 1), "Eins")).ToArray())))
+                     Dim name = "Neu" & New String("u"c, 70), prov = "Prov" & New String("v"c, 40)
+                     Dim table = If(ext = "txt", "# index NID TID SID sat provider name" & vbLf & "7 1 1019 2 1 """ & prov & """ """ & name & """" & vbLf, Zapit.Replace("Neu", name))
                      Answers.Enqueue(Write("n." & ext, Encoding.ASCII.GetBytes(table)))
                      f.bt_overwritenames.PerformClick()
-                     Assert.Equal({"Eins", "Neu"}, Captions(f))
-                     Assert.Equal(If(ext = "txt", "Prov", "ARD"), Col(f, 1, 6))
+                     Assert.Equal({"Eins", Left(name, 64)}, Captions(f).Skip(98))
+                     Assert.Equal(If(ext = "txt", Left(prov, 32), "ARD"), Col(f, 99, 6))
+                     Assert.Equal("/ " & (20 + 100 * 886), f.l_fileposition.Text)
                  End Sub)
     End Sub
 
@@ -262,7 +301,9 @@ Public Class ChannelListTests
                      Assert.Equal({"868", "113", "24", "/ 1760"}, {f.l_structure.Text, f.l_Version.Text, f.l_headersize.Text, f.l_fileposition.Text})
                      Answers.Enqueue("800")
                      Click(f.l_structure_changer)
-                     Assert.StartsWith("Your input : -> 800 <- is not valid.", Messages.Single())
+                     Answers.Enqueue("40000")
+                     Click(f.l_structure_changer)
+                     Assert.Equal({"800", "40000"}, Messages.Select(Function(m) m.Split({" -> ", " <- "}, StringSplitOptions.None)(1)))
                      Assert.Equal("868", f.l_structure.Text)
                  End Sub)
     End Sub
@@ -329,9 +370,15 @@ Public Class ChannelListTests
     <Fact>
     Public Sub AutoNumberMakesTheListOrderTheChannelOrder()
         WithForm(Sub(f)
-                     Open(f, Write("a.dat", Dat(Rec(886, 1, "Zwei"), Rec(886, 2, "Drei"), Rec(886, 3, "Eins"))))
+                     ' A new list holds the template channel in slot 0; the import appends to it.
+                     Answers.Enqueue(DialogResult.Yes)
+                     f.bt_channellist_new.PerformClick()
+                     Answers.Enqueue(Write("a.dat", Dat(Rec(886, 1, "Zwei"), Rec(886, 2, "Drei"), Rec(886, 3, "Eins"))))
+                     f.bt_Import.PerformClick()
                      Raise(f.listview_channel, "OnColumnClick", New ColumnClickEventArgs(4))
                      f.bt_auto_no.PerformClick()
+                     Dim template = Channels(f)(0)
+                     Assert.Equal({886, 41}, {template.m_StructSize, template.m_LngStreams.Length})
                      f.t_FileName.Text = InFolder("b.dat")
                      f.bt_Save.PerformClick()
                      Open(f, InFolder("b.dat"))
