@@ -80,9 +80,13 @@ Partial Public Class form_progedit
                 bFileStream.Write(bytval, 0, 4)
                 bytval = System.BitConverter.GetBytes(Header.m_HeaderSize)
                 bFileStream.Write(bytval, 0, 4)
-                ' Uses the size of record 1 for every record. Example: header size 20, 1000 items
-                ' and 884-byte records give 884020.
-                Header.m_FileLength = CType(Header.m_HeaderSize, Integer) + (CType(Header.m_ItemCount, Integer) * CType(Channel(1).m_StructSize, Integer))
+                ' The header size plus each record's size, a record of size 0 counting as the
+                ' default size it is written with below. Example: header size 20, 1000 items and
+                ' 884-byte records give 884020.
+                Header.m_FileLength = CType(Header.m_HeaderSize, Integer)
+                For b = 1 To CType(Header.m_ItemCount, Integer)
+                    Header.m_FileLength += If(Channel(b).m_StructSize = 0, empty_m_StructSize, Channel(b).m_StructSize)
+                Next
                 Me.l_headersize.Text = (Header.m_HeaderSize.ToString)
                 bytval = System.BitConverter.GetBytes(Header.m_FileLength)
                 bFileStream.Write(bytval, 0, 4)

@@ -152,7 +152,7 @@ Partial Public Class form_progedit
                 Exit Function
             End Try
             ' Encoding.Default is the system ANSI code page.
-            Dim objReader As New StreamReader(new_file, System.Text.Encoding.Default)
+            Using objReader As New StreamReader(new_file, System.Text.Encoding.Default)
             Do While (objReader.Peek <> -1)
                 zeile = objReader.ReadLine()
                 ' Before any start_exportfield line has been read, a "#" line is skipped as a
@@ -237,7 +237,7 @@ Partial Public Class form_progedit
                     Continue Do
                 End If
             Loop
-            objReader.Close()
+            End Using
         End If
     End Function
 #End Region
@@ -249,10 +249,9 @@ Partial Public Class form_progedit
         Dim iRow As Integer
         Dim iCurCol As Integer
         Dim new_file As FileStream
-        Dim objWriter As StreamWriter
         ' FileMode.Create replaces any existing file of that name.
         new_file = New FileStream(ExportFile, FileMode.Create)
-        objWriter = New StreamWriter(new_file)
+        Using objWriter As New StreamWriter(new_file)
         iRow = Convert.ToInt32(Header.m_ItemCount)
         ' Rows cover slots 1 to m_ItemCount, so the template slot 0 is never exported.
         For iCurCol = 1 To iRow
@@ -426,7 +425,7 @@ Partial Public Class form_progedit
             Zeile2Write = Zeile2Write & Chr(10)
             objWriter.Write(Zeile2Write)
         Next
-        objWriter.Close()
+        End Using
     End Function
 #End Region
 
