@@ -94,6 +94,7 @@ Partial Public Class form_progedit
             Exit Sub
         End If
 
+        Try
         Select Case datafile_typ
 
             Case "txt"
@@ -326,6 +327,17 @@ Partial Public Class form_progedit
                 sr.Close()
 
         End Select
+        Catch ex As Exception
+            fs.Close()
+            ' Names replaced before the failing line stay, so the list shows them.
+            Display(False)
+            GroupBox_ChannelProperties.Show()
+            listview_channel.Show()
+            listview_channel.Focus()
+            MsgBox("File reading error !" & Chr(10) & "Can it be that the file is corrupted ?")
+            stat_bad()
+            Exit Sub
+        End Try
 
 
         ' Duplicates are checked again and the list redrawn once, after all names are replaced.

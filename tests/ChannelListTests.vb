@@ -232,7 +232,11 @@ Public Class ChannelListTests
                      Open(f, Write("a.dat", Dat(Rec(886, 1, "Eins"))))
                      Answers.Enqueue(Write("b.xml", Encoding.UTF8.GetBytes(Zapit.Replace("0002", "zz"))))
                      f.bt_Import.PerformClick()
-                     Assert.Equal({"File reading error !" & vbLf & "Can it be that the file is corrupted ?"}, Messages.ToArray())
+                     ' A name table line without its quoted names, for Overwrite names.
+                     Answers.Enqueue(Write("n.txt", Encoding.ASCII.GetBytes("7 1 1019 1 1" & vbLf)))
+                     f.bt_overwritenames.PerformClick()
+                     Assert.Equal(2, Messages.Count)
+                     Assert.All(Messages, Sub(m) Assert.Equal("File reading error !" & vbLf & "Can it be that the file is corrupted ?", m))
                      Assert.True(f.listview_channel.Visible AndAlso f.GroupBox_ChannelProperties.Visible)
                      Assert.Equal("Error", f.l_workstat.Text)
                      Assert.Equal({"Eins"}, Captions(f))
