@@ -38,13 +38,13 @@ Partial Public Class form_progedit
         If CType(Header.m_ItemCount, Integer) = 0 Then Exit Sub
         If UBound(Channel) < 1 Then Exit Sub
         ' The format is chosen from the last four characters of the file name, ignoring case.
-        If InStr(LCase(Mid(Me.t_FileName.Text, Len(Me.t_FileName.Text) - 3, 4)), ".dat") Then
+        If InStr(LCase(Strings.Right(Me.t_FileName.Text, 4)), ".dat") Then
             extension = "dat"
         Else
-            If InStr(LCase(Mid(Me.t_FileName.Text, Len(Me.t_FileName.Text) - 3, 4)), ".xml") Then
+            If InStr(LCase(Strings.Right(Me.t_FileName.Text, 4)), ".xml") Then
                 extension = "xml"
             Else
-                If InStr(LCase(Mid(Me.t_FileName.Text, Len(Me.t_FileName.Text) - 3, 4)), ".txt") Then
+                If InStr(LCase(Strings.Right(Me.t_FileName.Text, 4)), ".txt") Then
                     extension = "txt"
                 Else
                     MsgBox("File >" & t_FileName.Text & "< not supported !")
@@ -60,7 +60,7 @@ Partial Public Class form_progedit
         Select Case extension
 
             Case "dat"
-                If CType(Header.m_Version, Integer) < 1 Then Exit Sub
+                If CType(Header.m_Version, Integer) < 1 Then bFileStream.Close() : Exit Sub
                 ID = CType(Header.m_ID, Long)
                 Me.l_ID.Text = "ID:" & Hex(ID).ToString
 
@@ -80,9 +80,13 @@ Partial Public Class form_progedit
                 bFileStream.Write(bytval, 0, 4)
                 bytval = System.BitConverter.GetBytes(Header.m_HeaderSize)
                 bFileStream.Write(bytval, 0, 4)
-                ' Uses the size of record 1 for every record. Example: header size 20, 1000 items
-                ' and 884-byte records give 884020.
-                Header.m_FileLength = CType(Header.m_HeaderSize, Integer) + (CType(Header.m_ItemCount, Integer) * CType(Channel(1).m_StructSize, Integer))
+                ' The header size plus each record's size, a record of size 0 counting as the
+                ' default size it is written with below. Example: header size 20, 1000 items and
+                ' 884-byte records give 884020.
+                Header.m_FileLength = CType(Header.m_HeaderSize, Integer)
+                For b = 1 To CType(Header.m_ItemCount, Integer)
+                    Header.m_FileLength += If(Channel(b).m_StructSize = 0, empty_m_StructSize, Channel(b).m_StructSize)
+                Next
                 Me.l_headersize.Text = (Header.m_HeaderSize.ToString)
                 bytval = System.BitConverter.GetBytes(Header.m_FileLength)
                 bFileStream.Write(bytval, 0, 4)
@@ -332,6 +336,7 @@ Partial Public Class form_progedit
                                 Err.Clear()
                                 bFileStream.WriteByte(0)
                             End If
+                            On Error GoTo 0
                         Next
                     End If
 
@@ -386,10 +391,9 @@ Partial Public Class form_progedit
                         tmppos = CType(chanSortCopy(b).m_ID.m_SatPosition, Integer)
                         m = CType(chanSortCopy(b).m_ID.m_SID, Integer)
 
-                        ' A record replaces the current pick only when its LNB and satellite
-                        ' position are not larger and its frequency is strictly smaller. Of
-                        ' records with equal frequency, the first one found is kept.
-                        If (LNBInt <= minlnb) And (tmppos <= minSatPosition) And (freqInt < minFreq) Then
+                        ' The pick is the smallest record by LNB, then satellite position, then
+                        ' frequency. Of records equal in all three, the first one found is kept.
+                        If (LNBInt < minlnb) Or (LNBInt = minlnb And (tmppos < minSatPosition Or (tmppos = minSatPosition And freqInt < minFreq))) Then
                             minlnb = LNBInt
                             minSatPosition = tmppos
                             minFreq = freqInt
@@ -450,7 +454,7 @@ Partial Public Class form_progedit
                                     Dim SatPos As Double = CType(chanSortCopy(ActualChannel).m_ID.m_SatPosition, Short) / 10
                                     nextSatellite = "Satelite " & SatPos.ToString & " °"
                                 Else
-                                    nextSatellite = Replace(chanSortCopy(ActualChannel).m_NetworkName.ToString, Chr(0), "")
+                                    nextSatellite = Str2Neutrino(Replace(chanSortCopy(ActualChannel).m_NetworkName.ToString, Chr(0), ""))
                                 End If
 
                                 str = vbTab & "<sat " & "name=""" & nextSatellite & """" & " diseqc=" & """" & lastlnb & """" & ">" & Chr(10)

@@ -122,6 +122,8 @@ Partial Public Class form_progedit
         Next
         listview_channel.MultiSelect = True
         DontFillOut_Fields = False
+        ' Slot 0, the template channel, keeps its place.
+        Channel_Temp(0) = Channel(0)
         ReDim Channel(Convert.ToInt16(Header.m_ItemCount))
         ' Copies m_ItemCount + 1 elements starting at index 0, so slot 0 is taken from
         ' Channel_Temp as well.
@@ -150,7 +152,7 @@ Partial Public Class form_progedit
                 Exit Function
             End Try
             ' Encoding.Default is the system ANSI code page.
-            Dim objReader As New StreamReader(new_file, System.Text.Encoding.Default)
+            Using objReader As New StreamReader(new_file, System.Text.Encoding.Default)
             Do While (objReader.Peek <> -1)
                 zeile = objReader.ReadLine()
                 ' Before any start_exportfield line has been read, a "#" line is skipped as a
@@ -235,7 +237,7 @@ Partial Public Class form_progedit
                     Continue Do
                 End If
             Loop
-            objReader.Close()
+            End Using
         End If
     End Function
 #End Region
@@ -247,10 +249,9 @@ Partial Public Class form_progedit
         Dim iRow As Integer
         Dim iCurCol As Integer
         Dim new_file As FileStream
-        Dim objWriter As StreamWriter
         ' FileMode.Create replaces any existing file of that name.
         new_file = New FileStream(ExportFile, FileMode.Create)
-        objWriter = New StreamWriter(new_file)
+        Using objWriter As New StreamWriter(new_file)
         iRow = Convert.ToInt32(Header.m_ItemCount)
         ' Rows cover slots 1 to m_ItemCount, so the template slot 0 is never exported.
         For iCurCol = 1 To iRow
@@ -424,7 +425,7 @@ Partial Public Class form_progedit
             Zeile2Write = Zeile2Write & Chr(10)
             objWriter.Write(Zeile2Write)
         Next
-        objWriter.Close()
+        End Using
     End Function
 #End Region
 
