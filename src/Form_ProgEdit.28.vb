@@ -393,9 +393,10 @@ Partial Public Class form_progedit
         If (input = "") Then Exit Sub
         input = Str2Int(input)
 
-        ' Sizes below 20 are refused.
-        If Int(input) < 20 Then
-            MsgBox("Your input : -> " & input & " <- is not valid." & Chr(10) & "Only digits are allowed and must in minimum 20 or bigger !", 64 + 0, "ProgEdit - HeaderSize Changer for channellist")
+        ' Sizes below 20 are refused, and so are sizes above 32767, which empty_HeaderSize (a
+        ' Short) cannot hold.
+        If Int(input) < 20 Or Int(input) > 32767 Then
+            MsgBox("Your input : -> " & input & " <- is not valid." & Chr(10) & "Only digits are allowed and must in minimum 20 and at most 32767 !", 64 + 0, "ProgEdit - HeaderSize Changer for channellist")
             Exit Sub
         End If
 

@@ -42,7 +42,7 @@ Partial Public Class form_progedit
         ' 863 is the smallest size the prompt offers, so anything below it is refused, and so is
         ' anything above 32767, which the record's 16-bit size field cannot hold.
         If Int(item) < 863 Or Int(item) > 32767 Then
-            MsgBox("Your input : -> " & item & " <- is not valid." & Chr(10) & "Only digits are allowed and must in minimum 863 or bigger !", MsgBoxStyle.Information, "ProgEdit - Structure Changer for channellist")
+            MsgBox("Your input : -> " & item & " <- is not valid." & Chr(10) & "Only digits are allowed and must in minimum 863 and at most 32767 !", MsgBoxStyle.Information, "ProgEdit - Structure Changer for channellist")
             Exit Sub
         End If
         If Int(Channel(1).m_StructSize) > -1 Then

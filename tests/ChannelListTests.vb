@@ -307,8 +307,10 @@ Public Class ChannelListTests
                      Click(f.l_structure_changer)
                      Answers.Enqueue("40000")
                      Click(f.l_structure_changer)
-                     Assert.Equal({"800", "40000"}, Messages.Select(Function(m) m.Split({" -> ", " <- "}, StringSplitOptions.None)(1)))
-                     Assert.Equal("868", f.l_structure.Text)
+                     Answers.Enqueue("40000")
+                     Click(f.l_SizeID)
+                     Assert.Equal({"800", "40000", "40000"}, Messages.Select(Function(m) m.Split({" -> ", " <- "}, StringSplitOptions.None)(1)))
+                     Assert.Equal({"868", "24"}, {f.l_structure.Text, f.l_headersize.Text})
                  End Sub)
     End Sub
 
