@@ -138,9 +138,9 @@ Partial Public Class form_progedit
              InStr(Channel(Convert.ToInt32(listview_channel.Items.Item(i).Text)).m_ID.m_TID.ToString, str, CompareMethod.Text) Or _
         InStr(Channel(Convert.ToInt32(listview_channel.Items.Item(i).Text)).m_ServiceLabel, str, CompareMethod.Text) _
        Then
-                ' This stores the list position, not the Channel index, so a re-sort after
-                ' searching makes the stored hits point at other rows.
-                search.Add(i)
+                ' This stores the row itself, not its position, so a re-sort after searching
+                ' still steps to the hits.
+                search.Add(listview_channel.Items.Item(i))
             End If
         Next
         If search.Count > 0 Then
@@ -158,9 +158,9 @@ Partial Public Class form_progedit
         ' The hit is selected with MultiSelect off so it becomes the single selection.
         ' Multi-select is then turned back on for the user.
         listview_channel.MultiSelect = False
-        listview_channel.Items.Item(CInt(search(search_pos))).EnsureVisible()
-        listview_channel.Items.Item(CInt(search(search_pos))).Focused = True
-        listview_channel.Items.Item(CInt(search(search_pos))).Selected = True
+        listview_channel.Items.Item(search(search_pos).Index).EnsureVisible()
+        listview_channel.Items.Item(search(search_pos).Index).Focused = True
+        listview_channel.Items.Item(search(search_pos).Index).Selected = True
         listview_channel.MultiSelect = True
     End Sub
 

@@ -29,6 +29,9 @@ Partial Public Class form_progedit
         ' Clear removes the columns as well as the items, so every column is added again below on
         ' each call.
         listview_channel.Clear()
+        ' The search hits are rows of the old list, so they go with it and Enter searches anew.
+        search = New Collection
+        bt_next_result.Enabled = False
 
         ' A new sorter is made only on a full redisplay, so a rebuild caused by sorting keeps the
         ' current sort column and order.

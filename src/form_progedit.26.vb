@@ -193,7 +193,7 @@ Partial Public Class form_progedit
                         Channel(CInt(listview_channel.Items(i).Text)).m_ID.m_SID = ChannelTree(n2pos).m_ChannelsInTree(cpos).m_SID _
                         And _
                         Channel(CInt(listview_channel.Items(i).Text)).m_ID.m_TID = ChannelTree(n2pos).m_ChannelsInTree(cpos).m_TID Then
-                        search.Add(i)
+                        search.Add(listview_channel.Items(i))
                         ' Setting i to the item count ends the loop after the first match, so
                         ' search holds at most one row.
                         i = Header.m_ItemCount

@@ -170,6 +170,22 @@ Public Class ChannelEditTests
     End Sub
 
     <Fact>
+    Public Sub SearchAgainFollowsTheHitsThroughASortAndADelete()
+        WithForm(Sub(f)
+                     Load(f, "Beta", "Gamma", "Alpha")
+                     f.t_searchstring.Text = "a"
+                     Enter(f.t_searchstring)
+                     Raise(f.listview_channel, "OnColumnClick", New ColumnClickEventArgs(Caption))
+                     f.bt_next_result.PerformClick()
+                     Assert.Equal("Gamma", Selected(f))
+                     Pick(f, 0, 1)
+                     f.bt_Delete.PerformClick()
+                     Enter(f.t_searchstring)
+                     Assert.Equal("Gamma", Selected(f))
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SelectAllAndSortByColumnKeyOrClick()
         WithForm(Sub(f)
                      Load(f, "Beta", "Gamma", "Alpha")
