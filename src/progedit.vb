@@ -8,13 +8,14 @@ Partial Public Class form_progedit
         ' caret, so a caret at the very start cannot be handled.
         If t_MultiCast.SelectionStart = 0 Then Return
         ' Assigning Text moves the caret back to the start, so the position is saved here and
-        ' put back after every rewrite below.
+        ' put back after every rewrite below, before the caret is read again.
         Dim posi As Integer = t_MultiCast.SelectionStart
         Dim key As Object = e.KeyValue
         ' The box holds four three-digit groups, "ddd.ddd.ddd.ddd". Caret 4, 8 or 12 means the
         ' character just typed landed where a dot belongs, so it is turned back into a dot.
         If t_MultiCast.SelectionStart = 4 Or t_MultiCast.SelectionStart = 8 Or t_MultiCast.SelectionStart = 12 Then
             t_MultiCast.Text = Mid$(t_MultiCast.Text, 1, t_MultiCast.SelectionStart - 1) & "." & Mid$(t_MultiCast.Text, t_MultiCast.SelectionStart + 1)
+            t_MultiCast.SelectionStart = posi
         End If
         ' Key values 48 to 57 are the top-row digit keys. Any other key takes the Else branch.
         If (key >= 48 And key <= 57) Then
@@ -36,10 +37,10 @@ Partial Public Class form_progedit
                 End If
             End If
         Else
-            ' A non-digit key at a dot position rewrites the text around the next dot rather
-            ' than the current character.
+            ' A non-digit key at a dot position keeps the dot there rather than turning it into
+            ' a 0 like the current character below.
             If t_MultiCast.SelectionStart = 4 Or t_MultiCast.SelectionStart = 8 Or t_MultiCast.SelectionStart = 12 Then
-                t_MultiCast.Text = Mid$(t_MultiCast.Text, 1, t_MultiCast.SelectionStart + 1) & "." & Mid(t_MultiCast.Text, t_MultiCast.SelectionStart + 3)
+                t_MultiCast.Text = Mid$(t_MultiCast.Text, 1, t_MultiCast.SelectionStart - 1) & "." & Mid(t_MultiCast.Text, t_MultiCast.SelectionStart + 1)
             ElseIf Asc(Mid$(t_MultiCast.Text, t_MultiCast.SelectionStart, 1)) < 48 Or Asc(Mid$(t_MultiCast.Text, t_MultiCast.SelectionStart, 1)) > 57 Then
                 t_MultiCast.Text = Mid$(t_MultiCast.Text, 1, t_MultiCast.SelectionStart - 1) & "0" & Mid(t_MultiCast.Text, t_MultiCast.SelectionStart + 1)
             End If

@@ -289,6 +289,24 @@ Public Class ChannelEditTests
     End Sub
 
     <Fact>
+    Public Sub MulticastKeepsTheCaretWhereADotIsPutBack()
+        WithForm(Sub(f)
+                     Load(f, "Beta")
+                     Pick(f, 0)
+                     f.t_MultiCast.Text = "123-"
+                     f.t_MultiCast.SelectionStart = 4
+                     KeyUp(f.t_MultiCast, Keys.OemMinus)
+                     Assert.Equal("123.", f.t_MultiCast.Text)
+                     Assert.Equal(4, f.t_MultiCast.SelectionStart)
+                     ' Ctrl with the caret just after a dot leaves the address as it is.
+                     f.t_MultiCast.Text = "239.001.002.003"
+                     f.t_MultiCast.SelectionStart = 4
+                     KeyUp(f.t_MultiCast, Keys.ControlKey)
+                     Assert.Equal("239.001.002.003", f.t_MultiCast.Text)
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FirstChannelAddedToTheEmptyListSavesAHeaderThatFitsTheFile()
         WithForm(Sub(f)
                      f.t_cap.Text = "Solo"
