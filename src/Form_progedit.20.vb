@@ -396,11 +396,11 @@ Partial Public Class form_progedit
     End Sub
 
     ''' <summary>
-    ''' The form fields are converted here without Str2Int, so empty or non-numeric text makes
-    ''' Convert throw before the stream is changed.
+    ''' The form fields are converted through Str2Int as Add does, so only their digits count and
+    ''' empty text is 0. With no stream selected there is no stream to change.
     ''' </summary>
     Private Sub bt_Apply_lngstream_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_Apply_lngstream.Click
-        If ind = 0 Then Exit Sub
+        If ind = 0 Or t_LngStreams.SelectedIndex < 0 Then Exit Sub
 
         If o_audio.Checked = True Then Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_StreamType = ChrW(1)
         If o_sub.Checked = True Then Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_StreamType = ChrW(2)
@@ -409,10 +409,10 @@ Partial Public Class form_progedit
         If o_CA.Checked = True Then Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_StreamType = ChrW(5)
         If o_dvbBin.Checked = True Then Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_StreamType = ChrW(6)
 
-        Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_SubType = Convert.ToByte(t_stype.Text)
-        Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_ancillary_page_id_MagazineNumber = Convert.ToInt16(t_ancpid.Text)
-        Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_compostion_page_id_PageNumber = Convert.ToInt16(t_cpid.Text)
-        Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_Pid = Convert.ToInt16(t_apid.Text)
+        Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_SubType = Convert.ToByte(Str2Int(t_stype.Text))
+        Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_ancillary_page_id_MagazineNumber = Convert.ToInt16(Str2Int(t_ancpid.Text))
+        Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_compostion_page_id_PageNumber = Convert.ToInt16(Str2Int(t_cpid.Text))
+        Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_Pid = Convert.ToInt16(Str2Int(t_apid.Text))
         Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_Language = UnicodeLib.GetString(UTF8Lib.GetBytes(t_lng.Text & StrDup(4 - Len(t_lng.Text), Microsoft.VisualBasic.ChrW(0))))
         ' The current audio stream is taken from t_CurAPID, independent of the stream being
         ' edited.

@@ -224,6 +224,7 @@ Public Class ChannelEditTests
                      f.t_LngStreams.SelectedIndex = 1
                      Assert.Equal("301", f.t_apid.Text)
                      f.t_apid.Text = "777"
+                     f.t_cpid.Text = ""
                      f.o_AC3.Checked = True
                      f.t_CurAPID.SelectedIndex = 1
                      KeyUp(f, Keys.Control Or Keys.P)
@@ -235,6 +236,23 @@ Public Class ChannelEditTests
                      Pick(f, 1)
                      Pick(f, 0)
                      Assert.Equal(1, f.t_CurAPID.SelectedIndex)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ApplyWithNoStreamSelectedChangesNothing()
+        WithForm(Sub(f)
+                     Load(f, "Beta", "Gamma", "Alpha")
+                     Pick(f, 0)
+                     Answers.Enqueue(DialogResult.Yes)
+                     f.bt_channellist_new.PerformClick()
+                     Load(f, "Beta", "Gamma", "Alpha")
+                     ' Auto numbering walks the list without filling the fields, so no stream gets selected.
+                     f.bt_auto_no.PerformClick()
+                     f.t_apid.Text = "777"
+                     f.bt_Apply_lngstream.PerformClick()
+                     Pick(f, 2)
+                     Assert.Equal("203", f.t_apid.Text)
                  End Sub)
     End Sub
 
