@@ -198,9 +198,9 @@ Partial Public Class form_progedit
 
             If set_list Then
 
-                ' Prefixing "0" makes an empty box count as 0. Text that is not a number, or a
-                ' value above 32767, makes Convert.ToInt16 throw.
-                If Convert.ToInt16("0" & (t_VPID.Text)) > 0 Then Is_Video = True
+                ' Str2Int takes the video PID's digits as Add and Modify store them, so empty or
+                ' other text counts as 0. Prefixing "0" makes an empty audio PID box count as 0.
+                If Str2Int(t_VPID.Text) > 0 Then Is_Video = True
                 If Convert.ToInt16("0" & (t_apid_show.Text)) > 0 Then Is_Radio = True
 
 

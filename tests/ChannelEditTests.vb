@@ -257,6 +257,18 @@ Public Class ChannelEditTests
     End Sub
 
     <Fact>
+    Public Sub LeavingTheVideoPidSetsTheServiceStatusFromItsDigits()
+        WithForm(Sub(f)
+                     Load(f, "Beta")
+                     Pick(f, 0)
+                     f.t_CurAPID.SelectedIndex = 0
+                     f.t_VPID.Text = "abc"
+                     Raise(f.t_VPID, "OnLeave", EventArgs.Empty)
+                     Assert.Equal("RADIO_FREE", f.t_ServiceStatus.Text)
+                 End Sub, "start_checkservicestatus=1")
+    End Sub
+
+    <Fact>
     Public Sub FieldToolsNumberCopyEnterDigitsAndMulticast()
         WithForm(Sub(f)
                      Load(f, "Beta", "Gamma", "Alpha")
