@@ -155,6 +155,8 @@ Public Class ChannelEditTests
                      f.t_searchstring.Text = "a"
                      Enter(f.t_searchstring)
                      Assert.Equal("Beta", Selected(f))
+                     ' The hits stay on their channels when the list is sorted afterwards.
+                     Raise(f.listview_channel, "OnColumnClick", New ColumnClickEventArgs(Caption))
                      f.bt_next_result.PerformClick()
                      Assert.Equal("Gamma", Selected(f))
                      Enter(f.t_searchstring)
@@ -166,18 +168,8 @@ Public Class ChannelEditTests
                      Answers.Enqueue("mm")
                      KeyUp(f, Keys.Control Or Keys.F)
                      Assert.Equal("Gamma", Selected(f))
-                 End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub SearchAgainFollowsTheHitsThroughASortAndADelete()
-        WithForm(Sub(f)
-                     Load(f, "Beta", "Gamma", "Alpha")
-                     f.t_searchstring.Text = "a"
+                     ' After a delete, Enter searches the list anew.
                      Enter(f.t_searchstring)
-                     Raise(f.listview_channel, "OnColumnClick", New ColumnClickEventArgs(Caption))
-                     f.bt_next_result.PerformClick()
-                     Assert.Equal("Gamma", Selected(f))
                      Pick(f, 0, 1)
                      f.bt_Delete.PerformClick()
                      Enter(f.t_searchstring)
