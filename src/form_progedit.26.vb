@@ -196,7 +196,7 @@ Partial Public Class form_progedit
                         And _
                         Channel(CInt(listview_channel.Items(i).Text)).m_ID.m_TID = ChannelTree(n2pos).m_ChannelsInTree(cpos).m_TID
                     If t Then
-                        search.Add(i)
+                        search.Add(listview_channel.Items(i))
                         ' Setting i to the item count ends the loop after the first match, so
                         ' search holds at most one row.
                         i = Header.m_ItemCount

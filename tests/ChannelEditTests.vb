@@ -155,6 +155,8 @@ Public Class ChannelEditTests
                      f.t_searchstring.Text = "a"
                      Enter(f.t_searchstring)
                      Assert.Equal("Beta", Selected(f))
+                     ' The hits stay on their channels when the list is sorted afterwards.
+                     Raise(f.listview_channel, "OnColumnClick", New ColumnClickEventArgs(Caption))
                      f.bt_next_result.PerformClick()
                      Assert.Equal("Gamma", Selected(f))
                      Enter(f.t_searchstring)
@@ -165,6 +167,12 @@ Public Class ChannelEditTests
                      f.t_searchstring.Text = ""
                      Answers.Enqueue("mm")
                      KeyUp(f, Keys.Control Or Keys.F)
+                     Assert.Equal("Gamma", Selected(f))
+                     ' After a delete, Enter searches the list anew.
+                     Enter(f.t_searchstring)
+                     Pick(f, 0, 1)
+                     f.bt_Delete.PerformClick()
+                     Enter(f.t_searchstring)
                      Assert.Equal("Gamma", Selected(f))
                  End Sub)
     End Sub
@@ -208,6 +216,7 @@ Public Class ChannelEditTests
                      f.t_LngStreams.SelectedIndex = 1
                      Assert.Equal("301", f.t_apid.Text)
                      f.t_apid.Text = "777"
+                     f.t_cpid.Text = ""
                      f.o_AC3.Checked = True
                      f.t_CurAPID.SelectedIndex = 1
                      KeyUp(f, Keys.Control Or Keys.P)
@@ -220,6 +229,35 @@ Public Class ChannelEditTests
                      Pick(f, 0)
                      Assert.Equal(1, f.t_CurAPID.SelectedIndex)
                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ApplyWithNoStreamSelectedChangesNothing()
+        WithForm(Sub(f)
+                     Load(f, "Beta", "Gamma", "Alpha")
+                     Pick(f, 0)
+                     Answers.Enqueue(DialogResult.Yes)
+                     f.bt_channellist_new.PerformClick()
+                     Load(f, "Beta", "Gamma", "Alpha")
+                     ' Auto numbering walks the list without filling the fields, so no stream gets selected.
+                     f.bt_auto_no.PerformClick()
+                     f.t_apid.Text = "777"
+                     f.bt_Apply_lngstream.PerformClick()
+                     Pick(f, 2)
+                     Assert.Equal("203", f.t_apid.Text)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LeavingTheVideoPidSetsTheServiceStatusFromItsDigits()
+        WithForm(Sub(f)
+                     Load(f, "Beta")
+                     Pick(f, 0)
+                     f.t_CurAPID.SelectedIndex = 0
+                     f.t_VPID.Text = "abc"
+                     Raise(f.t_VPID, "OnLeave", EventArgs.Empty)
+                     Assert.Equal("RADIO_FREE", f.t_ServiceStatus.Text)
+                 End Sub, "start_checkservicestatus=1")
     End Sub
 
     <Fact>
@@ -269,6 +307,24 @@ Public Class ChannelEditTests
                      f.bt_Modify.PerformClick()
                      Assert.Equal("00101,00102,00123", Column(f, SID))
                      Assert.Equal("239.001.002.003", f.listview_channel.Items(2).SubItems(MultiCast).Text)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MulticastKeepsTheCaretWhereADotIsPutBack()
+        WithForm(Sub(f)
+                     Load(f, "Beta")
+                     Pick(f, 0)
+                     f.t_MultiCast.Text = "123-"
+                     f.t_MultiCast.SelectionStart = 4
+                     KeyUp(f.t_MultiCast, Keys.OemMinus)
+                     Assert.Equal("123.", f.t_MultiCast.Text)
+                     Assert.Equal(4, f.t_MultiCast.SelectionStart)
+                     ' Ctrl with the caret just after a dot leaves the address as it is.
+                     f.t_MultiCast.Text = "239.001.002.003"
+                     f.t_MultiCast.SelectionStart = 4
+                     KeyUp(f.t_MultiCast, Keys.ControlKey)
+                     Assert.Equal("239.001.002.003", f.t_MultiCast.Text)
                  End Sub)
     End Sub
 
