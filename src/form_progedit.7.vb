@@ -799,7 +799,7 @@ Partial Public Class form_progedit
         't_lng
         '
         Me.t_lng.Location = New System.Drawing.Point(160, 128)
-        Me.t_lng.MaxLength = 5
+        Me.t_lng.MaxLength = 4
         Me.t_lng.Name = "t_lng"
         Me.t_lng.Size = New System.Drawing.Size(40, 20)
         Me.t_lng.TabIndex = 159
