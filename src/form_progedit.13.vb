@@ -365,9 +365,12 @@ Partial Public Class form_progedit
 
                         Next counter
 
-                        While (ChannelTree(count).m_StructSize < count_byte)
+                        ' Zero padding up to m_StructSize, where the rounded slot i leaves the folder
+                        ' short of it.
+                        While (count_byte < ChannelTree(count).m_StructSize)
                             to_w = BitConverter.GetBytes(0)
                             fs.Write(to_w, 0, 1)
+                            count_byte = count_byte + 1
 
                         End While
                         lbl_Items_Tree.Text = count

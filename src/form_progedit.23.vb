@@ -170,9 +170,10 @@ Partial Public Class form_progedit
                     Next
                 End If
                 ' The remaining header bytes are skipped, so the body always starts at
-                ' m_HeaderSize, whatever this version's header holds.
+                ' m_HeaderSize, whatever this version's header holds. A file that ends before
+                ' m_HeaderSize ends the skipping at its end.
                 While Convert.ToInt32(dateiba.Position) < Convert.ToInt32(HeaderTree.m_HeaderSize)
-                    dateiba.Read(tmp_buf, 0, 1)
+                    If dateiba.Read(tmp_buf, 0, 1) = 0 Then Exit While
                 End While
 
                 'body

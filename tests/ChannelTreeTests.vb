@@ -263,6 +263,22 @@ Public Class ChannelTreeTests
     End Sub
 
     <Fact>
+    Public Sub TreeWithRoundedChannelSlotsSavesAndATreeCutInItsHeaderIsRefused()
+        WithForm(Sub(f)
+                     OpenList(f, 2)
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "News:1,2"))
+                     OpenTree(f, "a.tree")
+                     ' 137 bytes a folder: the slot of the two channels, (137 + 2 * 33 - 136) / 2, rounds up to 34.
+                     Answers.Enqueue("137") : Answers.Enqueue("33") : Click(f.l_structure_changer_Tree)
+                     SaveTree(f, "b.tree") : OpenTree(f, "b.tree")
+                     Assert.Equal("News: Ch 1, Ch 2", Shown(f))
+                     File.WriteAllBytes(InFolder("c.tree"), TreeBytes(107, "News:1").Take(2000).ToArray())
+                     OpenTree(f, "c.tree")
+                     Assert.Equal({"File has an error - Item count does not match file size!", "Error while loading!"}, Messages.ToArray())
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ChannelListNamedAsATreeIsRefusedForItsId()
         WithForm(Sub(f)
                      OpenList(f, 1)
