@@ -469,11 +469,13 @@ Partial Public Class form_progedit
                 CommandExportChannelListTree(t_FileName_channeltree.Text)
         End Select
 
-        ' This runs after every format, so ChannelTree(1) must exist even for xml and txt. The ID
-        ' shown here is the tree ID in decimal, not in hex as shown earlier.
+        ' This runs after every format; folder 1's sizes are shown when the tree has a folder. The
+        ' ID shown here is the tree ID in decimal, not in hex as shown earlier.
         l_ID_Tree.Text = "ID:" & HeaderTree.m_ID.ToString
-        l_structure_tree.Text = ChannelTree(1).m_StructSizePerFolder.ToString
-        l_structure_treeperchannel.Text = "/ " & ChannelTree(1).m_StructSizePerChannel.ToString
+        If HeaderTree.m_ItemCount > 0 Then
+            l_structure_tree.Text = ChannelTree(1).m_StructSizePerFolder.ToString
+            l_structure_treeperchannel.Text = "/ " & ChannelTree(1).m_StructSizePerChannel.ToString
+        End If
         l_Version_Tree.Text = (HeaderTree.m_Version).ToString
         l_headersize_tree.Text = HeaderTree.m_HeaderSize.ToString
         lbl_Items_Tree.Text = HeaderTree.m_ItemCount.ToString

@@ -74,7 +74,7 @@ Partial Public Class form_progedit
     End Function
 
     ''' <summary>
-    ''' Only &amp;, ', &gt; and " (character codes 38, 39, 62, 34) are replaced by XML entities;
+    ''' Only &amp;, ', &lt;, &gt; and " (character codes 38, 39, 60, 62, 34) are replaced by XML entities;
     ''' every other character is copied unchanged, so "A&amp;B" becomes "A&amp;amp;B".
     ''' </summary>
     Public Function Str2Neutrino(ByVal str_in As String)
@@ -89,6 +89,8 @@ Partial Public Class form_progedit
                     str1 = "&amp;"
                 Case 39
                     str1 = "&apos;"
+                Case 60
+                    str1 = "&lt;"
                 Case 62
                     str1 = "&gt;"
                 Case 34

@@ -398,7 +398,7 @@ Partial Public Class form_progedit
                     .m_HeaderSize = CType(empty_HeaderSize_Tree, System.UInt32)
                     .m_FileLength = CType(0, System.UInt32)
 
-                    .m_ItemCount = CType(1, System.UInt32)
+                    .m_ItemCount = CType(0, System.UInt32)
 
                     .m_Type = LIST_TYPE.LT_FAVORITES
 
@@ -559,9 +559,11 @@ Partial Public Class form_progedit
         End Select
 
         l_ID_Tree.Text = "ID:" & HeaderTree.m_ID.ToString
-        ' Both paths display folder 1's sizes, so at least one folder must exist here.
-        l_structure_tree.Text = CType(ChannelTree(1).m_StructSizePerFolder, System.String)
-        l_structure_treeperchannel.Text = "/ " & CType(ChannelTree(1).m_StructSizePerChannel, System.String)
+        ' Both paths display folder 1's sizes, when the file has a folder.
+        If HeaderTree.m_ItemCount > 0 Then
+            l_structure_tree.Text = CType(ChannelTree(1).m_StructSizePerFolder, System.String)
+            l_structure_treeperchannel.Text = "/ " & CType(ChannelTree(1).m_StructSizePerChannel, System.String)
+        End If
         l_Version_Tree.Text = HeaderTree.m_Version.ToString
         l_headersize_tree.Text = HeaderTree.m_HeaderSize.ToString
         lbl_Items_Tree.Text = CType(HeaderTree.m_ItemCount, String)

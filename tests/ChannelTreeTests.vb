@@ -279,6 +279,21 @@ Public Class ChannelTreeTests
     End Sub
 
     <Fact>
+    Public Sub XmlTreeWithoutBouquetsOpensEmptyAndOneWithALessThanSignInANameParses()
+        WithForm(Sub(f)
+                     OpenList(f, 1)
+                     File.WriteAllText(InFolder("e.xml"), "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbLf & "<zapit>" & vbLf & "</zapit>" & vbLf)
+                     OpenTree(f, "e.xml")
+                     SaveTree(f, "e.tree")
+                     Assert.Equal({"No items in file >" & InFolder("e.tree") & "<"}, Messages.ToArray())
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "News<1:1"))
+                     OpenTree(f, "a.tree")
+                     SaveTree(f, "x.xml")
+                     Assert.Equal("News<1", Xml.Linq.XDocument.Load(InFolder("x.xml")).Root.Element("Bouquet").Attribute("name").Value)
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ChannelListNamedAsATreeIsRefusedForItsId()
         WithForm(Sub(f)
                      OpenList(f, 1)
