@@ -89,19 +89,17 @@ Partial Public Class form_progedit
 									' The value is padded to 10 digits in the same way as SatPos.
 									CH_Line_String = CH_Line_String & New String("0", 10 - Len(CStr(Channel(l).m_Qam))) & CStr(Channel(l).m_Qam) & Start_ExportSeparator
 								ElseIf Start_ExportField(k) = "Udat" Then
-									' With a numeric flag, + turns the string "1" into a number
-									' and adds it instead of joining, so the export shows the
-									' stored value plus one, e.g. 0 becomes 1. The same holds for
-									' the four flag fields below.
-									CH_Line_String = CH_Line_String & (Channel(l).m_IsCanUpdate + (1).ToString) & Start_ExportSeparator
+									' Each flag field writes its stored value, 1 or 0; Cryp the
+									' stored byte.
+									CH_Line_String = CH_Line_String & Convert.ToInt16(Channel(l).m_IsCanUpdate).ToString & Start_ExportSeparator
 								ElseIf Start_ExportField(k) = "Cryp" Then
-									CH_Line_String = CH_Line_String & (Channel(l).m_Crypted + (1).ToString) & Start_ExportSeparator
+									CH_Line_String = CH_Line_String & Convert.ToInt16(Channel(l).m_Crypted).ToString & Start_ExportSeparator
 								ElseIf Start_ExportField(k) = "AVC" Then
-									CH_Line_String = CH_Line_String & (Channel(l).m_bIsAvcVideo + (1).ToString) & Start_ExportSeparator
+									CH_Line_String = CH_Line_String & Convert.ToInt16(Channel(l).m_bIsAvcVideo).ToString & Start_ExportSeparator
 								ElseIf Start_ExportField(k) = "DVB-S2" Then
-									CH_Line_String = CH_Line_String & (Channel(l).m_bIsDVB_S2 + (1).ToString) & Start_ExportSeparator
+									CH_Line_String = CH_Line_String & Convert.ToInt16(Channel(l).m_bIsDVB_S2).ToString & Start_ExportSeparator
 								ElseIf Start_ExportField(k) = "Adult" Then
-									CH_Line_String = CH_Line_String & (Channel(l).m_bAdultChannel + (1).ToString) & Start_ExportSeparator
+									CH_Line_String = CH_Line_String & Convert.ToInt16(Channel(l).m_bAdultChannel).ToString & Start_ExportSeparator
 								ElseIf Start_ExportField(k) = "PMT" Then
 									CH_Line_String = CH_Line_String & Convert.ToInt32(Channel(l).m_PMT_PID).ToString("D5") & Start_ExportSeparator
 								ElseIf Start_ExportField(k) = "VID" Then

@@ -335,25 +335,23 @@ Partial Public Class form_progedit
                     Continue For
                 End If
                 If Start_ExportField(i) = "Udat" Then
-                    Zeile2Write = Zeile2Write & (Channel(iCurCol).m_IsCanUpdate + CDbl(1.ToString)) & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurCol).m_IsCanUpdate).ToString & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Cryp" Then
-                    ' The & operator binds more loosely than +, so the sum is formed before
-                    ' concatenation, exactly as in the parenthesised fields.
-                    Zeile2Write = Zeile2Write & Channel(iCurCol).m_Crypted + CDbl(1.ToString) & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurCol).m_Crypted).ToString & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "AVC" Then
-                    Zeile2Write = Zeile2Write & (Channel(iCurCol).m_bIsAvcVideo + CDbl(1.ToString)) & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurCol).m_bIsAvcVideo).ToString & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "DVB-S2" Then
-                    Zeile2Write = Zeile2Write & (Channel(iCurCol).m_bIsDVB_S2 + CDbl(1.ToString)) & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurCol).m_bIsDVB_S2).ToString & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Adult" Then
-                    Zeile2Write = Zeile2Write & (Channel(iCurCol).m_bAdultChannel + CDbl(1.ToString)) & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurCol).m_bAdultChannel).ToString & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "PMT" Then

@@ -63,6 +63,30 @@ Public Class CommandLineTests
     End Sub
 
     <Fact>
+    Public Sub ListAndTreeExportsWriteTheStoredFlags()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "progedit-cl-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        WriteList(Path.Combine(dir, "Channels.dat"), {100, 101, 102, "Alpha"}, {200, 0, 202, "Beta"})
+        ' Alpha: update, crypted and adult set; Beta: AVC and DVB-S2 set.
+        Dim b As Byte() = File.ReadAllBytes(Path.Combine(dir, "Channels.dat"))
+        For Each at In {20 + 851, 20 + 348, 20 + 859, 906 + 860, 906 + 876} : b(at) = 1 : Next
+        File.WriteAllBytes(Path.Combine(dir, "Channels.dat"), b)
+        WriteTree(Path.Combine(dir, "fav.tree"), 200, 100)
+        WithForm(Sub(f)
+                     Assert.Equal("Alpha|1|1|0|0|1|" & vbLf & "Beta|0|0|1|1|0|" & vbLf, File.ReadAllText(Path.Combine(dir, "list.txt")).Replace(vbCrLf, vbLf))
+                     Assert.Equal("Beta|0|0|1|1|0|" & vbLf & "Alpha|1|1|0|0|1|" & vbLf, File.ReadAllText(Path.Combine(dir, "tree.txt")))
+                 End Sub,
+                 Ini("start_commandlinemodus=1",
+                     "start_channellistfile=" & Path.Combine(dir, "Channels.dat"),
+                     "start_channellistfiletree=" & Path.Combine(dir, "fav.tree"),
+                     "start_commandexport=1", "start_commandexportchannellist=1", "start_commandexportchannellisttree=1",
+                     "start_exportfile_channellist=" & Path.Combine(dir, "list.txt"),
+                     "start_exportfile_channellisttree=" & Path.Combine(dir, "tree.txt"),
+                     "start_exportseparator=|", "start_exportfield=Caption", "start_exportfield=Udat", "start_exportfield=Cryp",
+                     "start_exportfield=AVC", "start_exportfield=DVB-S2", "start_exportfield=Adult"))
+    End Sub
+
+    <Fact>
     Public Sub ExitAfterTheCommandLineEndsTheProgramWithoutThePrompt()
         Dim dir As String = Path.Combine(Path.GetTempPath(), "progedit-cl-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
