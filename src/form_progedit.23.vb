@@ -149,7 +149,7 @@ Partial Public Class form_progedit
                             HeaderTree.FilterItemList(s).m_Position = BitConverter.ToUInt16(buffer4, 0)
                         End If
                         If Convert.ToInt32(dateiba.Position) + 1 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
-                            dateiba.Read(buffer4, 0, 1)
+                            buffer4 = New Byte(3) {} : dateiba.Read(buffer4, 0, 1)
                             HeaderTree.FilterItemList(s).m_Lnb = BitConverter.ToUInt16(buffer4, 0)
                         End If
                         If Convert.ToInt32(dateiba.Position) + 4 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
@@ -157,7 +157,7 @@ Partial Public Class form_progedit
                             HeaderTree.FilterItemList(s).m_DeviceID_m_SubID = BitConverter.ToUInt32(buffer4, 0)
                         End If
                         If Convert.ToInt32(dateiba.Position) + 1 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
-                            dateiba.Read(buffer4, 0, 1)
+                            buffer4 = New Byte(3) {} : dateiba.Read(buffer4, 0, 1)
                             HeaderTree.FilterItemList(s).m_DeviceID_m_Type = BitConverter.ToUInt16(buffer4, 0)
                         End If
                         If Convert.ToInt32(dateiba.Position) + 8 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
