@@ -35,13 +35,13 @@ Partial Public Class form_progedit
         Dim typeTree As String
 
         'typ der aktuellen Datei checken
-        If InStr(LCase(Mid(t_FileName_channeltree.Text, Len(t_FileName_channeltree.Text) - 4, 5)), ".tree") Then
+        If InStr(LCase(Strings.Right(t_FileName_channeltree.Text, 5)), ".tree") Then
             ' Only the last five (or four) characters are tested, and case is ignored, so
             ' "LIST.TREE" counts as a tree file.
             typeTree = "tree"
-        ElseIf InStr(LCase(Mid(t_FileName_channeltree.Text, Len(t_FileName_channeltree.Text) - 3, 4)), ".xml") Then
+        ElseIf InStr(LCase(Strings.Right(t_FileName_channeltree.Text, 4)), ".xml") Then
             typeTree = "xml"
-        ElseIf InStr(LCase(Mid(t_FileName_channeltree.Text, Len(t_FileName_channeltree.Text) - 3, 4)), ".txt") Then
+        ElseIf InStr(LCase(Strings.Right(t_FileName_channeltree.Text, 4)), ".txt") Then
             typeTree = "txt"
         Else
             MsgBox("File >" & t_FileName_channeltree.Text & "< not supported !")
@@ -51,8 +51,9 @@ Partial Public Class form_progedit
 
 
         ' FileMode.Create truncates an existing file before any format branch runs, so the old
-        ' contents are gone even if a later step fails.
+        ' contents are gone even if a later step fails; the file is closed then too.
         fs = New FileStream(t_FileName_channeltree.Text, System.IO.FileMode.Create)
+        Try
 
         Select Case typeTree
             Case "tree"
@@ -468,6 +469,9 @@ Partial Public Class form_progedit
                 fs.Close()
                 CommandExportChannelListTree(t_FileName_channeltree.Text)
         End Select
+        Finally
+            fs.Close()
+        End Try
 
         ' This runs after every format; folder 1's sizes are shown when the tree has a folder. The
         ' ID shown here is the tree ID in decimal, not in hex as shown earlier.

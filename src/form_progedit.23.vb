@@ -59,6 +59,7 @@ Partial Public Class form_progedit
                 ' Any other ID stops the load before the rest of the header is read.
                 If HeaderTree.m_ID <> 1121958970 Then
                     MsgBox("File has an error - Wrong or unknown header-ID in file!", 16)
+                    dateiba.Close()
                     Return False
                 End If
                 dateiba.Read(buffer4, 0, 4)
@@ -396,7 +397,7 @@ Partial Public Class form_progedit
                     .m_ID = Convert.ToUInt32(1121958970)
                     .m_Version = CType(empty_m_Version_Tree, System.UInt32)
                     .m_HeaderSize = CType(empty_HeaderSize_Tree, System.UInt32)
-                    .m_FileLength = CType(0, System.UInt32)
+                    .m_FileLength = .m_HeaderSize
 
                     .m_ItemCount = CType(0, System.UInt32)
 
@@ -536,9 +537,8 @@ Partial Public Class form_progedit
                     sr.Close()
 
                     For b = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
-                        ' Convert.ToInt16 throws an OverflowException if m_HeaderSize is above
-                        ' 32767.
-                        HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + ChannelTree(1).m_StructSizePerFolder + (ChannelTree(1).m_StructSizePerChannel * Convert.ToInt32(ChannelTree(b).m_ChannelsCount)))
+                        ' The file length starts at the header size and adds every folder.
+                        HeaderTree.m_FileLength = Convert.ToUInt32(HeaderTree.m_FileLength + ChannelTree(1).m_StructSizePerFolder + (ChannelTree(1).m_StructSizePerChannel * Convert.ToInt32(ChannelTree(b).m_ChannelsCount)))
                         ' The folder size is the inverse of the tree reader's split. Example: 136
                         ' + 40 × 10 channels = 536.
                         ChannelTree(b).m_StructSize = Convert.ToInt32(ChannelTree(1).m_StructSizePerFolder + (ChannelTree(1).m_StructSizePerChannel * Convert.ToInt32(ChannelTree(b).m_ChannelsCount)))
