@@ -518,7 +518,8 @@ Partial Public Class form_progedit
                             switch2 = True
 
                             s1 = Mid(s1, InStr(1, LCase(s1), " name=" & Chr(34)) + 7, Len(s1))
-                            szaktcaption = Mid(s1, 1, InStr(1, s1, Chr(34)) - 1)
+                            ' The entities the .xml save writes (Str2Neutrino) are turned back into their characters.
+                            szaktcaption = System.Net.WebUtility.HtmlDecode(Mid(s1, 1, InStr(1, s1, Chr(34)) - 1))
                             b = b + 1
                             z = 0
                             ' The item count follows the number of bouquets seen so far.

@@ -279,7 +279,7 @@ Public Class ChannelTreeTests
     End Sub
 
     <Fact>
-    Public Sub XmlTreeWithoutBouquetsOpensEmptyAndOneWithALessThanSignInANameParses()
+    Public Sub XmlTreeWithoutBouquetsOpensEmptyAndALessThanSignInAFolderNameSavesAndOpensAgain()
         WithForm(Sub(f)
                      OpenList(f, 1)
                      File.WriteAllText(InFolder("e.xml"), "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbLf & "<zapit>" & vbLf & "</zapit>" & vbLf)
@@ -290,6 +290,8 @@ Public Class ChannelTreeTests
                      OpenTree(f, "a.tree")
                      SaveTree(f, "x.xml")
                      Assert.Equal("News<1", Xml.Linq.XDocument.Load(InFolder("x.xml")).Root.Element("Bouquet").Attribute("name").Value)
+                     OpenTree(f, "x.xml")
+                     Assert.Equal("News<1: Ch 1", Shown(f))
                  End Sub)
     End Sub
 
