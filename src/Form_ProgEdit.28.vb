@@ -240,7 +240,7 @@ Partial Public Class form_progedit
 
                         'get channel name
                         textline = Mid(textline, InStr(1, LCase(textline), " name=""") + 7, Len(textline))
-                        channel_name = Mid(textline, 1, InStr(1, textline, """") - 1)
+                        channel_name = System.Net.WebUtility.HtmlDecode(Mid(textline, 1, InStr(1, textline, """") - 1))
 
                         textline = Mid(textline, InStr(1, LCase(textline), " service_type=""") + 15, Len(textline))
                         progServiceType = CShort(System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1), 16))

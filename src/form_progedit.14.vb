@@ -876,7 +876,7 @@ Partial Public Class form_progedit
                         ' Input Channel names, Caption ehrm name="   RAI 2 0  " 
 
                         c_caption = Mid(c_caption, InStr(1, LCase(c_caption), " name=" + ControlChars.Quote) + 7, Len(c_caption))
-                        c_ServiceLabel = Mid(c_caption, 1, InStr(1, c_caption, ControlChars.Quote) - 1)
+                        c_ServiceLabel = System.Net.WebUtility.HtmlDecode(Mid(c_caption, 1, InStr(1, c_caption, ControlChars.Quote) - 1))
 
                         'service_type enum find!
                         c_caption = Mid(c_caption, InStr(1, LCase(c_caption), " service_type=" + ControlChars.Quote) + 15, Len(c_caption))
