@@ -23,7 +23,7 @@ Partial Public Class form_progedit
 			For i = 1 To HeaderTree.m_ItemCount
 				For j = 1 To ChannelTree(i).m_ChannelsCount
                     Dim l As Integer
-                    Dim CH_Line_String As String
+                    Dim CH_Line_String As String = ""
 					For l = 1 To Header.m_ItemCount
 
 						' The line is reset for every channel tried. It stays empty only when no

@@ -296,6 +296,17 @@ Public Class ChannelTreeTests
     End Sub
 
     <Fact>
+    Public Sub TreeSavedAsTxtWithNoListWritesALineForEachChannel()
+        WithForm(Sub(f)
+                     f.bt_Manager_chanel_tree.PerformClick()
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(105, "News:1,2"))
+                     Answers.Enqueue(DialogResult.Yes) : OpenTree(f, "a.tree")
+                     SaveTree(f, "a.txt")
+                     Assert.Equal("Not found in channel list -> 0192_01_11901536_00201_01101_00001_00000" & vbLf & "Not found in channel list -> 0192_01_11967072_00202_01102_00001_00000" & vbLf, File.ReadAllText(InFolder("a.txt")))
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ChannelListNamedAsATreeIsRefusedForItsId()
         WithForm(Sub(f)
                      OpenList(f, 1)
