@@ -35,13 +35,13 @@ Partial Public Class form_progedit
         Dim typeTree As String
 
         'typ der aktuellen Datei checken
-        If InStr(LCase(Mid(t_FileName_channeltree.Text, Len(t_FileName_channeltree.Text) - 4, 5)), ".tree") Then
+        If InStr(LCase(Strings.Right(t_FileName_channeltree.Text, 5)), ".tree") Then
             ' Only the last five (or four) characters are tested, and case is ignored, so
             ' "LIST.TREE" counts as a tree file.
             typeTree = "tree"
-        ElseIf InStr(LCase(Mid(t_FileName_channeltree.Text, Len(t_FileName_channeltree.Text) - 3, 4)), ".xml") Then
+        ElseIf InStr(LCase(Strings.Right(t_FileName_channeltree.Text, 4)), ".xml") Then
             typeTree = "xml"
-        ElseIf InStr(LCase(Mid(t_FileName_channeltree.Text, Len(t_FileName_channeltree.Text) - 3, 4)), ".txt") Then
+        ElseIf InStr(LCase(Strings.Right(t_FileName_channeltree.Text, 4)), ".txt") Then
             typeTree = "txt"
         Else
             MsgBox("File >" & t_FileName_channeltree.Text & "< not supported !")
@@ -51,8 +51,9 @@ Partial Public Class form_progedit
 
 
         ' FileMode.Create truncates an existing file before any format branch runs, so the old
-        ' contents are gone even if a later step fails.
+        ' contents are gone even if a later step fails; the file is closed then too.
         fs = New FileStream(t_FileName_channeltree.Text, System.IO.FileMode.Create)
+        Try
 
         Select Case typeTree
             Case "tree"
@@ -365,9 +366,12 @@ Partial Public Class form_progedit
 
                         Next counter
 
-                        While (ChannelTree(count).m_StructSize < count_byte)
+                        ' Zero padding up to m_StructSize, where the rounded slot i leaves the folder
+                        ' short of it.
+                        While (count_byte < ChannelTree(count).m_StructSize)
                             to_w = BitConverter.GetBytes(0)
                             fs.Write(to_w, 0, 1)
+                            count_byte = count_byte + 1
 
                         End While
                         lbl_Items_Tree.Text = count
@@ -465,12 +469,17 @@ Partial Public Class form_progedit
                 fs.Close()
                 CommandExportChannelListTree(t_FileName_channeltree.Text)
         End Select
+        Finally
+            fs.Close()
+        End Try
 
-        ' This runs after every format, so ChannelTree(1) must exist even for xml and txt. The ID
-        ' shown here is the tree ID in decimal, not in hex as shown earlier.
+        ' This runs after every format; folder 1's sizes are shown when the tree has a folder. The
+        ' ID shown here is the tree ID in decimal, not in hex as shown earlier.
         l_ID_Tree.Text = "ID:" & HeaderTree.m_ID.ToString
-        l_structure_tree.Text = ChannelTree(1).m_StructSizePerFolder.ToString
-        l_structure_treeperchannel.Text = "/ " & ChannelTree(1).m_StructSizePerChannel.ToString
+        If HeaderTree.m_ItemCount > 0 Then
+            l_structure_tree.Text = ChannelTree(1).m_StructSizePerFolder.ToString
+            l_structure_treeperchannel.Text = "/ " & ChannelTree(1).m_StructSizePerChannel.ToString
+        End If
         l_Version_Tree.Text = (HeaderTree.m_Version).ToString
         l_headersize_tree.Text = HeaderTree.m_HeaderSize.ToString
         lbl_Items_Tree.Text = HeaderTree.m_ItemCount.ToString

@@ -59,6 +59,7 @@ Partial Public Class form_progedit
                 ' Any other ID stops the load before the rest of the header is read.
                 If HeaderTree.m_ID <> 1121958970 Then
                     MsgBox("File has an error - Wrong or unknown header-ID in file!", 16)
+                    dateiba.Close()
                     Return False
                 End If
                 dateiba.Read(buffer4, 0, 4)
@@ -149,7 +150,7 @@ Partial Public Class form_progedit
                             HeaderTree.FilterItemList(s).m_Position = BitConverter.ToUInt16(buffer4, 0)
                         End If
                         If Convert.ToInt32(dateiba.Position) + 1 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
-                            dateiba.Read(buffer4, 0, 1)
+                            buffer4 = New Byte(3) {} : dateiba.Read(buffer4, 0, 1)
                             HeaderTree.FilterItemList(s).m_Lnb = BitConverter.ToUInt16(buffer4, 0)
                         End If
                         If Convert.ToInt32(dateiba.Position) + 4 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
@@ -157,7 +158,7 @@ Partial Public Class form_progedit
                             HeaderTree.FilterItemList(s).m_DeviceID_m_SubID = BitConverter.ToUInt32(buffer4, 0)
                         End If
                         If Convert.ToInt32(dateiba.Position) + 1 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
-                            dateiba.Read(buffer4, 0, 1)
+                            buffer4 = New Byte(3) {} : dateiba.Read(buffer4, 0, 1)
                             HeaderTree.FilterItemList(s).m_DeviceID_m_Type = BitConverter.ToUInt16(buffer4, 0)
                         End If
                         If Convert.ToInt32(dateiba.Position) + 8 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
@@ -170,9 +171,10 @@ Partial Public Class form_progedit
                     Next
                 End If
                 ' The remaining header bytes are skipped, so the body always starts at
-                ' m_HeaderSize, whatever this version's header holds.
+                ' m_HeaderSize, whatever this version's header holds. A file that ends before
+                ' m_HeaderSize ends the skipping at its end.
                 While Convert.ToInt32(dateiba.Position) < Convert.ToInt32(HeaderTree.m_HeaderSize)
-                    dateiba.Read(tmp_buf, 0, 1)
+                    If dateiba.Read(tmp_buf, 0, 1) = 0 Then Exit While
                 End While
 
                 'body
@@ -395,9 +397,9 @@ Partial Public Class form_progedit
                     .m_ID = Convert.ToUInt32(1121958970)
                     .m_Version = CType(empty_m_Version_Tree, System.UInt32)
                     .m_HeaderSize = CType(empty_HeaderSize_Tree, System.UInt32)
-                    .m_FileLength = CType(0, System.UInt32)
+                    .m_FileLength = .m_HeaderSize
 
-                    .m_ItemCount = CType(1, System.UInt32)
+                    .m_ItemCount = CType(0, System.UInt32)
 
                     .m_Type = LIST_TYPE.LT_FAVORITES
 
@@ -516,7 +518,8 @@ Partial Public Class form_progedit
                             switch2 = True
 
                             s1 = Mid(s1, InStr(1, LCase(s1), " name=" & Chr(34)) + 7, Len(s1))
-                            szaktcaption = Mid(s1, 1, InStr(1, s1, Chr(34)) - 1)
+                            ' The entities the .xml save writes (Str2Neutrino) are turned back into their characters.
+                            szaktcaption = System.Net.WebUtility.HtmlDecode(Mid(s1, 1, InStr(1, s1, Chr(34)) - 1))
                             b = b + 1
                             z = 0
                             ' The item count follows the number of bouquets seen so far.
@@ -535,9 +538,8 @@ Partial Public Class form_progedit
                     sr.Close()
 
                     For b = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
-                        ' Convert.ToInt16 throws an OverflowException if m_HeaderSize is above
-                        ' 32767.
-                        HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + ChannelTree(1).m_StructSizePerFolder + (ChannelTree(1).m_StructSizePerChannel * Convert.ToInt32(ChannelTree(b).m_ChannelsCount)))
+                        ' The file length starts at the header size and adds every folder.
+                        HeaderTree.m_FileLength = Convert.ToUInt32(HeaderTree.m_FileLength + ChannelTree(1).m_StructSizePerFolder + (ChannelTree(1).m_StructSizePerChannel * Convert.ToInt32(ChannelTree(b).m_ChannelsCount)))
                         ' The folder size is the inverse of the tree reader's split. Example: 136
                         ' + 40 × 10 channels = 536.
                         ChannelTree(b).m_StructSize = Convert.ToInt32(ChannelTree(1).m_StructSizePerFolder + (ChannelTree(1).m_StructSizePerChannel * Convert.ToInt32(ChannelTree(b).m_ChannelsCount)))
@@ -558,9 +560,11 @@ Partial Public Class form_progedit
         End Select
 
         l_ID_Tree.Text = "ID:" & HeaderTree.m_ID.ToString
-        ' Both paths display folder 1's sizes, so at least one folder must exist here.
-        l_structure_tree.Text = CType(ChannelTree(1).m_StructSizePerFolder, System.String)
-        l_structure_treeperchannel.Text = "/ " & CType(ChannelTree(1).m_StructSizePerChannel, System.String)
+        ' Both paths display folder 1's sizes, when the file has a folder.
+        If HeaderTree.m_ItemCount > 0 Then
+            l_structure_tree.Text = CType(ChannelTree(1).m_StructSizePerFolder, System.String)
+            l_structure_treeperchannel.Text = "/ " & CType(ChannelTree(1).m_StructSizePerChannel, System.String)
+        End If
         l_Version_Tree.Text = HeaderTree.m_Version.ToString
         l_headersize_tree.Text = HeaderTree.m_HeaderSize.ToString
         lbl_Items_Tree.Text = CType(HeaderTree.m_ItemCount, String)

@@ -263,6 +263,50 @@ Public Class ChannelTreeTests
     End Sub
 
     <Fact>
+    Public Sub TreeWithRoundedChannelSlotsSavesAndATreeCutInItsHeaderIsRefused()
+        WithForm(Sub(f)
+                     OpenList(f, 2)
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "News:1,2"))
+                     OpenTree(f, "a.tree")
+                     ' 137 bytes a folder: the slot of the two channels, (137 + 2 * 33 - 136) / 2, rounds up to 34.
+                     Answers.Enqueue("137") : Answers.Enqueue("33") : Click(f.l_structure_changer_Tree)
+                     SaveTree(f, "b.tree") : OpenTree(f, "b.tree")
+                     Assert.Equal("News: Ch 1, Ch 2", Shown(f))
+                     File.WriteAllBytes(InFolder("c.tree"), TreeBytes(107, "News:1").Take(2000).ToArray())
+                     OpenTree(f, "c.tree")
+                     Assert.Equal({"File has an error - Item count does not match file size!", "Error while loading!"}, Messages.ToArray())
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub XmlTreeWithoutBouquetsOpensEmptyAndALessThanSignInAFolderNameSavesAndOpensAgain()
+        WithForm(Sub(f)
+                     OpenList(f, 1)
+                     File.WriteAllText(InFolder("e.xml"), "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbLf & "<zapit>" & vbLf & "</zapit>" & vbLf)
+                     OpenTree(f, "e.xml")
+                     SaveTree(f, "e.tree")
+                     Assert.Equal({"No items in file >" & InFolder("e.tree") & "<"}, Messages.ToArray())
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "News<1:1"))
+                     OpenTree(f, "a.tree")
+                     SaveTree(f, "x.xml")
+                     Assert.Equal("News<1", Xml.Linq.XDocument.Load(InFolder("x.xml")).Root.Element("Bouquet").Attribute("name").Value)
+                     OpenTree(f, "x.xml")
+                     Assert.Equal("News<1: Ch 1", Shown(f))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TreeSavedAsTxtWithNoListWritesALineForEachChannel()
+        WithForm(Sub(f)
+                     f.bt_Manager_chanel_tree.PerformClick()
+                     File.WriteAllBytes(InFolder("a.tree"), TreeBytes(105, "News:1,2"))
+                     Answers.Enqueue(DialogResult.Yes) : OpenTree(f, "a.tree")
+                     SaveTree(f, "a.txt")
+                     Assert.Equal("Not found in channel list -> 0192_01_11901536_00201_01101_00001_00000" & vbLf & "Not found in channel list -> 0192_01_11967072_00202_01102_00001_00000" & vbLf, File.ReadAllText(InFolder("a.txt")))
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ChannelListNamedAsATreeIsRefusedForItsId()
         WithForm(Sub(f)
                      OpenList(f, 1)
