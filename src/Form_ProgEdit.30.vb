@@ -12,7 +12,7 @@ Partial Public Class form_progedit
 		' FileMode.Create replaces any existing file. If the tree is empty, the result is an empty
 		' file.
 		Dim fs As New System.IO.FileStream(ExportFile, System.IO.FileMode.Create)
-        Dim sw As New System.IO.StreamWriter(fs)
+        Using sw As New System.IO.StreamWriter(fs)
 
 		Dim BTNO As Integer = 1
 		Dim i As Integer
@@ -158,8 +158,8 @@ Partial Public Class form_progedit
 			' Headertree.m_Itemcount = 0
 
 		End If
-        ' Closing the writer also closes the underlying FileStream.
-        sw.Close()
+        ' Ending the Using closes the writer, and with it the FileStream, also when a field throws.
+        End Using
 
 	End Function
 

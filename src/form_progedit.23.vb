@@ -484,7 +484,7 @@ Partial Public Class form_progedit
                             ' reset for each bouquet.
                             ReDim Preserve ChannelTree(b).m_ChannelsInTree(z)
                             ChannelTree(b).m_ChannelsCount = Convert.ToInt32(z)
-                            ChannelTree(b).m_Caption = szaktcaption & New String(Chr(0), 64 - Len(szaktcaption))
+                            ChannelTree(b).m_Caption = Mid(szaktcaption & New String(Chr(0), 64), 1, 64)
 
                             ' The offset 12 is the length of ` serviceid="`, and tsid, onid and
                             ' name below use 7 for the same reason. Each search starts after the
@@ -527,7 +527,7 @@ Partial Public Class form_progedit
 
                             ReDim Preserve ChannelTree(b)
 
-                            ChannelTree(b).m_Caption = szaktcaption & New String(Chr(0), 64 - Len(szaktcaption))
+                            ChannelTree(b).m_Caption = Mid(szaktcaption & New String(Chr(0), 64), 1, 64)
 
                             ChannelTree(b).m_StructSize = empty_m_StructSize_TreePerFolder
                             ChannelTree(b).m_StructSizePerFolder = empty_m_StructSize_TreePerFolder

@@ -279,7 +279,7 @@ Public Class ChannelTreeTests
     End Sub
 
     <Fact>
-    Public Sub XmlTreeWithoutBouquetsOpensEmptyAndALessThanSignInAFolderNameSavesAndOpensAgain()
+    Public Sub XmlTreeWithoutBouquetsOpensEmptyAndALessThanSignInAFolderNameSavesAndOpensAgainAndALongerNameIsCutTo64()
         WithForm(Sub(f)
                      OpenList(f, 1)
                      File.WriteAllText(InFolder("e.xml"), "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbLf & "<zapit>" & vbLf & "</zapit>" & vbLf)
@@ -292,6 +292,9 @@ Public Class ChannelTreeTests
                      Assert.Equal("News<1", Xml.Linq.XDocument.Load(InFolder("x.xml")).Root.Element("Bouquet").Attribute("name").Value)
                      OpenTree(f, "x.xml")
                      Assert.Equal("News<1: Ch 1", Shown(f))
+                     File.WriteAllText(InFolder("y.xml"), File.ReadAllText(InFolder("x.xml")).Replace("News&lt;1", New String("N"c, 70)))
+                     OpenTree(f, "y.xml")
+                     Assert.Equal(New String("N"c, 64) & ": Ch 1", Shown(f))
                  End Sub)
     End Sub
 
