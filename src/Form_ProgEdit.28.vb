@@ -170,8 +170,8 @@ Partial Public Class form_progedit
 
                                 ' Names are cut or padded with NUL to exactly 64 characters for
                                 ' the caption and 32 for the provider label.
-                                Channel(w).m_Caption = Mid(progProgName, 1, 64) & New String(Chr(0), 64 - Len(Mid(progProgName, 1, 64)))
-                                Channel(w).m_ProviderLabel = Mid(progProviderLabel, 1, 32) & New String(Chr(0), 32 - Len(Mid(progProviderLabel, 1, 32)))
+                                Channel(w).m_Caption = Mid(progProgName & New String(Chr(0), 64), 1, 64)
+                                Channel(w).m_ProviderLabel = Mid(progProviderLabel & New String(Chr(0), 32), 1, 32)
                                 Exit For
 
                             End If
@@ -254,7 +254,7 @@ Partial Public Class form_progedit
                                (System.Convert.ToInt32(Channel(w).m_ID.m_TID) = System.Convert.ToInt32(pos_bracket_last)) And _
                                (System.Convert.ToInt32(Channel(w).m_ID.m_SID) = System.Convert.ToInt32(progServiceID)) Then
 
-                                Channel(w).m_Caption = Mid(channel_name, 1, 64) & New String(Chr(0), 64 - Len(Mid(channel_name, 1, 64)))
+                                Channel(w).m_Caption = Mid(channel_name & New String(Chr(0), 64), 1, 64)
                                 Exit For
                             End If
                         Next w

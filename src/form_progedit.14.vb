@@ -847,7 +847,7 @@ Partial Public Class form_progedit
                         Channel(c_counter).m_ID.m_Freq = Convert.ToInt32(Freq)
                         Channel(c_counter).m_ID.m_LNB = Convert.ToUInt16(diseqc)
                         ' The satellite name is cut or padded to 32 characters with nulls.
-                        Channel(c_counter).m_NetworkName = Mid(sat_name, 1, 32) + New String(ControlChars.NullChar, 32 - Len(Mid(sat_name, 1, 32))) 'Channel #43
+                        Channel(c_counter).m_NetworkName = Mid(sat_name + New String(ControlChars.NullChar, 32), 1, 32) 'Channel #43
                         Channel(c_counter).m_ID.m_NID = Convert.ToUInt32(onid)
                         Channel(c_counter).m_Polar = Convert.ToInt32(Polarization)
                         Channel(c_counter).m_SybleRate = Convert.ToInt32(Symbol_Rate)
@@ -882,7 +882,7 @@ Partial Public Class form_progedit
                         Service_ID = Convert.ToInt32(Mid(c_caption, 1, InStr(1, c_caption, ControlChars.Quote) - 1), 16)
 
                         ' The caption is cut or padded the same way to 64 characters.
-                        Channel(c_counter).m_Caption = Mid(c_ServiceLabel, 1, 64) + New String(ControlChars.NullChar, 64 - Len(Mid(c_ServiceLabel, 1, 64)))
+                        Channel(c_counter).m_Caption = Mid(c_ServiceLabel + New String(ControlChars.NullChar, 64), 1, 64)
 
                         Channel(c_counter).m_ID.m_SID = Convert.ToUInt32(TempInt)
                         Channel(c_counter).m_Service_Type = Convert.ToInt16(Service_ID)
