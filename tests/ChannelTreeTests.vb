@@ -245,7 +245,7 @@ Public Class ChannelTreeTests
     <Fact>
     Public Sub ConverterAndVersionStructureHeaderSizeLabelsSaveTheOlderLayouts()
         WithForm(Sub(f)
-                     ' One list channel: with more channels than folders the converter reads past ChannelTree (31.vb:214, issue 3).
+                     ' One list channel: with more channels than folders the converter reads past ChannelTree (checkProgDVB_Version).
                      OpenList(f, 1)
                      File.WriteAllBytes(InFolder("a.tree"), TreeBytes(107, "News:1|Sport:1"))
                      OpenTree(f, "a.tree")

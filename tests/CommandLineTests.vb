@@ -1,6 +1,6 @@
 Imports System.Threading
 
-''' <summary>Command-line mode from ProgEdit.ini, closing the window, help (issue 6).</summary>
+''' <summary>Command-line mode from ProgEdit.ini, closing the window, help.</summary>
 Public Class CommandLineTests
 
     ''' <summary>A channel list (version 114, 886-byte records) of {SID, video PID, audio PID, caption} rows; TID = NID = 1.</summary>
