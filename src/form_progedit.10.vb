@@ -264,8 +264,7 @@ Partial Public Class form_progedit
             ' string on Cancel, and the search still runs.
             If Len(t_searchstring.Text) = 0 Then
 
-                Dim inputbox_test As String = InputBox("Please input your search string:", "ProgEdit - Search Function")
-                t_searchstring.Text = inputbox_test
+                t_searchstring.Text = InputBox("Please input your search string:", "ProgEdit - Search Function")
 
             End If
             bt_search_Click(sender, e)
