@@ -240,11 +240,11 @@ Partial Public Class form_progedit
         If e.KeyData = Keys.F1 Then
             bt_help_Click(sender, e)
         ElseIf e.KeyData = 131120 Then
-            Dim int As Object = e.KeyData - 131110
-            column_sorter(int)
+            Dim sort_column As Object = e.KeyData - 131110
+            column_sorter(sort_column)
         ElseIf e.KeyData >= 131121 And e.KeyData <= 131129 Then
-            Dim int As Object = e.KeyData - 131120
-            column_sorter(int)
+            Dim sort_column As Object = e.KeyData - 131120
+            column_sorter(sort_column)
         ElseIf e.KeyData = 131137 Then
             ' This needs at least m_ItemCount items in the grid. A count of 0 selects nothing, and
             ' Convert.ToInt16 throws OverflowException above 32767.
