@@ -14,7 +14,6 @@ Partial Public Class form_progedit
         Dim c As Integer
         Dim i As Integer
         Dim stream As FileStream
-        Dim Found As Boolean
 
         Dim tempByte128(127) As Byte
         Dim Pos As Integer
@@ -24,7 +23,7 @@ Partial Public Class form_progedit
             stream = New FileStream(t_FileName.Text, FileMode.Open)
         Catch ex As Exception
             MsgBox("File not found or no full acces to this file!")
-            Return Found
+            Return False
         End Try
 
 
