@@ -21,7 +21,7 @@ Partial Public Class form_progedit
         Dim str As String, StreamWriter1 As System.IO.StreamWriter
         Const nullstring As String = ""
         Dim k As Integer, m As Integer, LNBInt As Integer, freq As Integer
-        Dim service_typeValue As Integer, ServiceLabel As Object, asdfg As String, ServiceLabelUsed As Short
+        Dim service_typeValue As Integer, ServiceLabel As Object, actionAttribute As String, actionValue As Short
         Dim nextPolar, nextSrate, nextTsid, nextNid, nextFec, nextFreq As String
         Dim btxtSavechannel As Boolean, btxtSavesat As Boolean
 
@@ -417,19 +417,19 @@ Partial Public Class form_progedit
                             SID = chanSortCopy(ActualChannel).m_ID.m_SID.ToString("x4")
                             ServiceLabel = Replace(CType(chanSortCopy(ActualChannel).m_Caption, String), Chr(0), "")
                             ServiceLabel = Str2Neutrino(ServiceLabel)
-                            asdfg = chanSortCopy(ActualChannel).m_Action.ToString
-                            ServiceLabelUsed = CType(chanSortCopy(ActualChannel).m_Action, Short)
+                            actionAttribute = chanSortCopy(ActualChannel).m_Action.ToString
+                            actionValue = CType(chanSortCopy(ActualChannel).m_Action, Short)
                             ' The action attribute is added only for a positive m_Action. Its
                             ' value is the lowercased text of the action.
-                            If ServiceLabelUsed > 0 Then
-                                asdfg = " action=""" & LCase(chanSortCopy(ActualChannel).m_Action.ToString) & """"
+                            If actionValue > 0 Then
+                                actionAttribute = " action=""" & LCase(chanSortCopy(ActualChannel).m_Action.ToString) & """"
                             Else
-                                asdfg = ""
+                                actionAttribute = ""
                             End If
                             service_typeValue = CType(chanSortCopy(ActualChannel).m_Service_Type, Integer)
                             ' The service type is two hex digits, so 1 gives "01".
                             nextServicetype = service_typeValue.ToString("x2")
-                            str = vbTab & vbTab & vbTab & "<channel service_id=""" & SID & """" & asdfg & " name=""" & ServiceLabel & """" & " service_type=""" & nextServicetype & """" & "/>" & Chr(10)
+                            str = vbTab & vbTab & vbTab & "<channel service_id=""" & SID & """" & actionAttribute & " name=""" & ServiceLabel & """" & " service_type=""" & nextServicetype & """" & "/>" & Chr(10)
                             StreamWriter1.Write(str)
                         Else
                             If btxtSavesat Then
@@ -476,16 +476,16 @@ Partial Public Class form_progedit
                             SID = chanSortCopy(ActualChannel).m_ID.m_SID.ToString("x4")
                             ServiceLabel = Replace(CType(chanSortCopy(ActualChannel).m_Caption, String), Chr(0), "")
                             ServiceLabel = Str2Neutrino(ServiceLabel)
-                            asdfg = chanSortCopy(ActualChannel).m_Action.ToString
-                            ServiceLabelUsed = CType(chanSortCopy(ActualChannel).m_Action, Short)
-                            If ServiceLabelUsed > 0 Then
-                                asdfg = " action=""" & LCase(chanSortCopy(ActualChannel).m_Action.ToString) & """"
+                            actionAttribute = chanSortCopy(ActualChannel).m_Action.ToString
+                            actionValue = CType(chanSortCopy(ActualChannel).m_Action, Short)
+                            If actionValue > 0 Then
+                                actionAttribute = " action=""" & LCase(chanSortCopy(ActualChannel).m_Action.ToString) & """"
                             Else
-                                asdfg = ""
+                                actionAttribute = ""
                             End If
                             service_typeValue = CType(chanSortCopy(ActualChannel).m_Service_Type, Integer)
                             nextServicetype = service_typeValue.ToString("x2")
-                            str = vbTab & vbTab & vbTab & "<channel service_id=""" & SID & """" & asdfg & " name=""" & ServiceLabel & """" & " service_type=""" & nextServicetype & """" & "/>" & Chr(10)
+                            str = vbTab & vbTab & vbTab & "<channel service_id=""" & SID & """" & actionAttribute & " name=""" & ServiceLabel & """" & " service_type=""" & nextServicetype & """" & "/>" & Chr(10)
                             StreamWriter1.Write(str)
                         End If
 
