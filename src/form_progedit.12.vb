@@ -417,7 +417,6 @@ Partial Public Class form_progedit
                             SID = chanSortCopy(ActualChannel).m_ID.m_SID.ToString("x4")
                             ServiceLabel = Replace(CType(chanSortCopy(ActualChannel).m_Caption, String), Chr(0), "")
                             ServiceLabel = Str2Neutrino(ServiceLabel)
-                            actionAttribute = chanSortCopy(ActualChannel).m_Action.ToString
                             actionValue = CType(chanSortCopy(ActualChannel).m_Action, Short)
                             ' The action attribute is added only for a positive m_Action. Its
                             ' value is the lowercased text of the action.
@@ -476,7 +475,6 @@ Partial Public Class form_progedit
                             SID = chanSortCopy(ActualChannel).m_ID.m_SID.ToString("x4")
                             ServiceLabel = Replace(CType(chanSortCopy(ActualChannel).m_Caption, String), Chr(0), "")
                             ServiceLabel = Str2Neutrino(ServiceLabel)
-                            actionAttribute = chanSortCopy(ActualChannel).m_Action.ToString
                             actionValue = CType(chanSortCopy(ActualChannel).m_Action, Short)
                             If actionValue > 0 Then
                                 actionAttribute = " action=""" & LCase(chanSortCopy(ActualChannel).m_Action.ToString) & """"
