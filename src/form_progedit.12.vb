@@ -364,7 +364,7 @@ Partial Public Class form_progedit
 
                 Dim minlnb As Integer, minSatPosition As Integer, tmppos As Integer
                 Dim minFreq As Integer, freqInt As Integer
-                Dim minSID As Integer, isOneFind As Boolean
+                Dim isOneFind As Boolean
                 Dim lastlnb As Integer = 999999999, ActualChannel As Integer, SID As String
                 Dim nextSatellite As String, nextServicetype As String, isSatelite As Boolean
 
@@ -383,7 +383,6 @@ Partial Public Class form_progedit
                     minlnb = 999999999
                     minFreq = 999999999
                     minSatPosition = 999999999
-                    minSID = 999999999
                     For b = 1 To k
                         LNBInt = CType(chanSortCopy(b).m_ID.m_LNB, Integer)
                         freq = CType(chanSortCopy(b).m_ID.m_Freq, Integer)
@@ -397,7 +396,6 @@ Partial Public Class form_progedit
                             minlnb = LNBInt
                             minSatPosition = tmppos
                             minFreq = freqInt
-                            minSID = m
                             ActualChannel = b
                             isOneFind = True
                         End If
