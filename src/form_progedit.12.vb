@@ -62,7 +62,7 @@ Partial Public Class form_progedit
             Case "dat"
                 If CType(Header.m_Version, Integer) < 1 Then bFileStream.Close() : Exit Sub
                 ID = CType(Header.m_ID, Long)
-                Me.l_ID.Text = "ID:" & Hex(ID).ToString
+                Me.l_ID.Text = "ID:" & Hex(ID)
 
                 ' The colour only marks the ID. The file is written either way.
                 If ID <> &H22DFBC3B Then
@@ -385,7 +385,7 @@ Partial Public Class form_progedit
                     minSatPosition = 999999999
                     For b = 1 To k
                         LNBInt = CType(chanSortCopy(b).m_ID.m_LNB, Integer)
-                        freq = CType(chanSortCopy(b).m_ID.m_Freq, Integer)
+                        freq = chanSortCopy(b).m_ID.m_Freq
                         freqInt = CType((freq).ToString, Integer)
                         tmppos = CType(chanSortCopy(b).m_ID.m_SatPosition, Integer)
                         m = CType(chanSortCopy(b).m_ID.m_SID, Integer)
@@ -410,10 +410,10 @@ Partial Public Class form_progedit
                         ' The record joins the open transponder only when TID, NID, frequency,
                         ' symbol rate, FEC and polarisation all match. The comparison uses the
                         ' same formatted strings that were written to the file.
-                        If nextTsid = chanSortCopy(ActualChannel).m_ID.m_TID.ToString("x4") And nextNid = chanSortCopy(ActualChannel).m_ID.m_NID.ToString("x4") And nextFreq = CType(chanSortCopy(ActualChannel).m_ID.m_Freq, Integer).ToString And nextSrate = CType(chanSortCopy(ActualChannel).m_SybleRate, Integer).ToString And nextFec = CType(chanSortCopy(ActualChannel).m_FEC, Short).ToString And nextPolar = CType(chanSortCopy(ActualChannel).m_Polar, Integer).ToString Then
+                        If nextTsid = chanSortCopy(ActualChannel).m_ID.m_TID.ToString("x4") And nextNid = chanSortCopy(ActualChannel).m_ID.m_NID.ToString("x4") And nextFreq = chanSortCopy(ActualChannel).m_ID.m_Freq.ToString And nextSrate = chanSortCopy(ActualChannel).m_SybleRate.ToString And nextFec = CType(chanSortCopy(ActualChannel).m_FEC, Short).ToString And nextPolar = CType(chanSortCopy(ActualChannel).m_Polar, Integer).ToString Then
                             ' The service id is four lowercase hex digits, so 28106 gives "6dca".
                             SID = chanSortCopy(ActualChannel).m_ID.m_SID.ToString("x4")
-                            ServiceLabel = Replace(CType(chanSortCopy(ActualChannel).m_Caption, String), Chr(0), "")
+                            ServiceLabel = Replace(chanSortCopy(ActualChannel).m_Caption, Chr(0), "")
                             ServiceLabel = Str2Neutrino(ServiceLabel)
                             actionValue = CType(chanSortCopy(ActualChannel).m_Action, Short)
                             ' The action attribute is added only for a positive m_Action. Its
@@ -451,7 +451,7 @@ Partial Public Class form_progedit
                                     Dim SatPos As Double = CType(chanSortCopy(ActualChannel).m_ID.m_SatPosition, Short) / 10
                                     nextSatellite = "Satelite " & SatPos.ToString & " °"
                                 Else
-                                    nextSatellite = Str2Neutrino(Replace(chanSortCopy(ActualChannel).m_NetworkName.ToString, Chr(0), ""))
+                                    nextSatellite = Str2Neutrino(Replace(chanSortCopy(ActualChannel).m_NetworkName, Chr(0), ""))
                                 End If
 
                                 str = vbTab & "<sat " & "name=""" & nextSatellite & """" & " diseqc=" & """" & lastlnb & """" & ">" & Chr(10)
@@ -461,8 +461,8 @@ Partial Public Class form_progedit
 
                             nextTsid = chanSortCopy(ActualChannel).m_ID.m_TID.ToString("x4")
                             nextNid = chanSortCopy(ActualChannel).m_ID.m_NID.ToString("x4")
-                            nextFreq = CType(chanSortCopy(ActualChannel).m_ID.m_Freq, Integer).ToString
-                            nextSrate = CType(chanSortCopy(ActualChannel).m_SybleRate, Integer).ToString
+                            nextFreq = chanSortCopy(ActualChannel).m_ID.m_Freq.ToString
+                            nextSrate = chanSortCopy(ActualChannel).m_SybleRate.ToString
                             nextFec = CType(chanSortCopy(ActualChannel).m_FEC, Short).ToString
                             nextPolar = CType(chanSortCopy(ActualChannel).m_Polar, Integer).ToString
 
@@ -471,7 +471,7 @@ Partial Public Class form_progedit
                             btxtSavesat = True
 
                             SID = chanSortCopy(ActualChannel).m_ID.m_SID.ToString("x4")
-                            ServiceLabel = Replace(CType(chanSortCopy(ActualChannel).m_Caption, String), Chr(0), "")
+                            ServiceLabel = Replace(chanSortCopy(ActualChannel).m_Caption, Chr(0), "")
                             ServiceLabel = Str2Neutrino(ServiceLabel)
                             actionValue = CType(chanSortCopy(ActualChannel).m_Action, Short)
                             If actionValue > 0 Then
