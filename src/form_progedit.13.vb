@@ -392,15 +392,15 @@ Partial Public Class form_progedit
                 fs.Close()
 
             Case "xml"
-                Dim formption As String
-                Dim domain_foldername As Object
+                Dim xml_line As String
+                Dim xml_name As Object
                 Dim sid, tid, nid As String
                 Dim satposition As String
                 Dim max_count As Integer
-                Dim kinderarbeit As StreamWriter
+                Dim xml_writer As StreamWriter
                 ' StreamWriter encodes UTF-8 by default, which matches the encoding named in the
                 ' XML declaration below.
-                kinderarbeit = New StreamWriter(fs)
+                xml_writer = New StreamWriter(fs)
 
 
                 '<?xml version="1.0" encoding="ISO-8859-1"?>
@@ -409,28 +409,28 @@ Partial Public Class form_progedit
                 '		<channel serviceID="000f" name="16-E2 6901.500 MHz (73)" tsid="0007" onid="0001" sat="16.0E"/>
                 '	</Bouquet>
                 '</zapit>
-                formption = "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "UTF-8" & Chr(34) & "?>" + vbLf
-                kinderarbeit.Write(formption)
+                xml_line = "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "UTF-8" & Chr(34) & "?>" + vbLf
+                xml_writer.Write(xml_line)
 
-                kinderarbeit.Write("<zapit>" + vbLf)
+                xml_writer.Write("<zapit>" + vbLf)
 
                 max_count = Convert.ToInt32(HeaderTree.m_ItemCount)
                 For count = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
                     ' An empty or Nothing caption gives a bouquet with name="". Otherwise the name
                     ' passes through t_treefolder and Str2Neutrino before it is written.
                     If ChannelTree(count).m_Caption = Nothing Then
-                        domain_foldername = ""
+                        xml_name = ""
                     Else
                         t_treefolder.Text = ChannelTree(count).m_Caption
-                        domain_foldername = t_treefolder.Text
-                        domain_foldername = Str2Neutrino(domain_foldername)
+                        xml_name = t_treefolder.Text
+                        xml_name = Str2Neutrino(xml_name)
 
                     End If
 
                     '###################################
 
-                    formption = "	<Bouquet name=" & Chr(34) & domain_foldername & Chr(34) & " hidden=" & Chr(34) & "0" & Chr(34) & " locked=" & Chr(34) & "0" & Chr(34) & ">" & vbLf
-                    kinderarbeit.Write(formption)
+                    xml_line = "	<Bouquet name=" & Chr(34) & xml_name & Chr(34) & " hidden=" & Chr(34) & "0" & Chr(34) & " locked=" & Chr(34) & "0" & Chr(34) & ">" & vbLf
+                    xml_writer.Write(xml_line)
 
                     For counter = 1 To Convert.ToInt32(ChannelTree(count).m_ChannelsCount)
 
@@ -443,23 +443,23 @@ Partial Public Class form_progedit
                         satposition = Convert.ToInt32(ChannelTree(count).m_ChannelsInTree(counter).m_SatPosition)
 
                         t_treefolder.Text = ChannelTree(count).m_ChannelsInTree(counter).m_ChannelNameInTree
-                        domain_foldername = t_treefolder.Text
-                        domain_foldername = Str2Neutrino(domain_foldername)
+                        xml_name = t_treefolder.Text
+                        xml_name = Str2Neutrino(xml_name)
 
-                        formption = "		<channel serviceID=" & Chr(34) & sid & Chr(34) & " name=" & Chr(34) & domain_foldername & Chr(34) & " tsid=" & Chr(34) & tid & Chr(34) & " onid=" & Chr(34) & nid & Chr(34) & " sat=" & Chr(34) & satposition & Chr(34) & "/>" & vbLf
-                        kinderarbeit.Write(formption)
+                        xml_line = "		<channel serviceID=" & Chr(34) & sid & Chr(34) & " name=" & Chr(34) & xml_name & Chr(34) & " tsid=" & Chr(34) & tid & Chr(34) & " onid=" & Chr(34) & nid & Chr(34) & " sat=" & Chr(34) & satposition & Chr(34) & "/>" & vbLf
+                        xml_writer.Write(xml_line)
                     Next
 
-                    formption = "	</Bouquet>" + vbLf
-                    kinderarbeit.Write(formption)
+                    xml_line = "	</Bouquet>" + vbLf
+                    xml_writer.Write(xml_line)
                 Next
 
 
-                kinderarbeit.Write("</zapit>" + vbLf)
+                xml_writer.Write("</zapit>" + vbLf)
 
                 ' Closing the writer flushes its buffer into fs. Closing fs first would lose the
                 ' buffered XML.
-                kinderarbeit.Close()
+                xml_writer.Close()
                 fs.Close()
                 t_treefolder.Text = ""
 
