@@ -396,7 +396,6 @@ Partial Public Class form_progedit
                 Dim xml_name As Object
                 Dim sid, tid, nid As String
                 Dim satposition As String
-                Dim max_count As Integer
                 Dim xml_writer As StreamWriter
                 ' StreamWriter encodes UTF-8 by default, which matches the encoding named in the
                 ' XML declaration below.
@@ -414,7 +413,6 @@ Partial Public Class form_progedit
 
                 xml_writer.Write("<zapit>" + vbLf)
 
-                max_count = Convert.ToInt32(HeaderTree.m_ItemCount)
                 For count = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
                     ' An empty or Nothing caption gives a bouquet with name="". Otherwise the name
                     ' passes through t_treefolder and Str2Neutrino before it is written.
