@@ -61,14 +61,14 @@ Partial Public Class form_progedit
                 Dim ID As Long
                 Dim count_channel As Integer
                 ID = Convert.ToInt64(HeaderTree.m_ID)
-                l_ID_Tree.Text = "ID:" & Hex(ID).ToString
+                l_ID_Tree.Text = "ID:" & Hex(ID)
                 ' A wrong ID only turns the label red; saving goes on either way.
                 If ID <> &H42DFBC3A Then l_ID_Tree.ForeColor = Color.Red Else l_ID_Tree.ForeColor = Color.Green
                 l_Version_Tree.Text = (HeaderTree.m_Version).ToString
 
                 'filesize
-                For counter = 1 To Convert.ToInt32(ChannelTree(count).m_ChannelsCount)
-                    HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + Convert.ToInt32(ChannelTree(1).m_StructSizePerFolder) + (Convert.ToInt32(ChannelTree(1).m_StructSizePerChannel) * Convert.ToInt32(ChannelTree(counter).m_ChannelsCount)))
+                For counter = 1 To ChannelTree(count).m_ChannelsCount
+                    HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + ChannelTree(1).m_StructSizePerFolder + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(counter).m_ChannelsCount))
                 Next
 
 
@@ -219,7 +219,7 @@ Partial Public Class form_progedit
                         count_byte = count_byte + 4
                         ' For example, PerFolder 136, PerChannel 40 and 10 channels give
                         ' StructSize 136 + 40*10 = 536.
-                        ChannelTree(count).m_StructSize = Int(ChannelTree(count).m_StructSizePerFolder) + (Int(ChannelTree(count).m_StructSizePerChannel) * Convert.ToInt32(ChannelTree(count).m_ChannelsCount))
+                        ChannelTree(count).m_StructSize = Int(ChannelTree(count).m_StructSizePerFolder) + (Int(ChannelTree(count).m_StructSizePerChannel) * ChannelTree(count).m_ChannelsCount)
                         to_w = BitConverter.GetBytes(ChannelTree(count).m_StructSize)
                         fs.Write(to_w, 0, 4)
                         count_byte = count_byte + 128
@@ -237,10 +237,10 @@ Partial Public Class form_progedit
                         ' i is the byte slot per channel. With the numbers above, (536 - 136) / 10
                         ' = 40. The "/" gives a Double, which is rounded when stored in the
                         ' Integer.
-                        If ((Convert.ToInt32(ChannelTree(count).m_StructSize - count_byte) > 0) And Convert.ToInt32(ChannelTree(count).m_ChannelsCount)) Then
-                            i = (Convert.ToInt32(ChannelTree(count).m_StructSize - count_byte) / Convert.ToInt32(ChannelTree(count).m_ChannelsCount))
+                        If (((ChannelTree(count).m_StructSize - count_byte) > 0) And ChannelTree(count).m_ChannelsCount) Then
+                            i = ((ChannelTree(count).m_StructSize - count_byte) / ChannelTree(count).m_ChannelsCount)
                         End If
-                        For counter = 1 To Convert.ToInt32(ChannelTree(count).m_ChannelsCount)
+                        For counter = 1 To ChannelTree(count).m_ChannelsCount
                             ' count_channel counts bytes inside one channel slot. The base fields
                             ' TID, SID, SatPosition, LNB, NID, PCR and Freq always take 16 bytes.
                             count_channel = 0
@@ -430,7 +430,7 @@ Partial Public Class form_progedit
                     xml_line = "	<Bouquet name=" & Chr(34) & xml_name & Chr(34) & " hidden=" & Chr(34) & "0" & Chr(34) & " locked=" & Chr(34) & "0" & Chr(34) & ">" & vbLf
                     xml_writer.Write(xml_line)
 
-                    For counter = 1 To Convert.ToInt32(ChannelTree(count).m_ChannelsCount)
+                    For counter = 1 To ChannelTree(count).m_ChannelsCount
 
                         ' IDs are written as four lower-case hex digits, for example SID 15
                         ' becomes "000f". Values over &HFFFF produce more digits.
