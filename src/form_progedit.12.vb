@@ -21,7 +21,7 @@ Partial Public Class form_progedit
         Dim str As String, StreamWriter1 As System.IO.StreamWriter
         Const nullstring As String = ""
         Dim k As Integer, m As Integer, LNBInt As Integer, freq As Integer
-        Dim service_typeValue As Integer, ServiceLabel As Object, asdfg As String, ServiceLabelUsed As Short
+        Dim service_typeValue As Integer, ServiceLabel As Object, actionAttribute As String, actionValue As Short
         Dim nextPolar, nextSrate, nextTsid, nextNid, nextFec, nextFreq As String
         Dim btxtSavechannel As Boolean, btxtSavesat As Boolean
 
@@ -62,7 +62,7 @@ Partial Public Class form_progedit
             Case "dat"
                 If CType(Header.m_Version, Integer) < 1 Then bFileStream.Close() : Exit Sub
                 ID = CType(Header.m_ID, Long)
-                Me.l_ID.Text = "ID:" & Hex(ID).ToString
+                Me.l_ID.Text = "ID:" & Hex(ID)
 
                 ' The colour only marks the ID. The file is written either way.
                 If ID <> &H22DFBC3B Then
@@ -364,7 +364,7 @@ Partial Public Class form_progedit
 
                 Dim minlnb As Integer, minSatPosition As Integer, tmppos As Integer
                 Dim minFreq As Integer, freqInt As Integer
-                Dim minSID As Integer, isOneFind As Boolean
+                Dim isOneFind As Boolean
                 Dim lastlnb As Integer = 999999999, ActualChannel As Integer, SID As String
                 Dim nextSatellite As String, nextServicetype As String, isSatelite As Boolean
 
@@ -383,10 +383,9 @@ Partial Public Class form_progedit
                     minlnb = 999999999
                     minFreq = 999999999
                     minSatPosition = 999999999
-                    minSID = 999999999
                     For b = 1 To k
                         LNBInt = CType(chanSortCopy(b).m_ID.m_LNB, Integer)
-                        freq = CType(chanSortCopy(b).m_ID.m_Freq, Integer)
+                        freq = chanSortCopy(b).m_ID.m_Freq
                         freqInt = CType((freq).ToString, Integer)
                         tmppos = CType(chanSortCopy(b).m_ID.m_SatPosition, Integer)
                         m = CType(chanSortCopy(b).m_ID.m_SID, Integer)
@@ -397,7 +396,6 @@ Partial Public Class form_progedit
                             minlnb = LNBInt
                             minSatPosition = tmppos
                             minFreq = freqInt
-                            minSID = m
                             ActualChannel = b
                             isOneFind = True
                         End If
@@ -412,24 +410,23 @@ Partial Public Class form_progedit
                         ' The record joins the open transponder only when TID, NID, frequency,
                         ' symbol rate, FEC and polarisation all match. The comparison uses the
                         ' same formatted strings that were written to the file.
-                        If nextTsid = chanSortCopy(ActualChannel).m_ID.m_TID.ToString("x4") And nextNid = chanSortCopy(ActualChannel).m_ID.m_NID.ToString("x4") And nextFreq = CType(chanSortCopy(ActualChannel).m_ID.m_Freq, Integer).ToString And nextSrate = CType(chanSortCopy(ActualChannel).m_SybleRate, Integer).ToString And nextFec = CType(chanSortCopy(ActualChannel).m_FEC, Short).ToString And nextPolar = CType(chanSortCopy(ActualChannel).m_Polar, Integer).ToString Then
+                        If nextTsid = chanSortCopy(ActualChannel).m_ID.m_TID.ToString("x4") And nextNid = chanSortCopy(ActualChannel).m_ID.m_NID.ToString("x4") And nextFreq = chanSortCopy(ActualChannel).m_ID.m_Freq.ToString And nextSrate = chanSortCopy(ActualChannel).m_SybleRate.ToString And nextFec = CType(chanSortCopy(ActualChannel).m_FEC, Short).ToString And nextPolar = CType(chanSortCopy(ActualChannel).m_Polar, Integer).ToString Then
                             ' The service id is four lowercase hex digits, so 28106 gives "6dca".
                             SID = chanSortCopy(ActualChannel).m_ID.m_SID.ToString("x4")
-                            ServiceLabel = Replace(CType(chanSortCopy(ActualChannel).m_Caption, String), Chr(0), "")
+                            ServiceLabel = Replace(chanSortCopy(ActualChannel).m_Caption, Chr(0), "")
                             ServiceLabel = Str2Neutrino(ServiceLabel)
-                            asdfg = chanSortCopy(ActualChannel).m_Action.ToString
-                            ServiceLabelUsed = CType(chanSortCopy(ActualChannel).m_Action, Short)
+                            actionValue = CType(chanSortCopy(ActualChannel).m_Action, Short)
                             ' The action attribute is added only for a positive m_Action. Its
                             ' value is the lowercased text of the action.
-                            If ServiceLabelUsed > 0 Then
-                                asdfg = " action=""" & LCase(chanSortCopy(ActualChannel).m_Action.ToString) & """"
+                            If actionValue > 0 Then
+                                actionAttribute = " action=""" & LCase(chanSortCopy(ActualChannel).m_Action.ToString) & """"
                             Else
-                                asdfg = ""
+                                actionAttribute = ""
                             End If
                             service_typeValue = CType(chanSortCopy(ActualChannel).m_Service_Type, Integer)
                             ' The service type is two hex digits, so 1 gives "01".
                             nextServicetype = service_typeValue.ToString("x2")
-                            str = vbTab & vbTab & vbTab & "<channel service_id=""" & SID & """" & asdfg & " name=""" & ServiceLabel & """" & " service_type=""" & nextServicetype & """" & "/>" & Chr(10)
+                            str = vbTab & vbTab & vbTab & "<channel service_id=""" & SID & """" & actionAttribute & " name=""" & ServiceLabel & """" & " service_type=""" & nextServicetype & """" & "/>" & Chr(10)
                             StreamWriter1.Write(str)
                         Else
                             If btxtSavesat Then
@@ -454,7 +451,7 @@ Partial Public Class form_progedit
                                     Dim SatPos As Double = CType(chanSortCopy(ActualChannel).m_ID.m_SatPosition, Short) / 10
                                     nextSatellite = "Satelite " & SatPos.ToString & " °"
                                 Else
-                                    nextSatellite = Str2Neutrino(Replace(chanSortCopy(ActualChannel).m_NetworkName.ToString, Chr(0), ""))
+                                    nextSatellite = Str2Neutrino(Replace(chanSortCopy(ActualChannel).m_NetworkName, Chr(0), ""))
                                 End If
 
                                 str = vbTab & "<sat " & "name=""" & nextSatellite & """" & " diseqc=" & """" & lastlnb & """" & ">" & Chr(10)
@@ -464,8 +461,8 @@ Partial Public Class form_progedit
 
                             nextTsid = chanSortCopy(ActualChannel).m_ID.m_TID.ToString("x4")
                             nextNid = chanSortCopy(ActualChannel).m_ID.m_NID.ToString("x4")
-                            nextFreq = CType(chanSortCopy(ActualChannel).m_ID.m_Freq, Integer).ToString
-                            nextSrate = CType(chanSortCopy(ActualChannel).m_SybleRate, Integer).ToString
+                            nextFreq = chanSortCopy(ActualChannel).m_ID.m_Freq.ToString
+                            nextSrate = chanSortCopy(ActualChannel).m_SybleRate.ToString
                             nextFec = CType(chanSortCopy(ActualChannel).m_FEC, Short).ToString
                             nextPolar = CType(chanSortCopy(ActualChannel).m_Polar, Integer).ToString
 
@@ -474,18 +471,17 @@ Partial Public Class form_progedit
                             btxtSavesat = True
 
                             SID = chanSortCopy(ActualChannel).m_ID.m_SID.ToString("x4")
-                            ServiceLabel = Replace(CType(chanSortCopy(ActualChannel).m_Caption, String), Chr(0), "")
+                            ServiceLabel = Replace(chanSortCopy(ActualChannel).m_Caption, Chr(0), "")
                             ServiceLabel = Str2Neutrino(ServiceLabel)
-                            asdfg = chanSortCopy(ActualChannel).m_Action.ToString
-                            ServiceLabelUsed = CType(chanSortCopy(ActualChannel).m_Action, Short)
-                            If ServiceLabelUsed > 0 Then
-                                asdfg = " action=""" & LCase(chanSortCopy(ActualChannel).m_Action.ToString) & """"
+                            actionValue = CType(chanSortCopy(ActualChannel).m_Action, Short)
+                            If actionValue > 0 Then
+                                actionAttribute = " action=""" & LCase(chanSortCopy(ActualChannel).m_Action.ToString) & """"
                             Else
-                                asdfg = ""
+                                actionAttribute = ""
                             End If
                             service_typeValue = CType(chanSortCopy(ActualChannel).m_Service_Type, Integer)
                             nextServicetype = service_typeValue.ToString("x2")
-                            str = vbTab & vbTab & vbTab & "<channel service_id=""" & SID & """" & asdfg & " name=""" & ServiceLabel & """" & " service_type=""" & nextServicetype & """" & "/>" & Chr(10)
+                            str = vbTab & vbTab & vbTab & "<channel service_id=""" & SID & """" & actionAttribute & " name=""" & ServiceLabel & """" & " service_type=""" & nextServicetype & """" & "/>" & Chr(10)
                             StreamWriter1.Write(str)
                         End If
 
