@@ -17,12 +17,11 @@ Partial Public Class form_progedit
         Dim fp As FileStream
         Dim dialogReturnValue As Object
         Dim c_ServiceLabel As String
-        Dim cmp_diseqc, diseqc, inversion As Short
+        Dim diseqc, inversion As Short
         Dim ts_id, onid, TempInt, Freq, Symbol_Rate As Integer
         Dim fecinner, Service_ID, sat_id As Short
         Dim Polarization As Integer
         Dim sat_name As String
-        Dim XMLWorkaround As Object
         Dim in_header, in_sat, in_transponder As Boolean
 
         Dim ht_enter1 As String
@@ -682,7 +681,6 @@ Partial Public Class form_progedit
                 ReDim Preserve Channel(0 To 100000)
                 While reader.Peek <> -1
                     c_caption = reader.ReadLine()
-                    cmp_diseqc = Convert.ToInt16(Str2Int(Mid(c_caption, 9, 2)))
 
                     'dreambox neutrino sources...
                     c_caption = c_caption + "                                                                                                                                                                                                                                              "
@@ -793,7 +791,6 @@ Partial Public Class form_progedit
 
                 While reader.Peek <> -1
                     c_caption = reader.ReadLine
-                    XMLWorkaround = c_caption 'only workaround for the header-check
 
                     ' remove tabs from the line
                     c_caption = Replace(c_caption, vbTab, " ")
