@@ -25,7 +25,6 @@ Partial Public Class form_progedit
         Dim in_header, in_sat, in_transponder As Boolean
 
         Dim ht_enter1 As String
-        Dim No As String
 
         ' Call select file 
         dialogReturnValue = ImportFileDialog.ShowDialog()
@@ -736,9 +735,7 @@ Partial Public Class form_progedit
 
                     ' Column 29 holds the service letter: T is television, R and D are radio, and
                     ' anything else is reserved.
-                    No = Mid(c_caption, 29, 1)
-
-                    Select Case (No)
+                    Select Case (Mid(c_caption, 29, 1))
                         Case "T" : Channel(c_counter).m_Service_Type = SERVICE_TYPE.DIGITAL_TELEVISION_SERVICE
                         Case "R" : Channel(c_counter).m_Service_Type = SERVICE_TYPE.DIGITAL_RADIO_SOUND_SERVICE
                         Case "D" : Channel(c_counter).m_Service_Type = SERVICE_TYPE.DIGITAL_RADIO_SOUND_SERVICE
@@ -858,9 +855,7 @@ Partial Public Class form_progedit
                         ' Input Action NULL, Add, Replace, Remove to action-Enum
                         If InStr(1, LCase(c_caption), " action=") > 0 Then
                             c_caption = Mid(c_caption, InStr(1, LCase(c_caption), " action=" + ControlChars.Quote) + 9, Len(c_caption))
-                            Dim TempChar As String
-                            TempChar = UCase(Mid(c_caption, 1, InStr(1, c_caption, ControlChars.Quote) - 1))
-                            Select Case TempChar.ToString
+                            Select Case UCase(Mid(c_caption, 1, InStr(1, c_caption, ControlChars.Quote) - 1))
                                 Case "NULL" : Channel(c_counter).m_Action = ACTION_TYPE.NULL
                                 Case "ADD" : Channel(c_counter).m_Action = ACTION_TYPE.ADD
                                 Case "REPLACE" : Channel(c_counter).m_Action = ACTION_TYPE.REPLACE
