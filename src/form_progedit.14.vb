@@ -24,7 +24,7 @@ Partial Public Class form_progedit
         Dim sat_name As String
         Dim in_header, in_sat, in_transponder As Boolean
 
-        Dim ht_enter1 As String
+        Dim sdx_name As String
 
         ' Call select file 
         dialogReturnValue = ImportFileDialog.ShowDialog()
@@ -696,10 +696,10 @@ Partial Public Class form_progedit
                     Next
 
                     '===============================================
-                    ht_enter1 = RTrim(Mid(c_caption, 44, 8) + Mid(c_caption, 116, 56))
+                    sdx_name = RTrim(Mid(c_caption, 44, 8) + Mid(c_caption, 116, 56))
                     ' Columns 44 to 51 plus 116 to 171 give at most 8 + 56 = 64 characters, so the
                     ' null padding count never goes negative.
-                    Channel(c_counter).m_Caption = RTrim(ht_enter1) + New String(ControlChars.NullChar, 64 - Len(RTrim(ht_enter1)))
+                    Channel(c_counter).m_Caption = RTrim(sdx_name) + New String(ControlChars.NullChar, 64 - Len(RTrim(sdx_name)))
                     '===============================================
                     Channel(c_counter).m_ProviderLabel = RTrim(Mid(c_caption, 172, 32)) + New String(ControlChars.NullChar, 32 - Len(RTrim(Mid(c_caption, 172, 32))))
                     ' The channel number is the list index, so appended channels continue the
@@ -724,7 +724,7 @@ Partial Public Class form_progedit
                     Channel(c_counter).m_PMT_PID = Convert.ToUInt16(Str2Int(Mid(c_caption, 236, 4)))
                     Channel(c_counter).m_Qam = Convert.ToUInt32(2)
                     Channel(c_counter).m_ID.m_SatPosition = Convert.ToUInt16(Str2Int(Mid(c_caption, 52, 4)))
-                    Channel(c_counter).m_ServiceLabel = RTrim(Mid(ht_enter1, 1, 32)) + New String(ControlChars.NullChar, 32 - Len(RTrim(Mid(ht_enter1, 1, 32))))
+                    Channel(c_counter).m_ServiceLabel = RTrim(Mid(sdx_name, 1, 32)) + New String(ControlChars.NullChar, 32 - Len(RTrim(Mid(sdx_name, 1, 32))))
                     Channel(c_counter).m_ID.m_SID = Convert.ToUInt32(Str2Int(Mid(c_caption, 88, 5)))
                     ' The symbol rate is given in thousands, so appending "000" turns 27500 into
                     ' 27500000.
