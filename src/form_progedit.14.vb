@@ -675,7 +675,7 @@ Partial Public Class form_progedit
                 '  16394  SAT.Rai-1 DIG11361 H  27500 ID=801 C=41 SID=4304 OID=0001           PID=0000 TID=F080 NID=0000 S=08 SYSTEM=1 AUDIO=0000 VIDEO=0000 TXT=0000 PCR=0000
                 '-----------------------------------------------------------------------------------------------
                 Dim reader As New System.IO.StreamReader(fp, System.Text.Encoding.Default)
-                Dim last_tid As String
+                Dim last_satpos As String
                 Dim position_diseqc As Short 'start with primary-satellite 
                 ReDim Preserve Channel(0 To 100000)
                 While reader.Peek <> -1
@@ -708,13 +708,13 @@ Partial Public Class form_progedit
                     Channel(c_counter).m_ECM_PID = Convert.ToUInt16(0)
                     Channel(c_counter).m_ID.m_Freq = Convert.ToInt32(Str2Int(Mid(c_caption, 34, 9)))
 
-                    ' last_tid starts as Nothing, which VB compares equal to "". The padded field
+                    ' last_satpos starts as Nothing, which VB compares equal to "". The padded field
                     ' is never empty, so the first line always counts as a change and gets LNB 0.
                     ' Each later change in columns 52 to 55 moves the following lines to the next
                     ' LNB.
-                    If Mid(c_caption, 52, 4) <> last_tid Then
+                    If Mid(c_caption, 52, 4) <> last_satpos Then
                         position_diseqc += 1
-                        last_tid = Mid(c_caption, 52, 4)
+                        last_satpos = Mid(c_caption, 52, 4)
                     End If
                     Channel(c_counter).m_ID.m_LNB = Convert.ToUInt16(position_diseqc - 1)
                     Channel(c_counter).m_NetworkName = RTrim(Mid(c_caption, 204, 32)) + New String(ControlChars.NullChar, 32 - Len(RTrim(Mid(c_caption, 204, 32))))
