@@ -19,7 +19,7 @@ Partial Public Class form_progedit
         Dim c_ServiceLabel As String
         Dim diseqc, inversion As Short
         Dim ts_id, onid, TempInt, Freq, Symbol_Rate As Integer
-        Dim fecinner, Service_ID, sat_id As Short
+        Dim fecinner, service_type_code, sat_id As Short
         Dim Polarization As Integer
         Dim sat_name As String
         Dim in_header, in_sat, in_transponder As Boolean
@@ -871,13 +871,13 @@ Partial Public Class form_progedit
 
                         'service_type enum find!
                         c_caption = Mid(c_caption, InStr(1, LCase(c_caption), " service_type=" + ControlChars.Quote) + 15, Len(c_caption))
-                        Service_ID = Convert.ToInt32(Mid(c_caption, 1, InStr(1, c_caption, ControlChars.Quote) - 1), 16)
+                        service_type_code = Convert.ToInt32(Mid(c_caption, 1, InStr(1, c_caption, ControlChars.Quote) - 1), 16)
 
                         ' The caption is cut or padded the same way to 64 characters.
                         Channel(c_counter).m_Caption = Mid(c_ServiceLabel + New String(ControlChars.NullChar, 64), 1, 64)
 
                         Channel(c_counter).m_ID.m_SID = Convert.ToUInt32(TempInt)
-                        Channel(c_counter).m_Service_Type = Convert.ToInt16(Service_ID)
+                        Channel(c_counter).m_Service_Type = Convert.ToInt16(service_type_code)
                         do_check_ServiceStatus(False, True, False, c_counter)
 
                         If c_counter Mod 500 = 0 Then
