@@ -215,31 +215,31 @@ Partial Public Class form_progedit
                     ReDim Channel(c_counter).m_LngStreams(0 To 40)
                     ' Each of the 40 stream slots takes 12 bytes (type, subtype, 4-byte language,
                     ' page, magazine and PID), 480 bytes in total.
-                    For MAX_NUM_SUB_STREAMS As Integer = 0 To 39
+                    For stream_index As Integer = 0 To 39
                         fp.Read(BytesDummy, 0, 1)
                         l = l + 1
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_StreamType = Convert.ToChar(BytesDummy(0))
+                        Channel(c_counter).m_LngStreams(stream_index).m_StreamType = Convert.ToChar(BytesDummy(0))
                         fp.Read(BytesDummy, 0, 1)
                         l = l + 1
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_SubType = BytesDummy(0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_SubType = BytesDummy(0)
                         fp.Read(bytes, 0, 4)
                         l = l + 4
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_Language = (UnicodeLib.GetString(bytes, 0, 4))
+                        Channel(c_counter).m_LngStreams(stream_index).m_Language = (UnicodeLib.GetString(bytes, 0, 4))
                         ReDim BytesDummy(3)
                         fp.Read(BytesDummy, 0, 2)
                         l = l + 2
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_compostion_page_id_PageNumber = BitConverter.ToInt16(BytesDummy, 0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_compostion_page_id_PageNumber = BitConverter.ToInt16(BytesDummy, 0)
                         fp.Read(BytesDummy, 0, 2)
                         l = l + 2
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_ancillary_page_id_MagazineNumber = BitConverter.ToInt16(BytesDummy, 0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_ancillary_page_id_MagazineNumber = BitConverter.ToInt16(BytesDummy, 0)
                         fp.Read(BytesDummy, 0, 2)
                         l = l + 2
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_Pid = BitConverter.ToInt16(BytesDummy, 0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_Pid = BitConverter.ToInt16(BytesDummy, 0)
 
                         ' BytesDummy still holds this stream's PID. It also becomes m_AC3_PID when
                         ' the second character of the language is "3", and the last such stream
                         ' wins.
-                        If Mid(Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_Language, 2, 1) = "3" Then
+                        If Mid(Channel(c_counter).m_LngStreams(stream_index).m_Language, 2, 1) = "3" Then
                             Channel(c_counter).m_AC3_PID = BitConverter.ToUInt16(BytesDummy, 0)
                         End If
                     Next
@@ -686,13 +686,13 @@ Partial Public Class form_progedit
 
                     c_counter = c_counter + 1
                     ReDim Channel(c_counter).m_LngStreams(0 To 40)
-                    For MAX_NUM_SUB_STREAMS As Integer = 0 To 39
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_ancillary_page_id_MagazineNumber = Convert.ToInt16(0)
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_compostion_page_id_PageNumber = Convert.ToInt16(0)
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_SubType = Convert.ToByte(0)
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_Pid = Convert.ToInt16(0)
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_StreamType = ChrW(1)
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_Language = UnicodeLib.GetString(UTF8Lib.GetBytes("" & New String(ControlChars.NullChar, 4 - Len(""))))
+                    For stream_index As Integer = 0 To 39
+                        Channel(c_counter).m_LngStreams(stream_index).m_ancillary_page_id_MagazineNumber = Convert.ToInt16(0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_compostion_page_id_PageNumber = Convert.ToInt16(0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_SubType = Convert.ToByte(0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_Pid = Convert.ToInt16(0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_StreamType = ChrW(1)
+                        Channel(c_counter).m_LngStreams(stream_index).m_Language = UnicodeLib.GetString(UTF8Lib.GetBytes("" & New String(ControlChars.NullChar, 4 - Len(""))))
                     Next
 
                     '===============================================
