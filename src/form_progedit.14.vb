@@ -837,14 +837,14 @@ Partial Public Class form_progedit
                         Channel(c_counter).m_LngStreams(0).m_Language = UnicodeLib.GetString(UTF8Lib.GetBytes(" " + New String(ControlChars.NullChar, 4 - Len(" ")))) 'Channel #29
                         ' These values come from the last <sat> and <transponder> lines read.
                         Channel(c_counter).m_ID.m_SatPosition = Convert.ToUInt16(sat_id)
-                        Channel(c_counter).m_FEC = Convert.ToInt16(fecinner)
-                        Channel(c_counter).m_ID.m_Freq = Convert.ToInt32(Freq)
+                        Channel(c_counter).m_FEC = fecinner
+                        Channel(c_counter).m_ID.m_Freq = Freq
                         Channel(c_counter).m_ID.m_LNB = Convert.ToUInt16(diseqc)
                         ' The satellite name is cut or padded to 32 characters with nulls.
                         Channel(c_counter).m_NetworkName = Mid(sat_name + New String(ControlChars.NullChar, 32), 1, 32) 'Channel #43
                         Channel(c_counter).m_ID.m_NID = Convert.ToUInt32(onid)
-                        Channel(c_counter).m_Polar = Convert.ToInt32(Polarization)
-                        Channel(c_counter).m_SybleRate = Convert.ToInt32(Symbol_Rate)
+                        Channel(c_counter).m_Polar = Polarization
+                        Channel(c_counter).m_SybleRate = Symbol_Rate
                         Channel(c_counter).m_ID.m_TID = Convert.ToUInt32(ts_id)
 
                         ' Input #1 SID
@@ -877,7 +877,7 @@ Partial Public Class form_progedit
                         Channel(c_counter).m_Caption = Mid(c_ServiceLabel + New String(ControlChars.NullChar, 64), 1, 64)
 
                         Channel(c_counter).m_ID.m_SID = Convert.ToUInt32(TempInt)
-                        Channel(c_counter).m_Service_Type = Convert.ToInt16(service_type_code)
+                        Channel(c_counter).m_Service_Type = service_type_code
                         do_check_ServiceStatus(False, True, False, c_counter)
 
                         If c_counter Mod 500 = 0 Then
@@ -970,10 +970,10 @@ Partial Public Class form_progedit
         Next
         ' Length = header size + item count × struct size of entry 1. For example, 100 items of
         ' 888 bytes add 88800 to the header size.
-        Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize)))
+        Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize))
 
         iID = Convert.ToInt32(Header.m_ID)
-        l_ID.Text = "ID:" + Hex(iID).ToString
+        l_ID.Text = "ID:" + Hex(iID)
         If iID <> &H22DFBC3B Then
             l_ID.ForeColor = System.Drawing.Color.Red
         Else

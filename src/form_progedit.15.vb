@@ -56,7 +56,7 @@ Partial Public Class form_progedit
                 ' The file length is the header size plus one record size per channel. For
                 ' example, a 12 byte header with 500 records of 886 bytes gives 12 + 443000 =
                 ' 443012. The product is Int32 arithmetic and throws on overflow.
-                Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize)))
+                Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize))
                 l_fileposition.Text = "/ " & Convert.ToString(Header.m_FileLength)
                 l_fileposition.Refresh()
                 l_structure.Text = item
@@ -66,7 +66,7 @@ Partial Public Class form_progedit
                 For i = 1 To Convert.ToInt32(Header.m_ItemCount)
                     Channel(i).m_StructSize = Convert.ToInt16(item)
                 Next
-                Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize)))
+                Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize))
                 l_fileposition.Text = "/ " & Convert.ToString(Header.m_FileLength)
                 l_fileposition.Refresh()
                 l_structure.Text = item
@@ -209,7 +209,7 @@ Partial Public Class form_progedit
             ' deletions have shrunk the count below i.
             For i = 1 To Convert.ToInt32(Header.m_ItemCount)
                 If i > Convert.ToInt32(Header.m_ItemCount) Then Exit For
-                If Convert.ToString(Channel(i).m_Caption) = "MARKED FOR DELETED" Then
+                If Channel(i).m_Caption = "MARKED FOR DELETED" Then
                     count = Convert.ToInt32(Header.m_ItemCount)
                     If i < count Then
                         ' This shifts the records after i down by one slot. For example, with
@@ -229,7 +229,7 @@ Partial Public Class form_progedit
                     Header.m_ItemCount = Convert.ToUInt32(count)
                     If count > 0 Then
                         ' With no records left, the file is only the header.
-                        Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (count * Convert.ToInt32(Channel(1).m_StructSize)))
+                        Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (count * Channel(1).m_StructSize))
                     Else
                         Header.m_FileLength = Convert.ToUInt32(empty_HeaderSize)
                     End If
