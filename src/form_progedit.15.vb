@@ -15,26 +15,26 @@ Partial Public Class form_progedit
     Private Sub l_structure_changer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles l_structure_changer.Click
         On Error Resume Next
         Dim i As Int32
-        Dim caseSelect As String
+        Dim active_structure_line As String
         ' An error in this condition, such as Channel having no element 1, resumes at the next
         ' statement inside the block, so Err.Number tells a readable first record from a missing
         ' one.
         If Int(Channel(1).m_StructSize) > 0 Then
             If Err.Number = 0 Then
                 l_structure.Text = Channel(1).m_StructSize.ToString
-                caseSelect = "Channel Structure -> " & l_structure.Text & " <- is active" & Chr(10)
+                active_structure_line = "Channel Structure -> " & l_structure.Text & " <- is active" & Chr(10)
             Else
-                caseSelect = "Channel Structure -> " & Str(empty_m_StructSize) & " <- is active" & Chr(10)
+                active_structure_line = "Channel Structure -> " & Str(empty_m_StructSize) & " <- is active" & Chr(10)
             End If
         Else
-            caseSelect = "Channel Structure -> " & Str(empty_m_StructSize) & " <- is active" & Chr(10)
+            active_structure_line = "Channel Structure -> " & Str(empty_m_StructSize) & " <- is active" & Chr(10)
         End If
         Dim item As String = InputBox( _
             Chr(10) & "863 for ProgDVB 4.53 - 4.56" & Chr(10) & _
             "868 for ProgDVB 4.56 - 4.69" & Chr(10) & _
              "876 for ProgDVB 4.70 - 4.82" & Chr(10) & _
              "886 for ProgDVB 4.83 - 5.xx" & Chr(10) & _
-             caseSelect & "Please input the new structure setting:", _
+             active_structure_line & "Please input the new structure setting:", _
              "ProgEdit - Structure Changer for channellist", l_structure.Text)
         ' An empty result, which is also what Cancel returns, leaves every record unchanged.
         If item = "" Then Exit Sub
