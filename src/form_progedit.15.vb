@@ -330,21 +330,21 @@ Partial Public Class form_progedit
 
     Private Sub bt_Modify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_Modify.Click
         stat_busy()
-        Dim cm2s As Boolean
+        Dim auto_chnum As Boolean
         Dim focused As Int32 = listview_channel.FocusedItem.Index
         ' The AutoCh# label, when enabled, tells PutSelectedItems2Fields to renumber channels.
         If l_channel.Text = "AutoCh#" And l_channel.Enabled = True Then
-            cm2s = True
+            auto_chnum = True
         End If
-        Dim cm4mgl As Int32
+        Dim cap2service_mode As Int32
         ' The label text selects how caption and service name are copied: 0 off, 1 caption to
         ' service, 2 service to caption. Any other text leaves 0.
         If l_cap2service.Text = "Capt./Serv. off" Then
-            cm4mgl = 0
+            cap2service_mode = 0
         ElseIf l_cap2service.Text = "Capt. >>> Serv." Then
-            cm4mgl = 1
+            cap2service_mode = 1
         ElseIf l_cap2service.Text = "Capt. <<< Serv." Then
-            cm4mgl = 2
+            cap2service_mode = 2
         End If
         listview_channel.Hide()
         GroupBox_ChannelProperties.Hide()
@@ -352,7 +352,7 @@ Partial Public Class form_progedit
             Dim k As Int32
             For k = 0 To listview_channel.SelectedItems.Count - 1
                 ' k is the position within SelectedItems, not a Channel index.
-                PutSelectedItems2Fields(k, cm2s, cm4mgl)
+                PutSelectedItems2Fields(k, auto_chnum, cap2service_mode)
                 nothing_has_been_changed = False
             Next
             channellisttree_OK4loading = False
