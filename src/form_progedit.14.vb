@@ -17,16 +17,14 @@ Partial Public Class form_progedit
         Dim fp As FileStream
         Dim dialogReturnValue As Object
         Dim c_ServiceLabel As String
-        Dim cmp_diseqc, diseqc, inversion As Short
+        Dim diseqc, inversion As Short
         Dim ts_id, onid, TempInt, Freq, Symbol_Rate As Integer
-        Dim fecinner, Service_ID, sat_id As Short
+        Dim fecinner, service_type_code, sat_id As Short
         Dim Polarization As Integer
         Dim sat_name As String
-        Dim XMLWorkaround As Object
         Dim in_header, in_sat, in_transponder As Boolean
 
-        Dim ht_enter1 As String
-        Dim No As String
+        Dim sdx_name As String
 
         ' Call select file 
         dialogReturnValue = ImportFileDialog.ShowDialog()
@@ -217,31 +215,31 @@ Partial Public Class form_progedit
                     ReDim Channel(c_counter).m_LngStreams(0 To 40)
                     ' Each of the 40 stream slots takes 12 bytes (type, subtype, 4-byte language,
                     ' page, magazine and PID), 480 bytes in total.
-                    For MAX_NUM_SUB_STREAMS As Integer = 0 To 39
+                    For stream_index As Integer = 0 To 39
                         fp.Read(BytesDummy, 0, 1)
                         l = l + 1
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_StreamType = Convert.ToChar(BytesDummy(0))
+                        Channel(c_counter).m_LngStreams(stream_index).m_StreamType = Convert.ToChar(BytesDummy(0))
                         fp.Read(BytesDummy, 0, 1)
                         l = l + 1
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_SubType = BytesDummy(0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_SubType = BytesDummy(0)
                         fp.Read(bytes, 0, 4)
                         l = l + 4
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_Language = (UnicodeLib.GetString(bytes, 0, 4))
+                        Channel(c_counter).m_LngStreams(stream_index).m_Language = (UnicodeLib.GetString(bytes, 0, 4))
                         ReDim BytesDummy(3)
                         fp.Read(BytesDummy, 0, 2)
                         l = l + 2
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_compostion_page_id_PageNumber = BitConverter.ToInt16(BytesDummy, 0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_compostion_page_id_PageNumber = BitConverter.ToInt16(BytesDummy, 0)
                         fp.Read(BytesDummy, 0, 2)
                         l = l + 2
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_ancillary_page_id_MagazineNumber = BitConverter.ToInt16(BytesDummy, 0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_ancillary_page_id_MagazineNumber = BitConverter.ToInt16(BytesDummy, 0)
                         fp.Read(BytesDummy, 0, 2)
                         l = l + 2
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_Pid = BitConverter.ToInt16(BytesDummy, 0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_Pid = BitConverter.ToInt16(BytesDummy, 0)
 
                         ' BytesDummy still holds this stream's PID. It also becomes m_AC3_PID when
                         ' the second character of the language is "3", and the last such stream
                         ' wins.
-                        If Mid(Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_Language, 2, 1) = "3" Then
+                        If Mid(Channel(c_counter).m_LngStreams(stream_index).m_Language, 2, 1) = "3" Then
                             Channel(c_counter).m_AC3_PID = BitConverter.ToUInt16(BytesDummy, 0)
                         End If
                     Next
@@ -677,32 +675,31 @@ Partial Public Class form_progedit
                 '  16394  SAT.Rai-1 DIG11361 H  27500 ID=801 C=41 SID=4304 OID=0001           PID=0000 TID=F080 NID=0000 S=08 SYSTEM=1 AUDIO=0000 VIDEO=0000 TXT=0000 PCR=0000
                 '-----------------------------------------------------------------------------------------------
                 Dim reader As New System.IO.StreamReader(fp, System.Text.Encoding.Default)
-                Dim last_tid As String
+                Dim last_satpos As String
                 Dim position_diseqc As Short 'start with primary-satellite 
                 ReDim Preserve Channel(0 To 100000)
                 While reader.Peek <> -1
                     c_caption = reader.ReadLine()
-                    cmp_diseqc = Convert.ToInt16(Str2Int(Mid(c_caption, 9, 2)))
 
                     'dreambox neutrino sources...
                     c_caption = c_caption + "                                                                                                                                                                                                                                              "
 
                     c_counter = c_counter + 1
                     ReDim Channel(c_counter).m_LngStreams(0 To 40)
-                    For MAX_NUM_SUB_STREAMS As Integer = 0 To 39
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_ancillary_page_id_MagazineNumber = Convert.ToInt16(0)
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_compostion_page_id_PageNumber = Convert.ToInt16(0)
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_SubType = Convert.ToByte(0)
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_Pid = Convert.ToInt16(0)
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_StreamType = ChrW(1)
-                        Channel(c_counter).m_LngStreams(MAX_NUM_SUB_STREAMS).m_Language = UnicodeLib.GetString(UTF8Lib.GetBytes("" & New String(ControlChars.NullChar, 4 - Len(""))))
+                    For stream_index As Integer = 0 To 39
+                        Channel(c_counter).m_LngStreams(stream_index).m_ancillary_page_id_MagazineNumber = Convert.ToInt16(0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_compostion_page_id_PageNumber = Convert.ToInt16(0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_SubType = Convert.ToByte(0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_Pid = Convert.ToInt16(0)
+                        Channel(c_counter).m_LngStreams(stream_index).m_StreamType = ChrW(1)
+                        Channel(c_counter).m_LngStreams(stream_index).m_Language = UnicodeLib.GetString(UTF8Lib.GetBytes("" & New String(ControlChars.NullChar, 4 - Len(""))))
                     Next
 
                     '===============================================
-                    ht_enter1 = RTrim(Mid(c_caption, 44, 8) + Mid(c_caption, 116, 56))
+                    sdx_name = RTrim(Mid(c_caption, 44, 8) + Mid(c_caption, 116, 56))
                     ' Columns 44 to 51 plus 116 to 171 give at most 8 + 56 = 64 characters, so the
                     ' null padding count never goes negative.
-                    Channel(c_counter).m_Caption = RTrim(ht_enter1) + New String(ControlChars.NullChar, 64 - Len(RTrim(ht_enter1)))
+                    Channel(c_counter).m_Caption = RTrim(sdx_name) + New String(ControlChars.NullChar, 64 - Len(RTrim(sdx_name)))
                     '===============================================
                     Channel(c_counter).m_ProviderLabel = RTrim(Mid(c_caption, 172, 32)) + New String(ControlChars.NullChar, 32 - Len(RTrim(Mid(c_caption, 172, 32))))
                     ' The channel number is the list index, so appended channels continue the
@@ -711,13 +708,13 @@ Partial Public Class form_progedit
                     Channel(c_counter).m_ECM_PID = Convert.ToUInt16(0)
                     Channel(c_counter).m_ID.m_Freq = Convert.ToInt32(Str2Int(Mid(c_caption, 34, 9)))
 
-                    ' last_tid starts as Nothing, which VB compares equal to "". The padded field
+                    ' last_satpos starts as Nothing, which VB compares equal to "". The padded field
                     ' is never empty, so the first line always counts as a change and gets LNB 0.
                     ' Each later change in columns 52 to 55 moves the following lines to the next
                     ' LNB.
-                    If Mid(c_caption, 52, 4) <> last_tid Then
+                    If Mid(c_caption, 52, 4) <> last_satpos Then
                         position_diseqc += 1
-                        last_tid = Mid(c_caption, 52, 4)
+                        last_satpos = Mid(c_caption, 52, 4)
                     End If
                     Channel(c_counter).m_ID.m_LNB = Convert.ToUInt16(position_diseqc - 1)
                     Channel(c_counter).m_NetworkName = RTrim(Mid(c_caption, 204, 32)) + New String(ControlChars.NullChar, 32 - Len(RTrim(Mid(c_caption, 204, 32))))
@@ -727,7 +724,7 @@ Partial Public Class form_progedit
                     Channel(c_counter).m_PMT_PID = Convert.ToUInt16(Str2Int(Mid(c_caption, 236, 4)))
                     Channel(c_counter).m_Qam = Convert.ToUInt32(2)
                     Channel(c_counter).m_ID.m_SatPosition = Convert.ToUInt16(Str2Int(Mid(c_caption, 52, 4)))
-                    Channel(c_counter).m_ServiceLabel = RTrim(Mid(ht_enter1, 1, 32)) + New String(ControlChars.NullChar, 32 - Len(RTrim(Mid(ht_enter1, 1, 32))))
+                    Channel(c_counter).m_ServiceLabel = RTrim(Mid(sdx_name, 1, 32)) + New String(ControlChars.NullChar, 32 - Len(RTrim(Mid(sdx_name, 1, 32))))
                     Channel(c_counter).m_ID.m_SID = Convert.ToUInt32(Str2Int(Mid(c_caption, 88, 5)))
                     ' The symbol rate is given in thousands, so appending "000" turns 27500 into
                     ' 27500000.
@@ -738,9 +735,7 @@ Partial Public Class form_progedit
 
                     ' Column 29 holds the service letter: T is television, R and D are radio, and
                     ' anything else is reserved.
-                    No = Mid(c_caption, 29, 1)
-
-                    Select Case (No)
+                    Select Case (Mid(c_caption, 29, 1))
                         Case "T" : Channel(c_counter).m_Service_Type = SERVICE_TYPE.DIGITAL_TELEVISION_SERVICE
                         Case "R" : Channel(c_counter).m_Service_Type = SERVICE_TYPE.DIGITAL_RADIO_SOUND_SERVICE
                         Case "D" : Channel(c_counter).m_Service_Type = SERVICE_TYPE.DIGITAL_RADIO_SOUND_SERVICE
@@ -793,7 +788,6 @@ Partial Public Class form_progedit
 
                 While reader.Peek <> -1
                     c_caption = reader.ReadLine
-                    XMLWorkaround = c_caption 'only workaround for the header-check
 
                     ' remove tabs from the line
                     c_caption = Replace(c_caption, vbTab, " ")
@@ -843,14 +837,14 @@ Partial Public Class form_progedit
                         Channel(c_counter).m_LngStreams(0).m_Language = UnicodeLib.GetString(UTF8Lib.GetBytes(" " + New String(ControlChars.NullChar, 4 - Len(" ")))) 'Channel #29
                         ' These values come from the last <sat> and <transponder> lines read.
                         Channel(c_counter).m_ID.m_SatPosition = Convert.ToUInt16(sat_id)
-                        Channel(c_counter).m_FEC = Convert.ToInt16(fecinner)
-                        Channel(c_counter).m_ID.m_Freq = Convert.ToInt32(Freq)
+                        Channel(c_counter).m_FEC = fecinner
+                        Channel(c_counter).m_ID.m_Freq = Freq
                         Channel(c_counter).m_ID.m_LNB = Convert.ToUInt16(diseqc)
                         ' The satellite name is cut or padded to 32 characters with nulls.
                         Channel(c_counter).m_NetworkName = Mid(sat_name + New String(ControlChars.NullChar, 32), 1, 32) 'Channel #43
                         Channel(c_counter).m_ID.m_NID = Convert.ToUInt32(onid)
-                        Channel(c_counter).m_Polar = Convert.ToInt32(Polarization)
-                        Channel(c_counter).m_SybleRate = Convert.ToInt32(Symbol_Rate)
+                        Channel(c_counter).m_Polar = Polarization
+                        Channel(c_counter).m_SybleRate = Symbol_Rate
                         Channel(c_counter).m_ID.m_TID = Convert.ToUInt32(ts_id)
 
                         ' Input #1 SID
@@ -861,9 +855,7 @@ Partial Public Class form_progedit
                         ' Input Action NULL, Add, Replace, Remove to action-Enum
                         If InStr(1, LCase(c_caption), " action=") > 0 Then
                             c_caption = Mid(c_caption, InStr(1, LCase(c_caption), " action=" + ControlChars.Quote) + 9, Len(c_caption))
-                            Dim TempChar As String
-                            TempChar = UCase(Mid(c_caption, 1, InStr(1, c_caption, ControlChars.Quote) - 1))
-                            Select Case TempChar.ToString
+                            Select Case UCase(Mid(c_caption, 1, InStr(1, c_caption, ControlChars.Quote) - 1))
                                 Case "NULL" : Channel(c_counter).m_Action = ACTION_TYPE.NULL
                                 Case "ADD" : Channel(c_counter).m_Action = ACTION_TYPE.ADD
                                 Case "REPLACE" : Channel(c_counter).m_Action = ACTION_TYPE.REPLACE
@@ -879,13 +871,13 @@ Partial Public Class form_progedit
 
                         'service_type enum find!
                         c_caption = Mid(c_caption, InStr(1, LCase(c_caption), " service_type=" + ControlChars.Quote) + 15, Len(c_caption))
-                        Service_ID = Convert.ToInt32(Mid(c_caption, 1, InStr(1, c_caption, ControlChars.Quote) - 1), 16)
+                        service_type_code = Convert.ToInt32(Mid(c_caption, 1, InStr(1, c_caption, ControlChars.Quote) - 1), 16)
 
                         ' The caption is cut or padded the same way to 64 characters.
                         Channel(c_counter).m_Caption = Mid(c_ServiceLabel + New String(ControlChars.NullChar, 64), 1, 64)
 
                         Channel(c_counter).m_ID.m_SID = Convert.ToUInt32(TempInt)
-                        Channel(c_counter).m_Service_Type = Convert.ToInt16(Service_ID)
+                        Channel(c_counter).m_Service_Type = service_type_code
                         do_check_ServiceStatus(False, True, False, c_counter)
 
                         If c_counter Mod 500 = 0 Then
@@ -978,10 +970,10 @@ Partial Public Class form_progedit
         Next
         ' Length = header size + item count × struct size of entry 1. For example, 100 items of
         ' 888 bytes add 88800 to the header size.
-        Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize)))
+        Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize))
 
         iID = Convert.ToInt32(Header.m_ID)
-        l_ID.Text = "ID:" + Hex(iID).ToString
+        l_ID.Text = "ID:" + Hex(iID)
         If iID <> &H22DFBC3B Then
             l_ID.ForeColor = System.Drawing.Color.Red
         Else

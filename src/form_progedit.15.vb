@@ -15,26 +15,26 @@ Partial Public Class form_progedit
     Private Sub l_structure_changer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles l_structure_changer.Click
         On Error Resume Next
         Dim i As Int32
-        Dim caseSelect As String
+        Dim active_structure_line As String
         ' An error in this condition, such as Channel having no element 1, resumes at the next
         ' statement inside the block, so Err.Number tells a readable first record from a missing
         ' one.
         If Int(Channel(1).m_StructSize) > 0 Then
             If Err.Number = 0 Then
                 l_structure.Text = Channel(1).m_StructSize.ToString
-                caseSelect = "Channel Structure -> " & l_structure.Text & " <- is active" & Chr(10)
+                active_structure_line = "Channel Structure -> " & l_structure.Text & " <- is active" & Chr(10)
             Else
-                caseSelect = "Channel Structure -> " & Str(empty_m_StructSize) & " <- is active" & Chr(10)
+                active_structure_line = "Channel Structure -> " & Str(empty_m_StructSize) & " <- is active" & Chr(10)
             End If
         Else
-            caseSelect = "Channel Structure -> " & Str(empty_m_StructSize) & " <- is active" & Chr(10)
+            active_structure_line = "Channel Structure -> " & Str(empty_m_StructSize) & " <- is active" & Chr(10)
         End If
         Dim item As String = InputBox( _
             Chr(10) & "863 for ProgDVB 4.53 - 4.56" & Chr(10) & _
             "868 for ProgDVB 4.56 - 4.69" & Chr(10) & _
              "876 for ProgDVB 4.70 - 4.82" & Chr(10) & _
              "886 for ProgDVB 4.83 - 5.xx" & Chr(10) & _
-             caseSelect & "Please input the new structure setting:", _
+             active_structure_line & "Please input the new structure setting:", _
              "ProgEdit - Structure Changer for channellist", l_structure.Text)
         ' An empty result, which is also what Cancel returns, leaves every record unchanged.
         If item = "" Then Exit Sub
@@ -56,7 +56,7 @@ Partial Public Class form_progedit
                 ' The file length is the header size plus one record size per channel. For
                 ' example, a 12 byte header with 500 records of 886 bytes gives 12 + 443000 =
                 ' 443012. The product is Int32 arithmetic and throws on overflow.
-                Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize)))
+                Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize))
                 l_fileposition.Text = "/ " & Convert.ToString(Header.m_FileLength)
                 l_fileposition.Refresh()
                 l_structure.Text = item
@@ -66,7 +66,7 @@ Partial Public Class form_progedit
                 For i = 1 To Convert.ToInt32(Header.m_ItemCount)
                     Channel(i).m_StructSize = Convert.ToInt16(item)
                 Next
-                Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize)))
+                Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize))
                 l_fileposition.Text = "/ " & Convert.ToString(Header.m_FileLength)
                 l_fileposition.Refresh()
                 l_structure.Text = item
@@ -209,7 +209,7 @@ Partial Public Class form_progedit
             ' deletions have shrunk the count below i.
             For i = 1 To Convert.ToInt32(Header.m_ItemCount)
                 If i > Convert.ToInt32(Header.m_ItemCount) Then Exit For
-                If Convert.ToString(Channel(i).m_Caption) = "MARKED FOR DELETED" Then
+                If Channel(i).m_Caption = "MARKED FOR DELETED" Then
                     count = Convert.ToInt32(Header.m_ItemCount)
                     If i < count Then
                         ' This shifts the records after i down by one slot. For example, with
@@ -229,7 +229,7 @@ Partial Public Class form_progedit
                     Header.m_ItemCount = Convert.ToUInt32(count)
                     If count > 0 Then
                         ' With no records left, the file is only the header.
-                        Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (count * Convert.ToInt32(Channel(1).m_StructSize)))
+                        Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + (count * Channel(1).m_StructSize))
                     Else
                         Header.m_FileLength = Convert.ToUInt32(empty_HeaderSize)
                     End If
@@ -330,21 +330,21 @@ Partial Public Class form_progedit
 
     Private Sub bt_Modify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_Modify.Click
         stat_busy()
-        Dim cm2s As Boolean
+        Dim auto_chnum As Boolean
         Dim focused As Int32 = listview_channel.FocusedItem.Index
         ' The AutoCh# label, when enabled, tells PutSelectedItems2Fields to renumber channels.
         If l_channel.Text = "AutoCh#" And l_channel.Enabled = True Then
-            cm2s = True
+            auto_chnum = True
         End If
-        Dim cm4mgl As Int32
+        Dim cap2service_mode As Int32
         ' The label text selects how caption and service name are copied: 0 off, 1 caption to
         ' service, 2 service to caption. Any other text leaves 0.
         If l_cap2service.Text = "Capt./Serv. off" Then
-            cm4mgl = 0
+            cap2service_mode = 0
         ElseIf l_cap2service.Text = "Capt. >>> Serv." Then
-            cm4mgl = 1
+            cap2service_mode = 1
         ElseIf l_cap2service.Text = "Capt. <<< Serv." Then
-            cm4mgl = 2
+            cap2service_mode = 2
         End If
         listview_channel.Hide()
         GroupBox_ChannelProperties.Hide()
@@ -352,7 +352,7 @@ Partial Public Class form_progedit
             Dim k As Int32
             For k = 0 To listview_channel.SelectedItems.Count - 1
                 ' k is the position within SelectedItems, not a Channel index.
-                PutSelectedItems2Fields(k, cm2s, cm4mgl)
+                PutSelectedItems2Fields(k, auto_chnum, cap2service_mode)
                 nothing_has_been_changed = False
             Next
             channellisttree_OK4loading = False
