@@ -234,7 +234,7 @@ Partial Public Class form_progedit
     ''' </summary>
     Public Sub DisplayTree_Tree(ByVal Sort_Update As Boolean)
         Dim f1, f2, fi As Integer
-        Dim ss1 As String
+        Dim node_text As String
         ' Count all nodes, subtrees included, before clearing, so focus is only moved when a tree
         ' was already shown.
         ind_tree = TreeView_ChannelTree.GetNodeCount(True)
@@ -248,7 +248,7 @@ Partial Public Class form_progedit
             For f1 = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
                 TreeView_ChannelTree.Nodes(0).Nodes.Add(New TreeNode(ChannelTree(f1).m_Caption))
                 For f2 = 1 To Convert.ToInt32(ChannelTree(f1).m_ChannelsCount)
-                    ss1 = ""
+                    node_text = ""
                     ' FilterItemList must reach index 1 even when the filter count is zero,
                     ' because each match below writes slot 1.
                     If Convert.ToInt16(HeaderTree.m_FilterItemCount) = 0 Then
@@ -265,7 +265,7 @@ Partial Public Class form_progedit
                                     Convert.ToInt32(Channel(fi).m_ID.m_TID) = Convert.ToInt32(ChannelTree(f1).m_ChannelsInTree(f2).m_TID) And _
                                     Convert.ToInt32(Channel(fi).m_ID.m_NID) = Convert.ToInt32(ChannelTree(f1).m_ChannelsInTree(f2).m_NID) Then
                             Channel(fi).m_ChInTree = "Yes"
-                            ss1 = Channel(fi).m_Caption
+                            node_text = Channel(fi).m_Caption
                             ChannelTree(f1).m_ChannelsInTree(f2).m_ChannelNameInTree = Channel(fi).m_Caption
                             ' Only slot 1 is written, so it ends up holding the device data of the
                             ' last matched channel.
@@ -294,10 +294,10 @@ Partial Public Class form_progedit
                             ChannelTree(f1).m_StructSizePerChannel = empty_m_StructSize_TreePerChannel
                         End If
                     Next
-                    If ss1 = "" Then
+                    If node_text = "" Then
                         ' Build a fixed-width key from the tree entry, e.g. satellite position 192
                         ' and LNB 1 give "0192_01_..."; D formats pad with leading zeros.
-                        ss1 = "Not found in channel list -> " & ChannelTree(f1).m_ChannelsInTree(f2).m_SatPosition.ToString("D4") & "_" & _
+                        node_text = "Not found in channel list -> " & ChannelTree(f1).m_ChannelsInTree(f2).m_SatPosition.ToString("D4") & "_" & _
                         ChannelTree(f1).m_ChannelsInTree(f2).m_LNB.ToString("D2") & "_" & _
                         ChannelTree(f1).m_ChannelsInTree(f2).m_Freq.ToString("D8") & "_" & _
                         ChannelTree(f1).m_ChannelsInTree(f2).m_SID.ToString("D5") & "_" & _
@@ -309,7 +309,7 @@ Partial Public Class form_progedit
                     End If
                     ' TreeView nodes are 0-based while ChannelTree starts at 1, so folder f1 is
                     ' node f1 - 1.
-                    TreeView_ChannelTree.Nodes(0).Nodes(f1 - 1).Nodes.Add(New TreeNode(ss1))
+                    TreeView_ChannelTree.Nodes(0).Nodes(f1 - 1).Nodes.Add(New TreeNode(node_text))
                 Next
             Next
             TreeView_ChannelTree.EndUpdate()
