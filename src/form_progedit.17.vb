@@ -12,16 +12,16 @@ Partial Public Class form_progedit
 
     Sub Display(ByVal Sort_Update As Boolean)
         Dim i As Integer
-        Dim sid As Long
+        Dim file_id As Long
         Dim TEMP As Integer
         Dim Items() As ListViewItem
 
         If bt_auto_no.Visible = True Then bt_auto_no.Visible = False
-        sid = CLng(Header.m_ID)
+        file_id = CLng(Header.m_ID)
 
-        l_ID.Text = "ID:" & Hex(sid).ToString
+        l_ID.Text = "ID:" & Hex(file_id).ToString
         ' The colour only marks the ID. The rest of the display runs either way.
-        If sid <> &H22DFBC3B Then l_ID.ForeColor = Color.Red Else l_ID.ForeColor = Color.Green
+        If file_id <> &H22DFBC3B Then l_ID.ForeColor = Color.Red Else l_ID.ForeColor = Color.Green
 
         l_Version.Text = Header.m_Version.ToString
         l_headersize.Text = Header.m_HeaderSize.ToString
@@ -176,11 +176,11 @@ Partial Public Class form_progedit
 
 
     Sub DisplayTree(ByVal Sort_Update As Boolean)
-        Dim Sid As Long = CLng(HeaderTree.m_ID)
-        l_ID_Tree.Text = "ID:" & Hex(Sid).ToString
+        Dim file_id As Long = CLng(HeaderTree.m_ID)
+        l_ID_Tree.Text = "ID:" & Hex(file_id).ToString
         ' The list file is checked against its own ID value, which differs from the channel
         ' file's.
-        If Sid <> &H42DFBC3A Then
+        If file_id <> &H42DFBC3A Then
             l_ID_Tree.ForeColor = Color.Red
         Else
             l_ID_Tree.ForeColor = Color.Green
