@@ -13,7 +13,7 @@ Partial Public Class form_progedit
     Sub Display(ByVal Sort_Update As Boolean)
         Dim i As Integer
         Dim file_id As Long
-        Dim TEMP As Integer
+        Dim item_count As Integer
         Dim Items() As ListViewItem
 
         If bt_auto_no.Visible = True Then bt_auto_no.Visible = False
@@ -81,9 +81,9 @@ Partial Public Class form_progedit
         listview_channel.Columns.Add("ChInTree", 60, HorizontalAlignment.Left)
 
         ' Channel is 1-based, and slot 0 is never shown. Row i of the list goes into Items(i - 1).
-        TEMP = CInt(Header.m_ItemCount)
-        ReDim Items(TEMP - 1)
-        For i = 1 To TEMP
+        item_count = CInt(Header.m_ItemCount)
+        ReDim Items(item_count - 1)
+        For i = 1 To item_count
 
             ' This is called for each channel before m_ServiceStatus is read below. Moving the
             ' read ahead of the call would show the value from before the check.
