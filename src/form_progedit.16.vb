@@ -41,7 +41,7 @@ Partial Public Class form_progedit
 
             ' Combo positions must follow the order matched below. A FEC name outside this list
             ' leaves the previous channel's selection in place.
-            Dim FEC As String = CType(Channel(ind).m_FEC, FEC_TYPE).ToString
+            Dim FEC As String = Channel(ind).m_FEC.ToString
             If FEC = "AUT" Then
                 t_FEC.SelectedIndex = 0
             ElseIf FEC = "FEC_1_2" Then
@@ -65,7 +65,7 @@ Partial Public Class form_progedit
             End If
 
             ' Any other polarisation selects item 4, so t_Polar needs at least five items.
-            Dim Polarisation As String = CType(Channel(ind).m_Polar, POLAR_TYPE).ToString
+            Dim Polarisation As String = Channel(ind).m_Polar.ToString
             If Polarisation = "HORIZONTAL" Then
                 t_Polar.SelectedIndex = 0
             ElseIf Polarisation = "VERTICAL" Then
@@ -79,7 +79,7 @@ Partial Public Class form_progedit
             End If
 
             ' An action name outside these four keeps the previous channel's selection.
-            Dim action As String = CType(Channel(ind).m_Action, ACTION_TYPE).ToString
+            Dim action As String = Channel(ind).m_Action.ToString
             If action = "NULL" Then
                 t_Action.SelectedIndex = 0
             ElseIf action = "ADD" Then
@@ -102,7 +102,7 @@ Partial Public Class form_progedit
             If Channel(ind).m_DeviceID_m_DllID = Nothing Then
                 t_DLLID.Text = ""
             Else
-                t_DLLID.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(Channel(ind).m_DeviceID_m_DllID.ToString))
+                t_DLLID.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(Channel(ind).m_DeviceID_m_DllID))
             End If
 
             t_MultiCast.Text = Channel(ind).m_MulticastGroup1.ToString("D3") & "." & _
@@ -144,7 +144,7 @@ Partial Public Class form_progedit
             ' The t_Service_Type item at each position must stand for that numeric service type.
             ' Named values up to 17 and from 128 to 139 are matched here, and 18 to 127 are
             ' handled by the numeric check below. The combo therefore needs at least 140 items.
-            Dim servicetype As String = CType(Channel(ind).m_Service_Type, SERVICE_TYPE).ToString
+            Dim servicetype As String = Channel(ind).m_Service_Type.ToString
 
             If servicetype = "RESERVED" Then
                 t_Service_Type.SelectedIndex = 0
@@ -215,7 +215,7 @@ Partial Public Class form_progedit
             ' previous channel's selection.
             If Convert.ToInt16(Channel(ind).m_Service_Type) > 17 And _
                 Convert.ToInt16(Channel(ind).m_Service_Type) < 128 Then
-                t_Service_Type.SelectedIndex = CType(Convert.ToInt16(Channel(ind).m_Service_Type), Short)
+                t_Service_Type.SelectedIndex = Convert.ToInt16(Channel(ind).m_Service_Type)
             End If
 
             do_check_ServiceStatus(True, False, False, ind)

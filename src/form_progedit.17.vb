@@ -19,7 +19,7 @@ Partial Public Class form_progedit
         If bt_auto_no.Visible = True Then bt_auto_no.Visible = False
         file_id = CLng(Header.m_ID)
 
-        l_ID.Text = "ID:" & Hex(file_id).ToString
+        l_ID.Text = "ID:" & Hex(file_id)
         ' The colour only marks the ID. The rest of the display runs either way.
         If file_id <> &H22DFBC3B Then l_ID.ForeColor = Color.Red Else l_ID.ForeColor = Color.Green
 
@@ -87,7 +87,7 @@ Partial Public Class form_progedit
 
             ' This is called for each channel before m_ServiceStatus is read below. Moving the
             ' read ahead of the call would show the value from before the check.
-            do_check_ServiceStatus(False, True, False, CInt(i))
+            do_check_ServiceStatus(False, True, False, i)
 
             Items(i - 1) = New ListViewItem
 
@@ -109,7 +109,7 @@ Partial Public Class form_progedit
             Items(i - 1).SubItems.Add(Channel(i).m_ID.m_Freq.ToString("D9"))
             Items(i - 1).SubItems.Add(Channel(i).m_Polar.ToString)
             Items(i - 1).SubItems.Add(Channel(i).m_SybleRate.ToString("D8"))
-            Items(i - 1).SubItems.Add(Channel(i).m_FEC.ToString.ToString)
+            Items(i - 1).SubItems.Add(Channel(i).m_FEC.ToString)
             Items(i - 1).SubItems.Add(Channel(i).m_ID.m_SID.ToString("D5"))
             Items(i - 1).SubItems.Add(Channel(i).m_ID.m_TID.ToString("D5"))
             Items(i - 1).SubItems.Add(Channel(i).m_ID.m_NID.ToString("D5"))
@@ -177,7 +177,7 @@ Partial Public Class form_progedit
 
     Sub DisplayTree(ByVal Sort_Update As Boolean)
         Dim file_id As Long = CLng(HeaderTree.m_ID)
-        l_ID_Tree.Text = "ID:" & Hex(file_id).ToString
+        l_ID_Tree.Text = "ID:" & Hex(file_id)
         ' The list file is checked against its own ID value, which differs from the channel
         ' file's.
         If file_id <> &H42DFBC3A Then
@@ -318,14 +318,14 @@ Partial Public Class form_progedit
             k = 0
             ' One row per channel of every entry.
             For i = 1 To CInt(HeaderTree.m_ItemCount)
-                k = k + CInt(ChannelTree(i).m_ChannelsCount)
+                k = k + ChannelTree(i).m_ChannelsCount
             Next
             ReDim Items(k - 1)
             k = 0
             ' Flattens the tree: each channel inside each entry becomes its own row. The entry's
             ' number and caption are repeated on every one of its rows.
             For i = 1 To CInt(HeaderTree.m_ItemCount)
-                For j = 1 To CInt(ChannelTree(i).m_ChannelsCount)
+                For j = 1 To ChannelTree(i).m_ChannelsCount
                     ' k counts rows across all entries and is 1-based, so row k lands in Items(k -
                     ' 1).
                     k = k + 1

@@ -119,7 +119,7 @@ Partial Public Class form_progedit
                                         ' File length is header size plus count times record size,
                                         ' e.g. header 100 and 3 records of 200 give 700; every
                                         ' record is taken to have the size of Channel(1).
-                                        Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize))
+                                        Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize)
                                         ' Step back so the next iteration compares the entry that
                                         ' was just shifted into slot ii; without this it would be
                                         ' skipped and a third copy could stay.
@@ -167,7 +167,7 @@ Partial Public Class form_progedit
                             ' shown is header size plus i records.
                             If (i Mod 500) = 0 Then
                                 lbl_Items.Text = (i)
-                                l_fileposition.Text = "/ " & Convert.ToString(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Channel(1).m_StructSize) * (i))
+                                l_fileposition.Text = "/ " & Convert.ToString(Convert.ToInt32(Header.m_HeaderSize) + Channel(1).m_StructSize * (i))
                                 l_fileposition.Refresh()
                                 lbl_Items.Refresh()
                             End If
@@ -178,7 +178,7 @@ Partial Public Class form_progedit
                     ReDim Preserve Channel(Convert.ToInt32(Header.m_ItemCount))
                     ReDim Preserve ChannelError(ind_err)
                     lbl_Items.Text = Convert.ToString(Convert.ToInt32(Header.m_ItemCount))
-                    Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize))
+                    Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize)
                     l_fileposition.Text = "/ " & Convert.ToString(Convert.ToInt32(Header.m_FileLength))
                     l_fileposition.Refresh()
                     lbl_Items.Refresh()
@@ -247,12 +247,12 @@ Partial Public Class form_progedit
             TreeView_ChannelTree.Nodes.Add(New TreeNode(HeaderTree.m_Caption))
             For f1 = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
                 TreeView_ChannelTree.Nodes(0).Nodes.Add(New TreeNode(ChannelTree(f1).m_Caption))
-                For f2 = 1 To Convert.ToInt32(ChannelTree(f1).m_ChannelsCount)
+                For f2 = 1 To ChannelTree(f1).m_ChannelsCount
                     node_text = ""
                     ' FilterItemList must reach index 1 even when the filter count is zero,
                     ' because each match below writes slot 1.
                     If Convert.ToInt16(HeaderTree.m_FilterItemCount) = 0 Then
-                        ReDim Preserve HeaderTree.FilterItemList(Convert.ToInt32(1))
+                        ReDim Preserve HeaderTree.FilterItemList(1)
                     Else
                         ReDim Preserve HeaderTree.FilterItemList(Convert.ToInt16(HeaderTree.m_FilterItemCount))
                     End If

@@ -43,13 +43,13 @@ Partial Public Class form_progedit
 				' New String a negative count, which throws.
 				Channel(ind).m_Caption = t_cap.Text & New String(Chr(0), 64 - Len(t_cap.Text))
 			Else
-				t_cap.Text = CStr(Channel(ind).m_Caption)
+				t_cap.Text = Channel(ind).m_Caption
 			End If
 			
 			If t_serv.Enabled = True Then
 				Channel(ind).m_ServiceLabel = t_serv.Text & New String(Chr(0), 32 - Len(t_serv.Text))
 			Else
-				t_serv.Text = CStr(Channel(ind).m_ServiceLabel)
+				t_serv.Text = Channel(ind).m_ServiceLabel
 			End If
 		ElseIf cap2service_automatic = 1 Then 
 			If t_cap.Enabled = True Then
@@ -71,7 +71,7 @@ Partial Public Class form_progedit
 		If t_net.Enabled = True Then
 			Channel(ind).m_NetworkName = t_net.Text & New String(Chr(0), 32 - Len(t_net.Text))
 		Else
-			t_net.Text = CStr(Channel(ind).m_NetworkName)
+			t_net.Text = Channel(ind).m_NetworkName
 		End If
 		
 		If t_Service_Type.Enabled = True Then
@@ -278,7 +278,7 @@ Partial Public Class form_progedit
 		If t_prov.Enabled = True Then
 			Channel(ind).m_ProviderLabel = t_prov.Text & New String(Chr(0), 32 - Len(t_prov.Text))
 		Else
-			t_prov.Text = CStr(Channel(ind).m_ProviderLabel)
+			t_prov.Text = Channel(ind).m_ProviderLabel
 		End If
 		
 		If c_crypted.Enabled = True Then
@@ -289,27 +289,27 @@ Partial Public Class form_progedit
 		End If
 		
 		If c_icu.Enabled = True Then
-			Channel(ind).m_IsCanUpdate = CBool(c_icu.Checked)
+			Channel(ind).m_IsCanUpdate = c_icu.Checked
 		Else
-			c_icu.Checked = CBool(Channel(ind).m_IsCanUpdate)
+			c_icu.Checked = Channel(ind).m_IsCanUpdate
 		End If
 		
 		If c_IsAvcVideo.Enabled = True Then
-			Channel(ind).m_bIsAvcVideo = CBool(c_IsAvcVideo.Checked)
+			Channel(ind).m_bIsAvcVideo = c_IsAvcVideo.Checked
 		Else
-			c_IsAvcVideo.Checked = CBool(Channel(ind).m_bIsAvcVideo)
+			c_IsAvcVideo.Checked = Channel(ind).m_bIsAvcVideo
 		End If
 		
 		If c_IsDVB_S2.Enabled = True Then
-			Channel(ind).m_bIsDVB_S2 = CBool(c_IsDVB_S2.Checked)
+			Channel(ind).m_bIsDVB_S2 = c_IsDVB_S2.Checked
 		Else
-			c_IsDVB_S2.Checked = CBool(Channel(ind).m_bIsDVB_S2)
+			c_IsDVB_S2.Checked = Channel(ind).m_bIsDVB_S2
 		End If
 		
 		If c_IsAdultChannel.Enabled = True Then
-			Channel(ind).m_bAdultChannel = CBool(c_IsAdultChannel.Checked)
+			Channel(ind).m_bAdultChannel = c_IsAdultChannel.Checked
 		Else
-			c_IsAdultChannel.Checked = CBool(Channel(ind).m_bAdultChannel)
+			c_IsAdultChannel.Checked = Channel(ind).m_bAdultChannel
 		End If
 		
 		
@@ -381,7 +381,7 @@ Partial Public Class form_progedit
 			If Channel(ind).m_DeviceID_m_DllID = vbNullString Then
 				t_DLLID.Text = ""
 			Else
-				t_DLLID.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(CStr(Channel(ind).m_DeviceID_m_DllID)))
+				t_DLLID.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(Channel(ind).m_DeviceID_m_DllID))
 			End If
 		End If
 		
