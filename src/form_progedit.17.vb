@@ -365,7 +365,6 @@ Partial Public Class form_progedit
     Sub DisplayChannelError(ByVal Sort_Update As Boolean)
         Dim i As Integer
         Dim k As Integer
-        Dim Sid As Integer
         ListView_doublechannelerrors.Clear()
 
         If Sort_Update = False Then
@@ -393,7 +392,6 @@ Partial Public Class form_progedit
         ListView_doublechannelerrors.Columns.Add("NID", 42, HorizontalAlignment.Left)
         ListView_doublechannelerrors.Columns.Add("PCR", 42, HorizontalAlignment.Left)
         Dim Items() As ListViewItem
-        Sid = CInt(Header.m_ItemCount)
         ' From here to the end of the method, a failing statement is skipped and the next one
         ' runs. A bad entry therefore leaves a row partly filled instead of stopping the display.
         On Error Resume Next

@@ -146,9 +146,6 @@ Partial Public Class form_progedit
 
                                         ChannelError(ind_err).m_Caption_Right = Channel(ii).m_Caption
                                         ChannelError(ind_err).m_Number_Right = ii
-                                        Dim ii3 As Integer
-                                        ii3 = ii
-
                                         ChannelError(ind_err).m_LNB_Right = Channel(ii).m_ID.m_LNB
                                         ChannelError(ind_err).m_Freq_Right = Channel(ii).m_ID.m_Freq
                                         ChannelError(ind_err).m_SID_Right = Channel(ii).m_ID.m_SID
