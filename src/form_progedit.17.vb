@@ -12,16 +12,16 @@ Partial Public Class form_progedit
 
     Sub Display(ByVal Sort_Update As Boolean)
         Dim i As Integer
-        Dim sid As Long
-        Dim TEMP As Integer
+        Dim file_id As Long
+        Dim item_count As Integer
         Dim Items() As ListViewItem
 
         If bt_auto_no.Visible = True Then bt_auto_no.Visible = False
-        sid = CLng(Header.m_ID)
+        file_id = CLng(Header.m_ID)
 
-        l_ID.Text = "ID:" & Hex(sid).ToString
+        l_ID.Text = "ID:" & Hex(file_id)
         ' The colour only marks the ID. The rest of the display runs either way.
-        If sid <> &H22DFBC3B Then l_ID.ForeColor = Color.Red Else l_ID.ForeColor = Color.Green
+        If file_id <> &H22DFBC3B Then l_ID.ForeColor = Color.Red Else l_ID.ForeColor = Color.Green
 
         l_Version.Text = Header.m_Version.ToString
         l_headersize.Text = Header.m_HeaderSize.ToString
@@ -81,13 +81,13 @@ Partial Public Class form_progedit
         listview_channel.Columns.Add("ChInTree", 60, HorizontalAlignment.Left)
 
         ' Channel is 1-based, and slot 0 is never shown. Row i of the list goes into Items(i - 1).
-        TEMP = CInt(Header.m_ItemCount)
-        ReDim Items(TEMP - 1)
-        For i = 1 To TEMP
+        item_count = CInt(Header.m_ItemCount)
+        ReDim Items(item_count - 1)
+        For i = 1 To item_count
 
             ' This is called for each channel before m_ServiceStatus is read below. Moving the
             ' read ahead of the call would show the value from before the check.
-            do_check_ServiceStatus(False, True, False, CInt(i))
+            do_check_ServiceStatus(False, True, False, i)
 
             Items(i - 1) = New ListViewItem
 
@@ -109,7 +109,7 @@ Partial Public Class form_progedit
             Items(i - 1).SubItems.Add(Channel(i).m_ID.m_Freq.ToString("D9"))
             Items(i - 1).SubItems.Add(Channel(i).m_Polar.ToString)
             Items(i - 1).SubItems.Add(Channel(i).m_SybleRate.ToString("D8"))
-            Items(i - 1).SubItems.Add(Channel(i).m_FEC.ToString.ToString)
+            Items(i - 1).SubItems.Add(Channel(i).m_FEC.ToString)
             Items(i - 1).SubItems.Add(Channel(i).m_ID.m_SID.ToString("D5"))
             Items(i - 1).SubItems.Add(Channel(i).m_ID.m_TID.ToString("D5"))
             Items(i - 1).SubItems.Add(Channel(i).m_ID.m_NID.ToString("D5"))
@@ -176,11 +176,11 @@ Partial Public Class form_progedit
 
 
     Sub DisplayTree(ByVal Sort_Update As Boolean)
-        Dim Sid As Long = CLng(HeaderTree.m_ID)
-        l_ID_Tree.Text = "ID:" & Hex(Sid).ToString
+        Dim file_id As Long = CLng(HeaderTree.m_ID)
+        l_ID_Tree.Text = "ID:" & Hex(file_id)
         ' The list file is checked against its own ID value, which differs from the channel
         ' file's.
-        If Sid <> &H42DFBC3A Then
+        If file_id <> &H42DFBC3A Then
             l_ID_Tree.ForeColor = Color.Red
         Else
             l_ID_Tree.ForeColor = Color.Green
@@ -318,14 +318,14 @@ Partial Public Class form_progedit
             k = 0
             ' One row per channel of every entry.
             For i = 1 To CInt(HeaderTree.m_ItemCount)
-                k = k + CInt(ChannelTree(i).m_ChannelsCount)
+                k = k + ChannelTree(i).m_ChannelsCount
             Next
             ReDim Items(k - 1)
             k = 0
             ' Flattens the tree: each channel inside each entry becomes its own row. The entry's
             ' number and caption are repeated on every one of its rows.
             For i = 1 To CInt(HeaderTree.m_ItemCount)
-                For j = 1 To CInt(ChannelTree(i).m_ChannelsCount)
+                For j = 1 To ChannelTree(i).m_ChannelsCount
                     ' k counts rows across all entries and is 1-based, so row k lands in Items(k -
                     ' 1).
                     k = k + 1
@@ -365,7 +365,6 @@ Partial Public Class form_progedit
     Sub DisplayChannelError(ByVal Sort_Update As Boolean)
         Dim i As Integer
         Dim k As Integer
-        Dim Sid As Integer
         ListView_doublechannelerrors.Clear()
 
         If Sort_Update = False Then
@@ -393,7 +392,6 @@ Partial Public Class form_progedit
         ListView_doublechannelerrors.Columns.Add("NID", 42, HorizontalAlignment.Left)
         ListView_doublechannelerrors.Columns.Add("PCR", 42, HorizontalAlignment.Left)
         Dim Items() As ListViewItem
-        Sid = CInt(Header.m_ItemCount)
         ' From here to the end of the method, a failing statement is skipped and the next one
         ' runs. A bad entry therefore leaves a row partly filled instead of stopping the display.
         On Error Resume Next

@@ -119,7 +119,7 @@ Partial Public Class form_progedit
                                         ' File length is header size plus count times record size,
                                         ' e.g. header 100 and 3 records of 200 give 700; every
                                         ' record is taken to have the size of Channel(1).
-                                        Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize))
+                                        Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize)
                                         ' Step back so the next iteration compares the entry that
                                         ' was just shifted into slot ii; without this it would be
                                         ' skipped and a third copy could stay.
@@ -146,9 +146,6 @@ Partial Public Class form_progedit
 
                                         ChannelError(ind_err).m_Caption_Right = Channel(ii).m_Caption
                                         ChannelError(ind_err).m_Number_Right = ii
-                                        Dim ii3 As Integer
-                                        ii3 = ii
-
                                         ChannelError(ind_err).m_LNB_Right = Channel(ii).m_ID.m_LNB
                                         ChannelError(ind_err).m_Freq_Right = Channel(ii).m_ID.m_Freq
                                         ChannelError(ind_err).m_SID_Right = Channel(ii).m_ID.m_SID
@@ -167,7 +164,7 @@ Partial Public Class form_progedit
                             ' shown is header size plus i records.
                             If (i Mod 500) = 0 Then
                                 lbl_Items.Text = (i)
-                                l_fileposition.Text = "/ " & Convert.ToString(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Channel(1).m_StructSize) * (i))
+                                l_fileposition.Text = "/ " & Convert.ToString(Convert.ToInt32(Header.m_HeaderSize) + Channel(1).m_StructSize * (i))
                                 l_fileposition.Refresh()
                                 lbl_Items.Refresh()
                             End If
@@ -178,7 +175,7 @@ Partial Public Class form_progedit
                     ReDim Preserve Channel(Convert.ToInt32(Header.m_ItemCount))
                     ReDim Preserve ChannelError(ind_err)
                     lbl_Items.Text = Convert.ToString(Convert.ToInt32(Header.m_ItemCount))
-                    Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize))
+                    Header.m_FileLength = Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize)
                     l_fileposition.Text = "/ " & Convert.ToString(Convert.ToInt32(Header.m_FileLength))
                     l_fileposition.Refresh()
                     lbl_Items.Refresh()
@@ -234,7 +231,7 @@ Partial Public Class form_progedit
     ''' </summary>
     Public Sub DisplayTree_Tree(ByVal Sort_Update As Boolean)
         Dim f1, f2, fi As Integer
-        Dim ss1 As String
+        Dim node_text As String
         ' Count all nodes, subtrees included, before clearing, so focus is only moved when a tree
         ' was already shown.
         ind_tree = TreeView_ChannelTree.GetNodeCount(True)
@@ -247,12 +244,12 @@ Partial Public Class form_progedit
             TreeView_ChannelTree.Nodes.Add(New TreeNode(HeaderTree.m_Caption))
             For f1 = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
                 TreeView_ChannelTree.Nodes(0).Nodes.Add(New TreeNode(ChannelTree(f1).m_Caption))
-                For f2 = 1 To Convert.ToInt32(ChannelTree(f1).m_ChannelsCount)
-                    ss1 = ""
+                For f2 = 1 To ChannelTree(f1).m_ChannelsCount
+                    node_text = ""
                     ' FilterItemList must reach index 1 even when the filter count is zero,
                     ' because each match below writes slot 1.
                     If Convert.ToInt16(HeaderTree.m_FilterItemCount) = 0 Then
-                        ReDim Preserve HeaderTree.FilterItemList(Convert.ToInt32(1))
+                        ReDim Preserve HeaderTree.FilterItemList(1)
                     Else
                         ReDim Preserve HeaderTree.FilterItemList(Convert.ToInt16(HeaderTree.m_FilterItemCount))
                     End If
@@ -265,7 +262,7 @@ Partial Public Class form_progedit
                                     Convert.ToInt32(Channel(fi).m_ID.m_TID) = Convert.ToInt32(ChannelTree(f1).m_ChannelsInTree(f2).m_TID) And _
                                     Convert.ToInt32(Channel(fi).m_ID.m_NID) = Convert.ToInt32(ChannelTree(f1).m_ChannelsInTree(f2).m_NID) Then
                             Channel(fi).m_ChInTree = "Yes"
-                            ss1 = Channel(fi).m_Caption
+                            node_text = Channel(fi).m_Caption
                             ChannelTree(f1).m_ChannelsInTree(f2).m_ChannelNameInTree = Channel(fi).m_Caption
                             ' Only slot 1 is written, so it ends up holding the device data of the
                             ' last matched channel.
@@ -294,10 +291,10 @@ Partial Public Class form_progedit
                             ChannelTree(f1).m_StructSizePerChannel = empty_m_StructSize_TreePerChannel
                         End If
                     Next
-                    If ss1 = "" Then
+                    If node_text = "" Then
                         ' Build a fixed-width key from the tree entry, e.g. satellite position 192
                         ' and LNB 1 give "0192_01_..."; D formats pad with leading zeros.
-                        ss1 = "Not found in channel list -> " & ChannelTree(f1).m_ChannelsInTree(f2).m_SatPosition.ToString("D4") & "_" & _
+                        node_text = "Not found in channel list -> " & ChannelTree(f1).m_ChannelsInTree(f2).m_SatPosition.ToString("D4") & "_" & _
                         ChannelTree(f1).m_ChannelsInTree(f2).m_LNB.ToString("D2") & "_" & _
                         ChannelTree(f1).m_ChannelsInTree(f2).m_Freq.ToString("D8") & "_" & _
                         ChannelTree(f1).m_ChannelsInTree(f2).m_SID.ToString("D5") & "_" & _
@@ -309,7 +306,7 @@ Partial Public Class form_progedit
                     End If
                     ' TreeView nodes are 0-based while ChannelTree starts at 1, so folder f1 is
                     ' node f1 - 1.
-                    TreeView_ChannelTree.Nodes(0).Nodes(f1 - 1).Nodes.Add(New TreeNode(ss1))
+                    TreeView_ChannelTree.Nodes(0).Nodes(f1 - 1).Nodes.Add(New TreeNode(node_text))
                 Next
             Next
             TreeView_ChannelTree.EndUpdate()
