@@ -1,6 +1,3 @@
-Imports fs = System.IO.FileStream
-Imports fm = System.IO.FileMode
-Imports fa = System.IO.FileAccess
 Imports System.Runtime.InteropServices.Marshal
 
 Partial Public Class form_progedit
@@ -24,7 +21,7 @@ Partial Public Class form_progedit
         Dim buffer4 As Byte() = New Byte(3) {}
         Dim filetype As String
         Dim szZeichen As String
-        Dim dateiba As fs
+        Dim dateiba As System.IO.FileStream
 
 
         Try
@@ -41,7 +38,7 @@ Partial Public Class form_progedit
                     Exit Function
                 End If
             End If
-            dateiba = New fs(t_FileName_channeltree.Text, fm.Open, fa.Read)
+            dateiba = New System.IO.FileStream(t_FileName_channeltree.Text, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Catch ex As Exception
             MsgBox("File reading error !" & Chr(10) & "Can it be that the file is corrupted ?")
             stat_bad()
