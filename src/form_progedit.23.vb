@@ -21,7 +21,7 @@ Partial Public Class form_progedit
         Dim buffer4 As Byte() = New Byte(3) {}
         Dim filetype As String
         Dim szZeichen As String
-        Dim dateiba As System.IO.FileStream
+        Dim tree_file As System.IO.FileStream
 
 
         Try
@@ -38,7 +38,7 @@ Partial Public Class form_progedit
                     Exit Function
                 End If
             End If
-            dateiba = New System.IO.FileStream(t_FileName_channeltree.Text, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+            tree_file = New System.IO.FileStream(t_FileName_channeltree.Text, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Catch ex As Exception
             MsgBox("File reading error !" & Chr(10) & "Can it be that the file is corrupted ?")
             stat_bad()
@@ -50,44 +50,44 @@ Partial Public Class form_progedit
 
             Case "tree"
                 'header
-                dateiba.Read(buffer4, 0, 4)
+                tree_file.Read(buffer4, 0, 4)
                 ' BitConverter uses the machine's byte order, little-endian on x86 and x64.
                 HeaderTree.m_ID = BitConverter.ToUInt32(buffer4, 0)
                 ' Any other ID stops the load before the rest of the header is read.
                 If HeaderTree.m_ID <> 1121958970 Then
                     MsgBox("File has an error - Wrong or unknown header-ID in file!", 16)
-                    dateiba.Close()
+                    tree_file.Close()
                     Return False
                 End If
-                dateiba.Read(buffer4, 0, 4)
+                tree_file.Read(buffer4, 0, 4)
                 HeaderTree.m_Version = BitConverter.ToUInt32(buffer4, 0)
-                dateiba.Read(buffer4, 0, 4)
+                tree_file.Read(buffer4, 0, 4)
                 HeaderTree.m_HeaderSize = BitConverter.ToUInt32(buffer4, 0)
-                dateiba.Read(buffer4, 0, 4)
+                tree_file.Read(buffer4, 0, 4)
                 HeaderTree.m_FileLength = BitConverter.ToUInt32(buffer4, 0)
 
-                dateiba.Read(buffer4, 0, 4)
+                tree_file.Read(buffer4, 0, 4)
                 HeaderTree.m_ItemCount = BitConverter.ToUInt32(buffer4, 0)
 
-                dateiba.Read(buffer4, 0, 4)
+                tree_file.Read(buffer4, 0, 4)
                 HeaderTree.m_bRequestForDelete = BitConverter.ToBoolean(buffer4, 0)
 
                 Dim tmp_buf() As Byte = New Byte(127) {}
 
                 ' The field takes 4 bytes in the file, but only the first 2 are converted.
-                dateiba.Read(tmp_buf, 0, 4)
+                tree_file.Read(tmp_buf, 0, 4)
                 HeaderTree.m_Type = CType(BitConverter.ToInt16(tmp_buf, 0), LIST_TYPE)
 
                 ReDim HeaderTree.m_ChannelTypes(2)
                 ' Each channel-type flag sits in a 4-byte slot. The first byte is the flag and the
                 ' other three are skipped.
                 For s = 0 To 2
-                    dateiba.Read(buffer4, 0, 1)
+                    tree_file.Read(buffer4, 0, 1)
                     HeaderTree.m_ChannelTypes(s) = BitConverter.ToBoolean(buffer4, 0)
-                    dateiba.Read(buffer4, 0, 1) : dateiba.Read(buffer4, 0, 1) : dateiba.Read(buffer4, 0, 1)
+                    tree_file.Read(buffer4, 0, 1) : tree_file.Read(buffer4, 0, 1) : tree_file.Read(buffer4, 0, 1)
                 Next
                 tmp_buf = New Byte(127) {}
-                dateiba.Read(tmp_buf, 0, 128)
+                tree_file.Read(tmp_buf, 0, 128)
                 ' 128 bytes decode as 64 UTF-16 characters, and any trailing NULs stay in the
                 ' string.
                 HeaderTree.m_Caption = UnicodeLib.GetString(tmp_buf)
@@ -107,19 +107,19 @@ Partial Public Class form_progedit
                 ' file, 2000 bytes in all, and only its low 2 bytes are used.
                 ReDim HeaderTree.m_SatPosition(500)
                 For s = 1 To 500
-                    dateiba.Read(buffer4, 0, 4)
+                    tree_file.Read(buffer4, 0, 4)
                     HeaderTree.m_SatPosition(s) = BitConverter.ToInt16(buffer4, 0)
                 Next
 
-                dateiba.Read(buffer4, 0, 4)
+                tree_file.Read(buffer4, 0, 4)
                 HeaderTree.m_SatPositionCount = BitConverter.ToInt32(buffer4, 0)
-                dateiba.Read(buffer4, 0, 4)
+                tree_file.Read(buffer4, 0, 4)
                 HeaderTree.m_SortType = CType(BitConverter.ToInt16(buffer4, 0), SORT_TYPE)
-                dateiba.Read(buffer4, 0, 4)
+                tree_file.Read(buffer4, 0, 4)
                 HeaderTree.m_GroupType = CType(BitConverter.ToInt16(buffer4, 0), GROUP_TYPE)
-                dateiba.Read(buffer4, 0, 4)
+                tree_file.Read(buffer4, 0, 4)
                 HeaderTree.m_bShowNumber = BitConverter.ToBoolean(buffer4, 0)
-                dateiba.Read(buffer4, 0, 4)
+                tree_file.Read(buffer4, 0, 4)
                 HeaderTree.m_bLocalNumber = BitConverter.ToBoolean(buffer4, 0)
 
                 ' These defaults apply when the file has no filter block. The block read below
@@ -135,34 +135,34 @@ Partial Public Class form_progedit
                 ' The filter block is read only for versions above 105 and only if it lies inside
                 ' the declared header. Each field is read only when it still fits before
                 ' m_HeaderSize, so a shorter header leaves the later fields at zero or Nothing.
-                If Convert.ToInt32(dateiba.Position) + 2 <= Convert.ToInt32(HeaderTree.m_HeaderSize) And Convert.ToInt32(HeaderTree.m_Version) > 105 Then
-                    dateiba.Read(buffer4, 0, 2)
+                If Convert.ToInt32(tree_file.Position) + 2 <= Convert.ToInt32(HeaderTree.m_HeaderSize) And Convert.ToInt32(HeaderTree.m_Version) > 105 Then
+                    tree_file.Read(buffer4, 0, 2)
                     HeaderTree.m_FilterItemCount = BitConverter.ToInt16(buffer4, 0)
                     ' This ReDim discards the defaults set above, so fields that are not read stay
                     ' at their type defaults.
                     ReDim HeaderTree.FilterItemList(Convert.ToInt16(HeaderTree.m_FilterItemCount))
                     For s = 1 To Convert.ToInt16(HeaderTree.m_FilterItemCount)
-                        If Convert.ToInt32(dateiba.Position) + 2 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
-                            dateiba.Read(buffer4, 0, 2)
+                        If Convert.ToInt32(tree_file.Position) + 2 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
+                            tree_file.Read(buffer4, 0, 2)
                             HeaderTree.FilterItemList(s).m_Position = BitConverter.ToUInt16(buffer4, 0)
                         End If
-                        If Convert.ToInt32(dateiba.Position) + 1 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
-                            buffer4 = New Byte(3) {} : dateiba.Read(buffer4, 0, 1)
+                        If Convert.ToInt32(tree_file.Position) + 1 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
+                            buffer4 = New Byte(3) {} : tree_file.Read(buffer4, 0, 1)
                             HeaderTree.FilterItemList(s).m_Lnb = BitConverter.ToUInt16(buffer4, 0)
                         End If
-                        If Convert.ToInt32(dateiba.Position) + 4 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
-                            dateiba.Read(buffer4, 0, 4)
+                        If Convert.ToInt32(tree_file.Position) + 4 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
+                            tree_file.Read(buffer4, 0, 4)
                             HeaderTree.FilterItemList(s).m_DeviceID_m_SubID = BitConverter.ToUInt32(buffer4, 0)
                         End If
-                        If Convert.ToInt32(dateiba.Position) + 1 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
-                            buffer4 = New Byte(3) {} : dateiba.Read(buffer4, 0, 1)
+                        If Convert.ToInt32(tree_file.Position) + 1 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
+                            buffer4 = New Byte(3) {} : tree_file.Read(buffer4, 0, 1)
                             HeaderTree.FilterItemList(s).m_DeviceID_m_Type = BitConverter.ToUInt16(buffer4, 0)
                         End If
-                        If Convert.ToInt32(dateiba.Position) + 8 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
+                        If Convert.ToInt32(tree_file.Position) + 8 <= Convert.ToInt32(HeaderTree.m_HeaderSize) Then
                             tmp_buf = New Byte(127) {}
                             ' A fresh 128-byte buffer is used, so the 8 bytes read decode as 4
                             ' characters followed by 60 NULs.
-                            dateiba.Read(tmp_buf, 0, 8)
+                            tree_file.Read(tmp_buf, 0, 8)
                             HeaderTree.FilterItemList(s).m_DeviceID_m_DllID = UnicodeLib.GetString(tmp_buf)
                         End If
                     Next
@@ -170,8 +170,8 @@ Partial Public Class form_progedit
                 ' The remaining header bytes are skipped, so the body always starts at
                 ' m_HeaderSize, whatever this version's header holds. A file that ends before
                 ' m_HeaderSize ends the skipping at its end.
-                While Convert.ToInt32(dateiba.Position) < Convert.ToInt32(HeaderTree.m_HeaderSize)
-                    If dateiba.Read(tmp_buf, 0, 1) = 0 Then Exit While
+                While Convert.ToInt32(tree_file.Position) < Convert.ToInt32(HeaderTree.m_HeaderSize)
+                    If tree_file.Read(tmp_buf, 0, 1) = 0 Then Exit While
                 End While
 
                 'body
@@ -179,12 +179,12 @@ Partial Public Class form_progedit
 
                     'hier dim nur für vorne: tmp ist erst mal der platz, der im file pro struct reserviert ist, 
                     '                                       m_StructSize gibt an, wieviel platz bei der aktuellen programlänge gebraucht wird
-                    If Convert.ToInt64(HeaderTree.m_ItemCount) > dateiba.Length() - dateiba.Position Then
+                    If Convert.ToInt64(HeaderTree.m_ItemCount) > tree_file.Length() - tree_file.Position Then
                         ' Every item takes more than one byte, so a count above the remaining byte
                         ' count cannot be valid. It is rejected before ChannelTree is sized from
                         ' it.
                         MsgBox("File has an error - Item count does not match file size!", 16)
-                        dateiba.Close()
+                        tree_file.Close()
                         Return False
                     End If
                     ' Folders are stored from index 1, and index 0 is unused.
@@ -195,7 +195,7 @@ Partial Public Class form_progedit
                     For i = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
                         ' Reading stops at end of file or past m_FileLength, so fewer folders than
                         ' m_ItemCount may be filled.
-                        If dateiba.Position > Convert.ToInt32(HeaderTree.m_FileLength) OrElse dateiba.Length() = dateiba.Position Then
+                        If tree_file.Position > Convert.ToInt32(HeaderTree.m_FileLength) OrElse tree_file.Length() = tree_file.Position Then
                             Exit For
                         End If
 
@@ -204,16 +204,16 @@ Partial Public Class form_progedit
                         Dim tmplength As Integer = 0
                         ' The folder header is 4 + 128 + 4 = 136 bytes: the struct size, the
                         ' caption and the channel count.
-                        dateiba.Read(buffer4, 0, 4)
+                        tree_file.Read(buffer4, 0, 4)
                         tmplength = tmplength + 4
                         ChannelTree(i).m_StructSize = BitConverter.ToInt32(buffer4, 0)
-                        dateiba.Read(tmp_buf, 0, 128)
+                        tree_file.Read(tmp_buf, 0, 128)
                         tmplength = tmplength + 128
                         t_treefolder.Text = UnicodeLib.GetString(tmp_buf)
 
                         ChannelTree(i).m_Caption = CType(t_treefolder.Text, System.String)
                         buffer4 = New Byte(3) {}
-                        dateiba.Read(buffer4, 0, 4)
+                        tree_file.Read(buffer4, 0, 4)
                         tmplength = tmplength + 4
                         ChannelTree(i).m_ChannelsCount = BitConverter.ToInt32(buffer4, 0)
                         ChannelTree(i).m_StructSizePerFolder = tmplength
@@ -221,11 +221,11 @@ Partial Public Class form_progedit
                         empty_m_StructSize_TreePerFolder = Int(ChannelTree(1).m_StructSizePerFolder)
 
                         'now channellist on buttom
-                        If Convert.ToInt64(ChannelTree(i).m_ChannelsCount) < 0 OrElse Convert.ToInt64(ChannelTree(i).m_ChannelsCount) > dateiba.Length() - dateiba.Position Then
+                        If Convert.ToInt64(ChannelTree(i).m_ChannelsCount) < 0 OrElse Convert.ToInt64(ChannelTree(i).m_ChannelsCount) > tree_file.Length() - tree_file.Position Then
                             ' A negative count, or one larger than the bytes left, is rejected
                             ' before m_ChannelsInTree is sized from it.
                             MsgBox("File has an error - Channel count does not match file size!", 16)
-                            dateiba.Close()
+                            tree_file.Close()
                             Return False
                         End If
                         ReDim ChannelTree(i).m_ChannelsInTree(Convert.ToInt32(ChannelTree(i).m_ChannelsCount))
@@ -233,7 +233,7 @@ Partial Public Class form_progedit
                         ' space beyond its 136-byte header. Otherwise the next step treats the
                         ' whole remainder as raw data.
                         If Convert.ToInt32(ChannelTree(i).m_ChannelsCount) > 0 And Convert.ToInt32(ChannelTree(i).m_StructSize - tmplength) > 0 Then
-                            If dateiba.Length() = dateiba.Position Then
+                            If tree_file.Length() = tree_file.Position Then
                                 Exit For
                             End If
                             Dim ChannelsTotalperFolder As Integer
@@ -245,7 +245,7 @@ Partial Public Class form_progedit
 
                             For j = 1 To Convert.ToInt32(ChannelTree(i).m_ChannelsCount)
 
-                                If dateiba.Position > Convert.ToInt32(HeaderTree.m_FileLength) Then
+                                If tree_file.Position > Convert.ToInt32(HeaderTree.m_FileLength) Then
                                     Exit For
                                 End If
 
@@ -255,69 +255,69 @@ Partial Public Class form_progedit
                                 ' records from older, shorter layouts leave those fields at their
                                 ' defaults.
                                 Dim k As Integer = 0
-                                dateiba.Read(buffer4, 0, 2)
+                                tree_file.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
                                 ChannelTree(i).m_ChannelsInTree(j).m_TID = BitConverter.ToUInt16(buffer4, 0)
 
-                                dateiba.Read(buffer4, 0, 2)
+                                tree_file.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
                                 ChannelTree(i).m_ChannelsInTree(j).m_SID = BitConverter.ToUInt16(buffer4, 0)
 
-                                dateiba.Read(buffer4, 0, 2)
+                                tree_file.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
                                 ChannelTree(i).m_ChannelsInTree(j).m_SatPosition = BitConverter.ToUInt16(buffer4, 0)
 
-                                dateiba.Read(buffer4, 0, 2)
+                                tree_file.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
                                 ChannelTree(i).m_ChannelsInTree(j).m_LNB = BitConverter.ToUInt16(buffer4, 0)
 
-                                dateiba.Read(buffer4, 0, 2)
+                                tree_file.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
                                 ChannelTree(i).m_ChannelsInTree(j).m_NID = BitConverter.ToUInt16(buffer4, 0)
 
-                                dateiba.Read(buffer4, 0, 2)
+                                tree_file.Read(buffer4, 0, 2)
                                 tmplength = tmplength + 2 : k = k + 2
                                 ChannelTree(i).m_ChannelsInTree(j).m_PCR = BitConverter.ToUInt16(buffer4, 0)
 
-                                dateiba.Read(buffer4, 0, 4)
+                                tree_file.Read(buffer4, 0, 4)
                                 tmplength = tmplength + 4 : k = k + 4
                                 ChannelTree(i).m_ChannelsInTree(j).m_Freq = BitConverter.ToInt32(buffer4, 0)
 
                                 If k + 4 <= ChannelsTotalperFolder Then
-                                    dateiba.Read(buffer4, 0, 4)
+                                    tree_file.Read(buffer4, 0, 4)
                                     tmplength = tmplength + 4 : k = k + 4
                                     ChannelTree(i).m_ChannelsInTree(j).m_DeviceID_m_SubID = BitConverter.ToUInt32(buffer4, 0)
                                 End If
                                 If k + 1 <= ChannelsTotalperFolder Then
-                                    buffer4 = New Byte(3) {} : dateiba.Read(buffer4, 0, 1)
+                                    buffer4 = New Byte(3) {} : tree_file.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                     ChannelTree(i).m_ChannelsInTree(j).m_DeviceID_m_Type = BitConverter.ToUInt16(buffer4, 0)
                                 End If
 
                                 If k + 8 <= ChannelsTotalperFolder Then
                                     tmp_buf = New Byte(127) {}
-                                    dateiba.Read(tmp_buf, 0, 8)
+                                    tree_file.Read(tmp_buf, 0, 8)
                                     tmplength = tmplength + 8 : k = k + 8
                                     ChannelTree(i).m_ChannelsInTree(j).m_DeviceID_m_DllID = UnicodeLib.GetString(tmp_buf)
                                 End If
 
                                 If k + 1 <= ChannelsTotalperFolder Then
-                                    dateiba.Read(buffer4, 0, 1)
+                                    tree_file.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                     ChannelTree(i).m_ChannelsInTree(j).m_MulticastGroup1 = BitConverter.ToInt16(buffer4, 0)
                                 End If
                                 If k + 1 <= ChannelsTotalperFolder Then
-                                    dateiba.Read(buffer4, 0, 1)
+                                    tree_file.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                     ChannelTree(i).m_ChannelsInTree(j).m_MulticastGroup2 = BitConverter.ToInt16(buffer4, 0)
                                 End If
                                 If k + 1 <= ChannelsTotalperFolder Then
-                                    dateiba.Read(buffer4, 0, 1)
+                                    tree_file.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                     ChannelTree(i).m_ChannelsInTree(j).m_MulticastGroup3 = BitConverter.ToInt16(buffer4, 0)
                                 End If
                                 If k + 1 <= ChannelsTotalperFolder Then
-                                    dateiba.Read(buffer4, 0, 1)
+                                    tree_file.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                     ChannelTree(i).m_ChannelsInTree(j).m_MulticastGroup4 = BitConverter.ToInt16(buffer4, 0)
                                 End If
@@ -327,8 +327,8 @@ Partial Public Class form_progedit
                                 ' 40-byte record reads 16 + 4 + 1 + 8 + 4 = 33 bytes here, then
                                 ' skips the last 7.
                                 While k < ChannelsTotalperFolder
-                                    If dateiba.Position > Convert.ToInt32(HeaderTree.m_FileLength) Then Exit While
-                                    dateiba.Read(buffer4, 0, 1)
+                                    If tree_file.Position > Convert.ToInt32(HeaderTree.m_FileLength) Then Exit While
+                                    tree_file.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                 End While
                                 ' This is normally ChannelsTotalperFolder, and it is less only
@@ -344,17 +344,17 @@ Partial Public Class form_progedit
                         ' m_Prog. The size check comes first, so a corrupt m_StructSize cannot
                         ' allocate or read past the end of the file.
                         If ChannelTree(i).m_StructSize > tmplength Then
-                            If Convert.ToInt64(ChannelTree(i).m_StructSize) - tmplength > dateiba.Length() - dateiba.Position Then
+                            If Convert.ToInt64(ChannelTree(i).m_StructSize) - tmplength > tree_file.Length() - tree_file.Position Then
                                 MsgBox("File has an error - Structure size does not match file size!", 16)
-                                dateiba.Close()
+                                tree_file.Close()
                                 Return False
                             End If
                             ReDim ChannelTree(i).m_Prog(ChannelTree(i).m_StructSize - tmplength)
-                            dateiba.Read(ChannelTree(i).m_Prog, 0, ChannelTree(i).m_StructSize - tmplength)
+                            tree_file.Read(ChannelTree(i).m_Prog, 0, ChannelTree(i).m_StructSize - tmplength)
                         End If
                         lbl_Items_Tree.Text = CType(i, System.String)
-                        l_fileposition_Tree.Text = "/ " & CType(dateiba.Position, System.String)
-                        If dateiba.Length() = dateiba.Position Then
+                        l_fileposition_Tree.Text = "/ " & CType(tree_file.Position, System.String)
+                        If tree_file.Length() = tree_file.Position Then
                             Exit For
                         End If
                     Next
@@ -372,13 +372,13 @@ Partial Public Class form_progedit
                 End If
 
 
-                l_fileposition_Tree.Text = "/ " & CType(dateiba.Position, System.String)
-                dateiba.Close()
+                l_fileposition_Tree.Text = "/ " & CType(tree_file.Position, System.String)
+                tree_file.Close()
 
             Case "xml"
                 ' The file is decoded with the system default ANSI code page, whatever encoding
                 ' the XML declares.
-                Dim sr As New System.IO.StreamReader(dateiba, System.Text.Encoding.Default)
+                Dim sr As New System.IO.StreamReader(tree_file, System.Text.Encoding.Default)
                 Dim s1, s2 As String
                 Dim z As Integer
                 Dim b As Integer
