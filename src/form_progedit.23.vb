@@ -382,11 +382,11 @@ Partial Public Class form_progedit
                 Dim s1, s2 As String
                 Dim z As Integer
                 Dim b As Integer
-                Dim szaktcaption As String
-                Dim switch1, switch2 As Boolean
+                Dim bouquet_name As String
+                Dim in_zapit, in_bouquet As Boolean
                 Dim ServiceID, TransportStreamId, OrigianlNetworkId As Integer
                 Dim SatPosition As Short
-                Dim szObenZeichen As String
+                Dim padded_caption As String
 
                 ' In an XML load the version and header size come from the empty_ fields. These
                 ' are Integer fields, so they are 0 until assigned.
@@ -431,10 +431,10 @@ Partial Public Class form_progedit
                     ' negative count, which throws.
                     .m_Caption = s2 & New String(Chr(0), 64 - Len(s2))
 
-                    szObenZeichen = s2
-                    If Len(szObenZeichen) < 5 Then szObenZeichen = New String(Chr(0), 5) & szObenZeichen
-                    .m_Caption_Last4 = Mid(szObenZeichen, 1 + Len(szObenZeichen) - 4, 4) & New String(Chr(0), 60)
-                    .m_Caption_Last5 = Mid(szObenZeichen, 1 + Len(szObenZeichen) - 5, 5) & New String(Chr(0), 59)
+                    padded_caption = s2
+                    If Len(padded_caption) < 5 Then padded_caption = New String(Chr(0), 5) & padded_caption
+                    .m_Caption_Last4 = Mid(padded_caption, 1 + Len(padded_caption) - 4, 4) & New String(Chr(0), 60)
+                    .m_Caption_Last5 = Mid(padded_caption, 1 + Len(padded_caption) - 5, 5) & New String(Chr(0), 59)
 
                     'SatPosition()
                     ReDim .m_SatPosition(500)
@@ -455,8 +455,8 @@ Partial Public Class form_progedit
                     ' once they are done.
                     listview_tree_channel_in.Hide()
 
-                    ' This is a line-based scan, not an XML parser. switch1 marks being inside
-                    ' zapit and switch2 inside a bouquet. Channels count only when both are set,
+                    ' This is a line-based scan, not an XML parser. in_zapit marks being inside
+                    ' zapit and in_bouquet inside a bouquet. Channels count only when both are set,
                     ' and </zapit> ends the scan.
                     Do While sr.Peek() <> -1
                         s1 = sr.ReadLine
@@ -466,22 +466,22 @@ Partial Public Class form_progedit
                         s1 = Replace(s1, Chr(9), " ")
 
                         If InStr(1, LCase(s1), "</zapit>") > 0 Then
-                            switch1 = 0 : Exit Do
+                            in_zapit = 0 : Exit Do
                         End If
 
                         If InStr(1, LCase(s1), "</bouquet>") > 0 Then
-                            switch2 = 0
+                            in_bouquet = 0
                         End If
 
                         ' The switches are set after this check, so a channel on the same line as
                         ' the opening bouquet tag is not counted.
-                        If switch1 = True And switch2 = True And InStr(1, LCase(s1), "<channel") > 0 Then
+                        If in_zapit = True And in_bouquet = True And InStr(1, LCase(s1), "<channel") > 0 Then
                             z = z + 1
                             ' The channel array grows by one per channel from index 1, and z is
                             ' reset for each bouquet.
                             ReDim Preserve ChannelTree(b).m_ChannelsInTree(z)
                             ChannelTree(b).m_ChannelsCount = Convert.ToInt32(z)
-                            ChannelTree(b).m_Caption = Mid(szaktcaption & New String(Chr(0), 64), 1, 64)
+                            ChannelTree(b).m_Caption = Mid(bouquet_name & New String(Chr(0), 64), 1, 64)
 
                             ' The offset 12 is the length of ` serviceid="`, and tsid, onid and
                             ' name below use 7 for the same reason. Each search starts after the
@@ -510,13 +510,13 @@ Partial Public Class form_progedit
                         End If
 
                         'switcher
-                        If InStr(1, LCase(s1), "<zapit") > 0 Then switch1 = True
+                        If InStr(1, LCase(s1), "<zapit") > 0 Then in_zapit = True
                         If InStr(1, LCase(s1), "<bouquet") > 0 Then
-                            switch2 = True
+                            in_bouquet = True
 
                             s1 = Mid(s1, InStr(1, LCase(s1), " name=" & Chr(34)) + 7, Len(s1))
                             ' The entities the .xml save writes (Str2Neutrino) are turned back into their characters.
-                            szaktcaption = System.Net.WebUtility.HtmlDecode(Mid(s1, 1, InStr(1, s1, Chr(34)) - 1))
+                            bouquet_name = System.Net.WebUtility.HtmlDecode(Mid(s1, 1, InStr(1, s1, Chr(34)) - 1))
                             b = b + 1
                             z = 0
                             ' The item count follows the number of bouquets seen so far.
@@ -524,7 +524,7 @@ Partial Public Class form_progedit
 
                             ReDim Preserve ChannelTree(b)
 
-                            ChannelTree(b).m_Caption = Mid(szaktcaption & New String(Chr(0), 64), 1, 64)
+                            ChannelTree(b).m_Caption = Mid(bouquet_name & New String(Chr(0), 64), 1, 64)
 
                             ChannelTree(b).m_StructSize = empty_m_StructSize_TreePerFolder
                             ChannelTree(b).m_StructSizePerFolder = empty_m_StructSize_TreePerFolder
