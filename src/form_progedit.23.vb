@@ -236,12 +236,12 @@ Partial Public Class form_progedit
                             If tree_file.Length() = tree_file.Position Then
                                 Exit For
                             End If
-                            Dim ChannelsTotalperFolder As Integer
+                            Dim channel_record_size As Integer
                             ' The per-channel record size is worked out from the folder's declared
                             ' size. Example: m_StructSize 536 with 10 channels gives (536 - 136) /
                             ' 10 = 40 bytes. The division is floating point, and assigning it to
                             ' an Integer rounds to the nearest value, halves to even.
-                            ChannelsTotalperFolder = Convert.ToInt32(ChannelTree(i).m_StructSize - tmplength) / Convert.ToInt32(ChannelTree(i).m_ChannelsCount)
+                            channel_record_size = Convert.ToInt32(ChannelTree(i).m_StructSize - tmplength) / Convert.ToInt32(ChannelTree(i).m_ChannelsCount)
 
                             For j = 1 To Convert.ToInt32(ChannelTree(i).m_ChannelsCount)
 
@@ -251,7 +251,7 @@ Partial Public Class form_progedit
 
                                 ' Each channel record starts with 16 fixed bytes (six 2-byte
                                 ' fields and a 4-byte frequency). The optional fields after them
-                                ' are read only while they fit in ChannelsTotalperFolder, so
+                                ' are read only while they fit in channel_record_size, so
                                 ' records from older, shorter layouts leave those fields at their
                                 ' defaults.
                                 Dim k As Integer = 0
@@ -283,40 +283,40 @@ Partial Public Class form_progedit
                                 tmplength = tmplength + 4 : k = k + 4
                                 ChannelTree(i).m_ChannelsInTree(j).m_Freq = BitConverter.ToInt32(buffer4, 0)
 
-                                If k + 4 <= ChannelsTotalperFolder Then
+                                If k + 4 <= channel_record_size Then
                                     tree_file.Read(buffer4, 0, 4)
                                     tmplength = tmplength + 4 : k = k + 4
                                     ChannelTree(i).m_ChannelsInTree(j).m_DeviceID_m_SubID = BitConverter.ToUInt32(buffer4, 0)
                                 End If
-                                If k + 1 <= ChannelsTotalperFolder Then
+                                If k + 1 <= channel_record_size Then
                                     buffer4 = New Byte(3) {} : tree_file.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                     ChannelTree(i).m_ChannelsInTree(j).m_DeviceID_m_Type = BitConverter.ToUInt16(buffer4, 0)
                                 End If
 
-                                If k + 8 <= ChannelsTotalperFolder Then
+                                If k + 8 <= channel_record_size Then
                                     tmp_buf = New Byte(127) {}
                                     tree_file.Read(tmp_buf, 0, 8)
                                     tmplength = tmplength + 8 : k = k + 8
                                     ChannelTree(i).m_ChannelsInTree(j).m_DeviceID_m_DllID = UnicodeLib.GetString(tmp_buf)
                                 End If
 
-                                If k + 1 <= ChannelsTotalperFolder Then
+                                If k + 1 <= channel_record_size Then
                                     tree_file.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                     ChannelTree(i).m_ChannelsInTree(j).m_MulticastGroup1 = BitConverter.ToInt16(buffer4, 0)
                                 End If
-                                If k + 1 <= ChannelsTotalperFolder Then
+                                If k + 1 <= channel_record_size Then
                                     tree_file.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                     ChannelTree(i).m_ChannelsInTree(j).m_MulticastGroup2 = BitConverter.ToInt16(buffer4, 0)
                                 End If
-                                If k + 1 <= ChannelsTotalperFolder Then
+                                If k + 1 <= channel_record_size Then
                                     tree_file.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                     ChannelTree(i).m_ChannelsInTree(j).m_MulticastGroup3 = BitConverter.ToInt16(buffer4, 0)
                                 End If
-                                If k + 1 <= ChannelsTotalperFolder Then
+                                If k + 1 <= channel_record_size Then
                                     tree_file.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                     ChannelTree(i).m_ChannelsInTree(j).m_MulticastGroup4 = BitConverter.ToInt16(buffer4, 0)
@@ -326,12 +326,12 @@ Partial Public Class form_progedit
                                 ' the next channel starts on its record boundary. Example: a
                                 ' 40-byte record reads 16 + 4 + 1 + 8 + 4 = 33 bytes here, then
                                 ' skips the last 7.
-                                While k < ChannelsTotalperFolder
+                                While k < channel_record_size
                                     If tree_file.Position > Convert.ToInt32(HeaderTree.m_FileLength) Then Exit While
                                     tree_file.Read(buffer4, 0, 1)
                                     tmplength = tmplength + 1 : k = k + 1
                                 End While
-                                ' This is normally ChannelsTotalperFolder, and it is less only
+                                ' This is normally channel_record_size, and it is less only
                                 ' when the record was cut short by m_FileLength.
                                 ChannelTree(i).m_StructSizePerChannel = k
                                 'map tmp and ChannelTree to fix size per channel - must be the same for all spacer and channels...
