@@ -91,7 +91,7 @@ Partial Public Class form_progedit
                 ' 128 bytes decode as 64 UTF-16 characters, and any trailing NULs stay in the
                 ' string.
                 HeaderTree.m_Caption = UnicodeLib.GetString(tmp_buf)
-                l_caption_Tree.Text = CType(HeaderTree.m_Caption, System.String)
+                l_caption_Tree.Text = HeaderTree.m_Caption
 
                 szZeichen = l_caption_Tree.Text
                 ' Captions shorter than five characters get five NULs in front, so the Mid calls
@@ -211,7 +211,7 @@ Partial Public Class form_progedit
                         tmplength = tmplength + 128
                         t_treefolder.Text = UnicodeLib.GetString(tmp_buf)
 
-                        ChannelTree(i).m_Caption = CType(t_treefolder.Text, System.String)
+                        ChannelTree(i).m_Caption = t_treefolder.Text
                         buffer4 = New Byte(3) {}
                         tree_file.Read(buffer4, 0, 4)
                         tmplength = tmplength + 4
@@ -228,11 +228,11 @@ Partial Public Class form_progedit
                             tree_file.Close()
                             Return False
                         End If
-                        ReDim ChannelTree(i).m_ChannelsInTree(Convert.ToInt32(ChannelTree(i).m_ChannelsCount))
+                        ReDim ChannelTree(i).m_ChannelsInTree(ChannelTree(i).m_ChannelsCount)
                         ' Channels are parsed only when the folder declares both channels and
                         ' space beyond its 136-byte header. Otherwise the next step treats the
                         ' whole remainder as raw data.
-                        If Convert.ToInt32(ChannelTree(i).m_ChannelsCount) > 0 And Convert.ToInt32(ChannelTree(i).m_StructSize - tmplength) > 0 Then
+                        If ChannelTree(i).m_ChannelsCount > 0 And ChannelTree(i).m_StructSize - tmplength > 0 Then
                             If tree_file.Length() = tree_file.Position Then
                                 Exit For
                             End If
@@ -241,9 +241,9 @@ Partial Public Class form_progedit
                             ' size. Example: m_StructSize 536 with 10 channels gives (536 - 136) /
                             ' 10 = 40 bytes. The division is floating point, and assigning it to
                             ' an Integer rounds to the nearest value, halves to even.
-                            channel_record_size = Convert.ToInt32(ChannelTree(i).m_StructSize - tmplength) / Convert.ToInt32(ChannelTree(i).m_ChannelsCount)
+                            channel_record_size = (ChannelTree(i).m_StructSize - tmplength) / ChannelTree(i).m_ChannelsCount
 
-                            For j = 1 To Convert.ToInt32(ChannelTree(i).m_ChannelsCount)
+                            For j = 1 To ChannelTree(i).m_ChannelsCount
 
                                 If tree_file.Position > Convert.ToInt32(HeaderTree.m_FileLength) Then
                                     Exit For
@@ -480,7 +480,7 @@ Partial Public Class form_progedit
                             ' The channel array grows by one per channel from index 1, and z is
                             ' reset for each bouquet.
                             ReDim Preserve ChannelTree(b).m_ChannelsInTree(z)
-                            ChannelTree(b).m_ChannelsCount = Convert.ToInt32(z)
+                            ChannelTree(b).m_ChannelsCount = z
                             ChannelTree(b).m_Caption = Mid(bouquet_name & New String(Chr(0), 64), 1, 64)
 
                             ' The offset 12 is the length of ` serviceid="`, and tsid, onid and
@@ -536,10 +536,10 @@ Partial Public Class form_progedit
 
                     For b = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
                         ' The file length starts at the header size and adds every folder.
-                        HeaderTree.m_FileLength = Convert.ToUInt32(HeaderTree.m_FileLength + ChannelTree(1).m_StructSizePerFolder + (ChannelTree(1).m_StructSizePerChannel * Convert.ToInt32(ChannelTree(b).m_ChannelsCount)))
+                        HeaderTree.m_FileLength = Convert.ToUInt32(HeaderTree.m_FileLength + ChannelTree(1).m_StructSizePerFolder + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(b).m_ChannelsCount))
                         ' The folder size is the inverse of the tree reader's split. Example: 136
                         ' + 40 × 10 channels = 536.
-                        ChannelTree(b).m_StructSize = Convert.ToInt32(ChannelTree(1).m_StructSizePerFolder + (ChannelTree(1).m_StructSizePerChannel * Convert.ToInt32(ChannelTree(b).m_ChannelsCount)))
+                        ChannelTree(b).m_StructSize = ChannelTree(1).m_StructSizePerFolder + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(b).m_ChannelsCount)
                     Next
 
 
