@@ -460,7 +460,6 @@ Partial Public Class form_progedit
                     ' and </zapit> ends the scan.
                     Do While sr.Peek() <> -1
                         s1 = sr.ReadLine
-                        s2 = s1
                         ' Tabs become spaces so that the search strings, which start with a space,
                         ' also match tab-separated attributes.
                         s1 = Replace(s1, Chr(9), " ")
