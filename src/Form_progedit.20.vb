@@ -75,7 +75,7 @@ Partial Public Class form_progedit
         End If
 
         ' header information
-        l_ID.Text = "ID:" & Hex$(Convert.ToInt32(Header.m_ID)).ToString
+        l_ID.Text = "ID:" & Hex$(Convert.ToInt32(Header.m_ID))
         l_Version.Text = Header.m_Version.ToString
         l_headersize.Text = Header.m_HeaderSize.ToString
 
@@ -120,7 +120,7 @@ Partial Public Class form_progedit
         ' The file length is the header plus one fixed-size record per channel, counting the one
         ' being added. For example, a header size of 16, a struct size of 600 and 2 existing
         ' channels give 16 + 3 * 600 = 1816.
-        Header.m_FileLength = Convert.ToInt32(Header.m_HeaderSize) + ((count_existing_channels + 1) * Convert.ToInt32(Channel(1).m_StructSize))
+        Header.m_FileLength = Convert.ToInt32(Header.m_HeaderSize) + ((count_existing_channels + 1) * Channel(1).m_StructSize)
         l_fileposition.Text = "/ " & Convert.ToInt32(Header.m_FileLength)
 
         lbl_Items.Refresh()
@@ -355,7 +355,7 @@ Partial Public Class form_progedit
         End If
 
         ' update header information
-        Header.m_FileLength = Convert.ToInt32(Header.m_HeaderSize) + ((count_existing_channels + 1) * Convert.ToInt32(Channel(1).m_StructSize))
+        Header.m_FileLength = Convert.ToInt32(Header.m_HeaderSize) + ((count_existing_channels + 1) * Channel(1).m_StructSize)
 
         ' fill the new list array with the exchanged array
         ReDim Channel(count_channels_with_added_channel)
@@ -385,7 +385,7 @@ Partial Public Class form_progedit
         Else
             ' The encodings are applied in the reverse order of storing, which turns the stored
             ' language back into the typed text.
-            t_lng.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_Language.ToString))
+            t_lng.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_Language))
         End If
         t_cpid.Text = Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_compostion_page_id_PageNumber.ToString
         t_ancpid.Text = Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_ancillary_page_id_MagazineNumber.ToString

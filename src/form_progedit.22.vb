@@ -123,8 +123,8 @@ Partial Public Class form_progedit
             ' it holds; with folder size 40, channel size 8 and 3 channels the folder adds 40 + 24
             ' = 64 bytes. The product is Integer arithmetic, so it raises an OverflowException if
             ' it exceeds the Integer range before it is added to the Long.
-            filesize = filesize + CInt(ChannelTree(long_i).m_StructSizePerFolder) + _
-                       (CInt(ChannelTree(long_i).m_StructSizePerChannel) * CInt(ChannelTree(long_i).m_ChannelsCount))
+            filesize = filesize + ChannelTree(long_i).m_StructSizePerFolder + _
+                       (ChannelTree(long_i).m_StructSizePerChannel * ChannelTree(long_i).m_ChannelsCount)
         Next long_i
 
         Return filesize
