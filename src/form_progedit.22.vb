@@ -231,9 +231,7 @@ Partial Public Class form_progedit
         ' leaves without loading.
         If channellisttree_OK4loading = False Then
             Dim msgboxstring As Object
-            Dim msgboxtext As String
-            msgboxtext = "Maybe the channel list would not loaded or was modified." & Chr(10) & "I recommend to save the channel list before." & Chr(10) & "Do you really want to load channel list tree ?"
-            msgboxstring = MsgBox(msgboxtext, MsgBoxStyle.YesNo, "ProgEdit - Open Channel List Tree - Warning")
+            msgboxstring = MsgBox("Maybe the channel list would not loaded or was modified." & Chr(10) & "I recommend to save the channel list before." & Chr(10) & "Do you really want to load channel list tree ?", MsgBoxStyle.YesNo, "ProgEdit - Open Channel List Tree - Warning")
             If msgboxstring = MsgBoxResult.No Then Exit Sub
         End If
         If OpenChannelTree() = True Then
