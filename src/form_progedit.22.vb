@@ -230,9 +230,9 @@ Partial Public Class form_progedit
         ' While the flag is False the user must confirm before the tree is loaded; answering No
         ' leaves without loading.
         If channellisttree_OK4loading = False Then
-            Dim msgboxstring As Object
-            msgboxstring = MsgBox("Maybe the channel list would not loaded or was modified." & Chr(10) & "I recommend to save the channel list before." & Chr(10) & "Do you really want to load channel list tree ?", MsgBoxStyle.YesNo, "ProgEdit - Open Channel List Tree - Warning")
-            If msgboxstring = MsgBoxResult.No Then Exit Sub
+            Dim msgboxreply As Object
+            msgboxreply = MsgBox("Maybe the channel list would not loaded or was modified." & Chr(10) & "I recommend to save the channel list before." & Chr(10) & "Do you really want to load channel list tree ?", MsgBoxStyle.YesNo, "ProgEdit - Open Channel List Tree - Warning")
+            If msgboxreply = MsgBoxResult.No Then Exit Sub
         End If
         If OpenChannelTree() = True Then
             Check_channellist4Double(False)
