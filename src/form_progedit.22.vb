@@ -123,8 +123,8 @@ Partial Public Class form_progedit
             ' it holds; with folder size 40, channel size 8 and 3 channels the folder adds 40 + 24
             ' = 64 bytes. The product is Integer arithmetic, so it raises an OverflowException if
             ' it exceeds the Integer range before it is added to the Long.
-            filesize = filesize + CInt(ChannelTree(long_i).m_StructSizePerFolder) + _
-                       (CInt(ChannelTree(long_i).m_StructSizePerChannel) * CInt(ChannelTree(long_i).m_ChannelsCount))
+            filesize = filesize + ChannelTree(long_i).m_StructSizePerFolder + _
+                       (ChannelTree(long_i).m_StructSizePerChannel * ChannelTree(long_i).m_ChannelsCount)
         Next long_i
 
         Return filesize
@@ -230,11 +230,9 @@ Partial Public Class form_progedit
         ' While the flag is False the user must confirm before the tree is loaded; answering No
         ' leaves without loading.
         If channellisttree_OK4loading = False Then
-            Dim msgboxstring As Object
-            Dim msgboxtext As String
-            msgboxtext = "Maybe the channel list would not loaded or was modified." & Chr(10) & "I recommend to save the channel list before." & Chr(10) & "Do you really want to load channel list tree ?"
-            msgboxstring = MsgBox(msgboxtext, MsgBoxStyle.YesNo, "ProgEdit - Open Channel List Tree - Warning")
-            If msgboxstring = MsgBoxResult.No Then Exit Sub
+            Dim msgboxreply As Object
+            msgboxreply = MsgBox("Maybe the channel list would not loaded or was modified." & Chr(10) & "I recommend to save the channel list before." & Chr(10) & "Do you really want to load channel list tree ?", MsgBoxStyle.YesNo, "ProgEdit - Open Channel List Tree - Warning")
+            If msgboxreply = MsgBoxResult.No Then Exit Sub
         End If
         If OpenChannelTree() = True Then
             Check_channellist4Double(False)
