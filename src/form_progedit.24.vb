@@ -129,7 +129,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
         ' ----------------------------------------------------------------------------------------
 
         Dim I2, IC As Integer
-        Dim back As Boolean
+        Dim ChannelSelected As Boolean
 
         ' Dynamic lists are only shown, never rearranged.
         If (HeaderTree.m_Type = LIST_TYPE.LT_DYNAMIC) Then
@@ -152,14 +152,14 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
             If Not (TreeView_ChannelTree.SelectedNode.Parent.Text = HeaderTree.m_Caption) Then
                 I2 = TreeView_ChannelTree.SelectedNode.Parent.Index + 1
                 IC = Convert.ToString(TreeView_ChannelTree.SelectedNode.Index + 1)
-                back = True
+                ChannelSelected = True
             Else
                 I2 = TreeView_ChannelTree.SelectedNode.Index + 1
-                back = False
+                ChannelSelected = False
             End If
             ' Only slot 1 is used, as scratch space for three-step swaps.
             Dim ChannelTreeHelp(1) As TChannelTreeInfoStruct
-            If back Then
+            If ChannelSelected Then
 
                 If (IC > 1) Then
                     ' Swaps channel slots IC - 1 and IC through the scratch slot. For example,
@@ -242,7 +242,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
 
             ' The tree nodes are moved only after the array swap, so the displayed order
             ' matches ChannelTree.
-            If Not (back) Then
+            If Not (ChannelSelected) Then
                 If (I2 > 1) Then
                     Dim SourceNode As TreeNode
                     Dim DestinationNode As TreeNode
@@ -273,7 +273,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
         ' ----------------------------------------------------------------------------------------
 
         Dim I2, IC As Integer
-        Dim back As Boolean
+        Dim ChannelSelected As Boolean
 
         If (HeaderTree.m_Type = LIST_TYPE.LT_DYNAMIC) Then
             MsgBox("*Dynamic channel list trees* are *readonly* !" & _
@@ -298,13 +298,13 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
             If Not (TreeView_ChannelTree.SelectedNode.Parent.Text = HeaderTree.m_Caption) Then
                 I2 = TreeView_ChannelTree.SelectedNode.Parent.Index + 1
                 IC = Convert.ToString(TreeView_ChannelTree.SelectedNode.Index + 1)
-                back = True
+                ChannelSelected = True
             Else
                 I2 = TreeView_ChannelTree.SelectedNode.Index + 1
-                back = False
+                ChannelSelected = False
             End If
             Dim ChannelTreeHelp(1) As TChannelTreeInfoStruct
-            If back Then
+            If ChannelSelected Then
 
                 ' Swaps channel slots IC and IC + 1 through the scratch slot.
                 If (IC < Convert.ToInt32(ChannelTree(I2).m_ChannelsCount)) Then
@@ -382,7 +382,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                     TreeView_ChannelTree.SelectedNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1)
                 End If
             End If
-            If Not (back) Then
+            If Not (ChannelSelected) Then
                 If (I2 < Convert.ToInt32(HeaderTree.m_ItemCount)) Then
                     Dim SourceNode As TreeNode
                     Dim DestinationNode As TreeNode
