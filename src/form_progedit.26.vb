@@ -210,13 +210,13 @@ Partial Public Class form_progedit
     End Sub
 
     Private Sub bt_treefolder_new_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_treefolder_new.Click
-        Dim t As String
+        Dim tree_name As String
         Dim n As Integer
 
-        t = InputBox("Please input the name of new channel list tree:", "ProgEdit - New Channel List Tree")
+        tree_name = InputBox("Please input the name of new channel list tree:", "ProgEdit - New Channel List Tree")
         ' InputBox returns an empty string when the user cancels or enters nothing, so the default
         ' name is used.
-        If t = "" Then t = "ProgEdit"
+        If tree_name = "" Then tree_name = "ProgEdit"
 
 
         'new header and empty trees
@@ -270,15 +270,15 @@ Partial Public Class form_progedit
         c_channeltype_Radio.Checked = True
         c_channeltype_Other.Checked = True
         ' The caption is padded with NUL characters to 64; a longer name is cut to 64.
-        HeaderTree.m_Caption = Mid(t + New String(ControlChars.NullChar, 64), 1, 64)
+        HeaderTree.m_Caption = Mid(tree_name + New String(ControlChars.NullChar, 64), 1, 64)
         ' Names shorter than 5 characters get five NULs in front, so the Mid calls below always
         ' have enough characters. For example, "TV" becomes 7 characters, Last4 becomes NUL NUL
         ' "TV", and Last5 becomes NUL NUL NUL "TV".
-        If Len(t) < 5 Then t = New String(ControlChars.NullChar, 5) + t
+        If Len(tree_name) < 5 Then tree_name = New String(ControlChars.NullChar, 5) + tree_name
         ' For "Sports", Last4 is "orts" and Last5 is "ports". Each is padded with NULs to 64
         ' characters.
-        HeaderTree.m_Caption_Last4 = Mid(t, 1 + Len(t) - 4, 4) + New String(ControlChars.NullChar, 60)
-        HeaderTree.m_Caption_Last5 = Mid(t, 1 + Len(t) - 5, 5) + New String(ControlChars.NullChar, 59)
+        HeaderTree.m_Caption_Last4 = Mid(tree_name, 1 + Len(tree_name) - 4, 4) + New String(ControlChars.NullChar, 60)
+        HeaderTree.m_Caption_Last5 = Mid(tree_name, 1 + Len(tree_name) - 5, 5) + New String(ControlChars.NullChar, 59)
         ' Slots 0 to 500 are allocated, and the count of used positions starts at 0.
         ReDim HeaderTree.m_SatPosition(500)
         For n = 1 To 500
