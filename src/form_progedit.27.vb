@@ -99,32 +99,32 @@ Partial Public Class form_progedit
         ' If the header cannot be read or the label text is not a number, execution goes on into
         ' the Then block with Err set, which is why Err.Number is tested there.
         On Error Resume Next
-        Dim m_Version As String
-        Dim dummy As String
+        Dim version_input As String
+        Dim active_line As String
         If Convert.ToInt32(Header.m_Version) <> Int(l_Version.Text) Then
             If Err.Number = 0 Then
                 ' The label is set back to the value the header really holds.
                 l_Version.Text = Header.m_Version.ToString
-                dummy = "Channel Version -> " & l_Version.Text & " <- is active" & vbLf
+                active_line = "Channel Version -> " & l_Version.Text & " <- is active" & vbLf
             Else
                 ' On error the prompt shows the last value the user entered instead.
-                dummy = "Channel Version -> " & Str(empty_m_Version) & " <- is active" & vbLf
+                active_line = "Channel Version -> " & Str(empty_m_Version) & " <- is active" & vbLf
             End If
         Else
-            dummy = "Channel Version -> " & Str(empty_m_Version) & " <- is active" & vbLf
+            active_line = "Channel Version -> " & Str(empty_m_Version) & " <- is active" & vbLf
         End If
-        m_Version = InputBox(vbLf & "113 for ProgDVB 4.53 - 4.69" & vbLf & _
-            "114 for ProgDVB 4.70 - 5.xx" & vbLf & dummy & _
+        version_input = InputBox(vbLf & "113 for ProgDVB 4.53 - 4.69" & vbLf & _
+            "114 for ProgDVB 4.70 - 5.xx" & vbLf & active_line & _
             "Please input the new version setting:", "ProgEdit - Version Changer for channellist", l_Version.Text)
         ' InputBox returns an empty string on Cancel, so nothing changes.
-        If m_Version = ("") Then
+        If version_input = ("") Then
             Exit Sub
         End If
 
-        m_Version = Str2Int(m_Version)
+        version_input = Str2Int(version_input)
         'If version is smaller than 113 do errormessage and exit
-        If Int(m_Version) < 113 Then
-            MsgBox("Your input : -> " & m_Version & " <- is not valid." & vbLf & _
+        If Int(version_input) < 113 Then
+            MsgBox("Your input : -> " & version_input & " <- is not valid." & vbLf & _
             "Only digits are allowed and must in minimum 113 or bigger !", MsgBoxStyle.Information, "ProgEdit - Version Changer for channellist")
             Exit Sub
         End If
@@ -135,18 +135,18 @@ Partial Public Class form_progedit
             If Err.Number = 0 Then
                 ' From here on a failing conversion raises an error instead of being skipped.
                 On Error GoTo 0
-                Header.m_Version = Convert.ToUInt32(m_Version)
-                l_Version.Text = m_Version
+                Header.m_Version = Convert.ToUInt32(version_input)
+                l_Version.Text = version_input
                 ' Kept so the prompt can show this value when the header cannot be read.
-                empty_m_Version = Int(m_Version)
+                empty_m_Version = Int(version_input)
             Else
-                Header.m_Version = Convert.ToUInt32(m_Version)
-                l_Version.Text = m_Version
-                empty_m_Version = Int(m_Version)
+                Header.m_Version = Convert.ToUInt32(version_input)
+                l_Version.Text = version_input
+                empty_m_Version = Int(version_input)
             End If
         Else
-            l_Version.Text = m_Version
-            empty_m_Version = Int(m_Version)
+            l_Version.Text = version_input
+            empty_m_Version = Int(version_input)
         End If
     End Sub
 
@@ -154,29 +154,29 @@ Partial Public Class form_progedit
         ' The tree version follows the same steps as the channel list version, with 105 as the
         ' minimum.
         On Error Resume Next
-        Dim m_Version As String
-        Dim dummy As String
+        Dim version_input As String
+        Dim active_line As String
         If Int(HeaderTree.m_Version) <> Int(l_Version_Tree.Text) Then
             If Err.Number = 0 Then
                 l_Version_Tree.Text = HeaderTree.m_Version.ToString
-                dummy = "Channel Tree Version -> " & l_Version_Tree.Text & " <- is active" & vbLf
+                active_line = "Channel Tree Version -> " & l_Version_Tree.Text & " <- is active" & vbLf
             Else
-                dummy = "Channel Tree Version -> " & Str(empty_m_Version_Tree) & " <- is active" & vbLf
+                active_line = "Channel Tree Version -> " & Str(empty_m_Version_Tree) & " <- is active" & vbLf
             End If
         Else
-            dummy = "Channel Tree Version -> " & Str(empty_m_Version_Tree) & " <- is active" & vbLf
+            active_line = "Channel Tree Version -> " & Str(empty_m_Version_Tree) & " <- is active" & vbLf
         End If
-        m_Version = InputBox(vbLf & "105 for ProgDVB 4.53 - 4.66" & vbLf & _
+        version_input = InputBox(vbLf & "105 for ProgDVB 4.53 - 4.66" & vbLf & _
             "106 for ProgDVB 4.70 - 4.82" & vbLf & "107 for ProgDVB 4.83 - 5.xx" & vbLf & _
-            dummy & "Please input the new version setting:", "ProgEdit - Version Changer for channellist.tree", l_Version_Tree.Text)
-        If m_Version = ("") Then
+            active_line & "Please input the new version setting:", "ProgEdit - Version Changer for channellist.tree", l_Version_Tree.Text)
+        If version_input = ("") Then
             Exit Sub
         End If
 
-        m_Version = Str2Int(m_Version)
+        version_input = Str2Int(version_input)
         'If version is smaller than 105 do errormessage and exit
-        If Int(m_Version) < 105 Then
-            MsgBox("Your input : -> " & m_Version & " <- is not valid." & vbLf & _
+        If Int(version_input) < 105 Then
+            MsgBox("Your input : -> " & version_input & " <- is not valid." & vbLf & _
            "Only digits are allowed and must in minimum 105 or bigger !", MsgBoxStyle.Information, "ProgEdit - Version Changer for channellist.tree")
             Exit Sub
         End If
@@ -185,17 +185,17 @@ Partial Public Class form_progedit
             If Err.Number = 0 Then
                 ' From here on a failing conversion raises an error instead of being skipped.
                 On Error GoTo 0
-                HeaderTree.m_Version = Convert.ToUInt32(m_Version)
-                l_Version_Tree.Text = m_Version
-                empty_m_Version_Tree = Int(m_Version)
+                HeaderTree.m_Version = Convert.ToUInt32(version_input)
+                l_Version_Tree.Text = version_input
+                empty_m_Version_Tree = Int(version_input)
             Else
-                HeaderTree.m_Version = Convert.ToUInt32(m_Version)
-                l_Version_Tree.Text = m_Version
-                empty_m_Version_Tree = Int(m_Version)
+                HeaderTree.m_Version = Convert.ToUInt32(version_input)
+                l_Version_Tree.Text = version_input
+                empty_m_Version_Tree = Int(version_input)
             End If
         Else
-            l_Version_Tree.Text = m_Version
-            empty_m_Version_Tree = Int(m_Version)
+            l_Version_Tree.Text = version_input
+            empty_m_Version_Tree = Int(version_input)
         End If
         ' The tree is redrawn after every accepted version change.
         DisplayTree(False)
