@@ -95,7 +95,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                     ' Each folder adds per-channel size times its channel count.
                     ' ChannelTree(1) already holds the new per-channel size here. Example:
                     ' folders with 3 and 5 channels at 33 add 99 + 165, so 372 becomes 636.
-                    HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + (Convert.ToInt32(ChannelTree(1).m_StructSizePerChannel) * Convert.ToInt32(ChannelTree(a).m_ChannelsCount)))
+                    HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(a).m_ChannelsCount))
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next a
                 l_structure_tree.Text = Int(Answer)
@@ -108,7 +108,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                     ChannelTree(a).m_StructSize = Int(Answer) + (Int(Answer1) * Int(ChannelTree(a).m_ChannelsCount))
                     ChannelTree(a).m_StructSizePerFolder = Int(Answer)
                     ChannelTree(a).m_StructSizePerChannel = Int(Answer1)
-                    HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + (Convert.ToInt32(ChannelTree(1).m_StructSizePerChannel) * Convert.ToInt32(ChannelTree(a).m_ChannelsCount)))
+                    HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(a).m_ChannelsCount))
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next a
                 l_structure_tree.Text = Int(Answer)
@@ -177,8 +177,8 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         Dim tmp As Integer
                         Dim ChannelTreeHelp1(1) As TChannelTreeInfoStruct
                         TempString = TreeView_ChannelTree.SelectedNode.Text
-                        tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount) - 1
-                        ChannelTree(I2).m_ChannelsCount = Convert.ToInt32(tmp)
+                        tmp = ChannelTree(I2).m_ChannelsCount - 1
+                        ChannelTree(I2).m_ChannelsCount = tmp
                         ' The source folder's m_StructSize drops by one per-channel record for
                         ' the removed channel.
                         ChannelTree(I2).m_StructSize -= ChannelTree(I2).m_StructSizePerChannel
@@ -203,14 +203,14 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         TreeView_ChannelTree.SelectedNode.Remove()
                         I2 = I2 - 1
                         IC = 1
-                        tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount)
+                        tmp = ChannelTree(I2).m_ChannelsCount
                         ReDim ChannelTreeHelp(1).m_ChannelsInTree(tmp)
                         Array.Copy(ChannelTree(I2).m_ChannelsInTree, ChannelTreeHelp(1).m_ChannelsInTree, tmp + 1)
                         ' The previous folder grows by one. Its old channels go back to slots
                         ' 1..tmp-1 and the moved channel takes the last slot, tmp. Example: 5
                         ' channels become 6, with the new one at slot 6.
-                        tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount) + 1
-                        ChannelTree(I2).m_ChannelsCount = Convert.ToInt32(tmp)
+                        tmp = ChannelTree(I2).m_ChannelsCount + 1
+                        ChannelTree(I2).m_ChannelsCount = tmp
                         ChannelTree(I2).m_StructSize += ChannelTree(I2).m_StructSizePerChannel
                         ReDim ChannelTree(I2).m_ChannelsInTree(tmp)
 
@@ -307,13 +307,13 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
             If ChannelSelected Then
 
                 ' Swaps channel slots IC and IC + 1 through the scratch slot.
-                If (IC < Convert.ToInt32(ChannelTree(I2).m_ChannelsCount)) Then
+                If (IC < ChannelTree(I2).m_ChannelsCount) Then
                     ReDim ChannelTreeHelp(1).m_ChannelsInTree(1)
                     Array.Copy(ChannelTree(I2).m_ChannelsInTree, IC, ChannelTreeHelp(1).m_ChannelsInTree, 1, 1)
                     Array.Copy(ChannelTree(I2).m_ChannelsInTree, IC + 1, ChannelTree(I2).m_ChannelsInTree, IC, 1)
                     Array.Copy(ChannelTreeHelp(1).m_ChannelsInTree, 1, ChannelTree(I2).m_ChannelsInTree, IC + 1, 1)
                     TreeView_ChannelTree.SelectedNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(IC - 2)
-                ElseIf (IC = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount)) Then
+                ElseIf (IC = ChannelTree(I2).m_ChannelsCount) Then
 
                     ' Crossing into the next folder is only possible when this is not the last
                     ' folder.
@@ -322,8 +322,8 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         Dim tmp As Integer
                         Dim ChannelTreeHelp1(1) As TChannelTreeInfoStruct
                         TempString = TreeView_ChannelTree.SelectedNode.Text
-                        tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount) - 1
-                        ChannelTree(I2).m_ChannelsCount = Convert.ToInt32(tmp)
+                        tmp = ChannelTree(I2).m_ChannelsCount - 1
+                        ChannelTree(I2).m_ChannelsCount = tmp
                         ChannelTree(I2).m_StructSize -= ChannelTree(I2).m_StructSizePerChannel
                         ReDim ChannelTreeHelp(1).m_ChannelsInTree(tmp)
 
@@ -342,13 +342,13 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         TreeView_ChannelTree.SelectedNode.Remove()
                         I2 = I2 + 1
                         IC = 1
-                        tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount)
+                        tmp = ChannelTree(I2).m_ChannelsCount
                         ReDim ChannelTreeHelp(1).m_ChannelsInTree(tmp)
                         Array.Copy(ChannelTree(I2).m_ChannelsInTree, ChannelTreeHelp(1).m_ChannelsInTree, tmp + 1)
                         ' The next folder grows by one, and its old channels shift to slots
                         ' 2..tmp.
-                        tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount) + 1
-                        ChannelTree(I2).m_ChannelsCount = Convert.ToInt32(tmp)
+                        tmp = ChannelTree(I2).m_ChannelsCount + 1
+                        ChannelTree(I2).m_ChannelsCount = tmp
                         ChannelTree(I2).m_StructSize += ChannelTree(I2).m_StructSizePerChannel
                         ReDim ChannelTree(I2).m_ChannelsInTree(tmp)
 
@@ -394,7 +394,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                     TreeView_ChannelTree.SelectedNode = SourceNode
                 End If
             Else
-                If (IC < Convert.ToInt32(ChannelTree(I2).m_ChannelsCount)) Then
+                If (IC < ChannelTree(I2).m_ChannelsCount) Then
                     Dim SourceNode As TreeNode
                     Dim DestinationNode As TreeNode
                     SourceNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(IC - 1)

@@ -77,7 +77,7 @@ Partial Public Class form_progedit
             System.Array.Copy(ChannelTree(selected_node_folder).m_ChannelsInTree, selected_node_entry, ChannelTree(selected_node_folder).m_ChannelsInTree, selected_node_entry + 1, (entries_count_old + 1 + i - selected_node_entry))
             ChannelTree(selected_node_folder).m_ChannelsCount = entries_count_old + 1 + i
             ' The folder's struct size grows by one per-channel record for each added channel.
-            ChannelTree(selected_node_folder).m_StructSize = Convert.ToInt32(ChannelTree(selected_node_folder).m_StructSize) + empty_m_StructSize_TreePerChannel
+            ChannelTree(selected_node_folder).m_StructSize = ChannelTree(selected_node_folder).m_StructSize + empty_m_StructSize_TreePerChannel
             ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_Freq = Str2Int(t_freq.Text)
             ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_LNB = Convert.ToUInt16(t_LNB.Text)
             ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_NID = Convert.ToUInt32(t_NID.Text)
@@ -143,7 +143,7 @@ Partial Public Class form_progedit
         entries_count_old = TreeView_ChannelTree.SelectedNode.GetNodeCount(True)
         selected_node_folder = TreeView_ChannelTree.SelectedNode.Parent.Index + 1
         entries_count_old_folder = TreeView_ChannelTree.SelectedNode.Parent.GetNodeCount(True)
-        t_str = "Stehe auf Node:" & Str(selected_node_folder) & "/" & Str(selected_node_entry) & "mitBezeichnung:" & TreeView_ChannelTree.SelectedNode.Parent.Text.ToString() & "/" & TreeView_ChannelTree.SelectedNode.Text.ToString() & "Anzahl ist:" & Str(entries_count_old_folder) & "/" & entries_count_old
+        t_str = "Stehe auf Node:" & Str(selected_node_folder) & "/" & Str(selected_node_entry) & "mitBezeichnung:" & TreeView_ChannelTree.SelectedNode.Parent.Text & "/" & TreeView_ChannelTree.SelectedNode.Text & "Anzahl ist:" & Str(entries_count_old_folder) & "/" & entries_count_old
         MsgBox(t_str, MsgBoxStyle.Information)
     End Function
 

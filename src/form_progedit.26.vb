@@ -153,7 +153,7 @@ Partial Public Class form_progedit
                 bt_down.Enabled = True
                 bt_left.Enabled = True
                 bt_right.Enabled = True
-                t_treefolder.Text = CStr(TreeView_ChannelTree.SelectedNode.Parent.Text)
+                t_treefolder.Text = TreeView_ChannelTree.SelectedNode.Parent.Text
                 ' Folder node indices are 0-based, but ChannelTree is 1-based, hence the + 1.
                 n2pos = TreeView_ChannelTree.SelectedNode.Parent.Index + 1
             Else
@@ -164,7 +164,7 @@ Partial Public Class form_progedit
                 bt_down.Enabled = True
                 bt_left.Enabled = True
                 bt_right.Enabled = True
-                t_treefolder.Text = CStr(TreeView_ChannelTree.SelectedNode.Text)
+                t_treefolder.Text = TreeView_ChannelTree.SelectedNode.Text
                 n2pos = TreeView_ChannelTree.SelectedNode.Index + 1
             End If
             If TreeView_ChannelTree.SelectedNode.Parent.Text <> HeaderTree.m_Caption Then
@@ -403,7 +403,7 @@ Partial Public Class form_progedit
             If (Channel(ind).m_DeviceID_m_DllID) = Nothing Then
                 t_DLLID.Text = ""
             Else
-                t_DLLID.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(CStr(Channel(ind).m_DeviceID_m_DllID)))
+                t_DLLID.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(Channel(ind).m_DeviceID_m_DllID))
             End If
             t_Port.Text = CStr(Channel(ind).m_Port)
             t_MultiCast.Text = Channel(ind).m_MulticastGroup1.ToString("D3") & "." & Channel(ind).m_MulticastGroup2.ToString("D3") & "." & Channel(ind).m_MulticastGroup3.ToString("D3") & "." & Channel(ind).m_MulticastGroup4.ToString("D3")
@@ -415,7 +415,7 @@ Partial Public Class form_progedit
             RetrieveLSType()
             t_stype.Text = CStr(Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_SubType)
 
-            t_lng.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(CStr(Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_Language)))
+            t_lng.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_Language))
 
             t_cpid.Text = CStr(Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_compostion_page_id_PageNumber)
             t_ancpid.Text = CStr(Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_ancillary_page_id_MagazineNumber)
