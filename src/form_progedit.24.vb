@@ -218,8 +218,6 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         Array.Copy(ChannelTreeHelp1(1).m_ChannelsInTree, 1, ChannelTree(I2).m_ChannelsInTree, tmp, 1)
                         '-------------Add a Node
                         TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Add(New TreeNode(TempString))
-                        Dim SourceNode As TreeNode = TreeView_ChannelTree.SelectedNode
-                        Dim DestinationNode As TreeNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Count - 1)
                         ' The appended node is the last child, at index tmp - 1, so it becomes
                         ' the selection.
                         TreeView_ChannelTree.SelectedNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(tmp - 1)
@@ -359,7 +357,6 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
 
                         '-------------Add a Node
                         TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Add(New TreeNode(TempString))
-                        Dim SourceNode As TreeNode = TreeView_ChannelTree.SelectedNode
                         Dim DestinationNode As TreeNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Count - 1)
                         DestinationNode.Remove()
                         ' The new node is moved from the end of the folder's children to index

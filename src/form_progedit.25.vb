@@ -333,7 +333,6 @@ Partial Public Class form_progedit
     Private Sub bt_treefolder_add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_treefolder_add.Click
         'Add
         Dim i As Integer
-        Dim ii As Integer
         Dim selected_node_folder As Integer
         If HeaderTree.m_Type = LIST_TYPE.LT_DYNAMIC Then
             MsgBox("*Dynamic channel list trees* are *readonly* !" & vbLf & "Arrange allowed only in *favorite channeltrees !")
@@ -383,14 +382,13 @@ Partial Public Class form_progedit
         End If
 
         i = HeaderTree.m_ItemCount + 1
-        ii = 0
         HeaderTree.m_ItemCount = i
         Dim temp(i) As TChannelTreeInfoStruct
         ' Copies slots 0 to selected_node_folder - 1 unchanged; the new folder takes slot
         ' selected_node_folder.
         System.Array.Copy(ChannelTree, temp, selected_node_folder)
 
-        ReDim temp(selected_node_folder).m_ChannelsInTree(ii)
+        ReDim temp(selected_node_folder).m_ChannelsInTree(0)
         temp(selected_node_folder).m_Caption = Mid(t_treefolder.Text & New String(vbNullChar, 64), 1, 64)
         temp(selected_node_folder).m_StructSizePerFolder = empty_m_StructSize_TreePerFolder
         temp(selected_node_folder).m_StructSizePerChannel = empty_m_StructSize_TreePerChannel

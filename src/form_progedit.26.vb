@@ -2,12 +2,11 @@ Partial Public Class form_progedit
     Inherits System.Windows.Forms.Form
 
     Private Sub c_type_dyn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles c_type_dyn.Click
-        Dim msg As String, answer As Object
+        Dim answer As Object
         ' The prompt appears only when the tree is not already dynamic. Clicking while already
         ' dynamic changes nothing.
         If HeaderTree.m_Type <> LIST_TYPE.LT_DYNAMIC Then
-            msg = "Dynamic calculator is integrated in ProgDVB and cannot manipulate at this time." & vbLf & "Do you really want to calculate this by yourself ?"
-            answer = MsgBox(msg, MsgBoxStyle.YesNo, _
+            answer = MsgBox("Dynamic calculator is integrated in ProgDVB and cannot manipulate at this time." & vbLf & "Do you really want to calculate this by yourself ?", MsgBoxStyle.YesNo, _
                             "ProgEdit - Warning")
             ' Any answer but Yes leaves the tree type and all controls as they were.
             If answer <> MsgBoxResult.Yes Then
