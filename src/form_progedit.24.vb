@@ -95,7 +95,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                     ' Each folder adds per-channel size times its channel count.
                     ' ChannelTree(1) already holds the new per-channel size here. Example:
                     ' folders with 3 and 5 channels at 33 add 99 + 165, so 372 becomes 636.
-                    HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + (Convert.ToInt32(ChannelTree(1).m_StructSizePerChannel) * Convert.ToInt32(ChannelTree(a).m_ChannelsCount)))
+                    HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(a).m_ChannelsCount))
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next a
                 l_structure_tree.Text = Int(Answer)
@@ -108,7 +108,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                     ChannelTree(a).m_StructSize = Int(Answer) + (Int(Answer1) * Int(ChannelTree(a).m_ChannelsCount))
                     ChannelTree(a).m_StructSizePerFolder = Int(Answer)
                     ChannelTree(a).m_StructSizePerChannel = Int(Answer1)
-                    HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + (Convert.ToInt32(ChannelTree(1).m_StructSizePerChannel) * Convert.ToInt32(ChannelTree(a).m_ChannelsCount)))
+                    HeaderTree.m_FileLength = Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(a).m_ChannelsCount))
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next a
                 l_structure_tree.Text = Int(Answer)
@@ -129,7 +129,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
         ' ----------------------------------------------------------------------------------------
 
         Dim I2, IC As Integer
-        Dim back As Boolean
+        Dim ChannelSelected As Boolean
 
         ' Dynamic lists are only shown, never rearranged.
         If (HeaderTree.m_Type = LIST_TYPE.LT_DYNAMIC) Then
@@ -152,14 +152,14 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
             If Not (TreeView_ChannelTree.SelectedNode.Parent.Text = HeaderTree.m_Caption) Then
                 I2 = TreeView_ChannelTree.SelectedNode.Parent.Index + 1
                 IC = Convert.ToString(TreeView_ChannelTree.SelectedNode.Index + 1)
-                back = True
+                ChannelSelected = True
             Else
                 I2 = TreeView_ChannelTree.SelectedNode.Index + 1
-                back = False
+                ChannelSelected = False
             End If
             ' Only slot 1 is used, as scratch space for three-step swaps.
             Dim ChannelTreeHelp(1) As TChannelTreeInfoStruct
-            If back Then
+            If ChannelSelected Then
 
                 If (IC > 1) Then
                     ' Swaps channel slots IC - 1 and IC through the scratch slot. For example,
@@ -177,8 +177,8 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         Dim tmp As Integer
                         Dim ChannelTreeHelp1(1) As TChannelTreeInfoStruct
                         TempString = TreeView_ChannelTree.SelectedNode.Text
-                        tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount) - 1
-                        ChannelTree(I2).m_ChannelsCount = Convert.ToInt32(tmp)
+                        tmp = ChannelTree(I2).m_ChannelsCount - 1
+                        ChannelTree(I2).m_ChannelsCount = tmp
                         ' The source folder's m_StructSize drops by one per-channel record for
                         ' the removed channel.
                         ChannelTree(I2).m_StructSize -= ChannelTree(I2).m_StructSizePerChannel
@@ -203,14 +203,14 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         TreeView_ChannelTree.SelectedNode.Remove()
                         I2 = I2 - 1
                         IC = 1
-                        tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount)
+                        tmp = ChannelTree(I2).m_ChannelsCount
                         ReDim ChannelTreeHelp(1).m_ChannelsInTree(tmp)
                         Array.Copy(ChannelTree(I2).m_ChannelsInTree, ChannelTreeHelp(1).m_ChannelsInTree, tmp + 1)
                         ' The previous folder grows by one. Its old channels go back to slots
                         ' 1..tmp-1 and the moved channel takes the last slot, tmp. Example: 5
                         ' channels become 6, with the new one at slot 6.
-                        tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount) + 1
-                        ChannelTree(I2).m_ChannelsCount = Convert.ToInt32(tmp)
+                        tmp = ChannelTree(I2).m_ChannelsCount + 1
+                        ChannelTree(I2).m_ChannelsCount = tmp
                         ChannelTree(I2).m_StructSize += ChannelTree(I2).m_StructSizePerChannel
                         ReDim ChannelTree(I2).m_ChannelsInTree(tmp)
 
@@ -218,8 +218,6 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         Array.Copy(ChannelTreeHelp1(1).m_ChannelsInTree, 1, ChannelTree(I2).m_ChannelsInTree, tmp, 1)
                         '-------------Add a Node
                         TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Add(New TreeNode(TempString))
-                        Dim SourceNode As TreeNode = TreeView_ChannelTree.SelectedNode
-                        Dim DestinationNode As TreeNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Count - 1)
                         ' The appended node is the last child, at index tmp - 1, so it becomes
                         ' the selection.
                         TreeView_ChannelTree.SelectedNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(tmp - 1)
@@ -242,7 +240,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
 
             ' The tree nodes are moved only after the array swap, so the displayed order
             ' matches ChannelTree.
-            If Not (back) Then
+            If Not (ChannelSelected) Then
                 If (I2 > 1) Then
                     Dim SourceNode As TreeNode
                     Dim DestinationNode As TreeNode
@@ -273,7 +271,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
         ' ----------------------------------------------------------------------------------------
 
         Dim I2, IC As Integer
-        Dim back As Boolean
+        Dim ChannelSelected As Boolean
 
         If (HeaderTree.m_Type = LIST_TYPE.LT_DYNAMIC) Then
             MsgBox("*Dynamic channel list trees* are *readonly* !" & _
@@ -298,22 +296,22 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
             If Not (TreeView_ChannelTree.SelectedNode.Parent.Text = HeaderTree.m_Caption) Then
                 I2 = TreeView_ChannelTree.SelectedNode.Parent.Index + 1
                 IC = Convert.ToString(TreeView_ChannelTree.SelectedNode.Index + 1)
-                back = True
+                ChannelSelected = True
             Else
                 I2 = TreeView_ChannelTree.SelectedNode.Index + 1
-                back = False
+                ChannelSelected = False
             End If
             Dim ChannelTreeHelp(1) As TChannelTreeInfoStruct
-            If back Then
+            If ChannelSelected Then
 
                 ' Swaps channel slots IC and IC + 1 through the scratch slot.
-                If (IC < Convert.ToInt32(ChannelTree(I2).m_ChannelsCount)) Then
+                If (IC < ChannelTree(I2).m_ChannelsCount) Then
                     ReDim ChannelTreeHelp(1).m_ChannelsInTree(1)
                     Array.Copy(ChannelTree(I2).m_ChannelsInTree, IC, ChannelTreeHelp(1).m_ChannelsInTree, 1, 1)
                     Array.Copy(ChannelTree(I2).m_ChannelsInTree, IC + 1, ChannelTree(I2).m_ChannelsInTree, IC, 1)
                     Array.Copy(ChannelTreeHelp(1).m_ChannelsInTree, 1, ChannelTree(I2).m_ChannelsInTree, IC + 1, 1)
                     TreeView_ChannelTree.SelectedNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(IC - 2)
-                ElseIf (IC = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount)) Then
+                ElseIf (IC = ChannelTree(I2).m_ChannelsCount) Then
 
                     ' Crossing into the next folder is only possible when this is not the last
                     ' folder.
@@ -322,8 +320,8 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         Dim tmp As Integer
                         Dim ChannelTreeHelp1(1) As TChannelTreeInfoStruct
                         TempString = TreeView_ChannelTree.SelectedNode.Text
-                        tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount) - 1
-                        ChannelTree(I2).m_ChannelsCount = Convert.ToInt32(tmp)
+                        tmp = ChannelTree(I2).m_ChannelsCount - 1
+                        ChannelTree(I2).m_ChannelsCount = tmp
                         ChannelTree(I2).m_StructSize -= ChannelTree(I2).m_StructSizePerChannel
                         ReDim ChannelTreeHelp(1).m_ChannelsInTree(tmp)
 
@@ -342,13 +340,13 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                         TreeView_ChannelTree.SelectedNode.Remove()
                         I2 = I2 + 1
                         IC = 1
-                        tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount)
+                        tmp = ChannelTree(I2).m_ChannelsCount
                         ReDim ChannelTreeHelp(1).m_ChannelsInTree(tmp)
                         Array.Copy(ChannelTree(I2).m_ChannelsInTree, ChannelTreeHelp(1).m_ChannelsInTree, tmp + 1)
                         ' The next folder grows by one, and its old channels shift to slots
                         ' 2..tmp.
-                        tmp = Convert.ToInt32(ChannelTree(I2).m_ChannelsCount) + 1
-                        ChannelTree(I2).m_ChannelsCount = Convert.ToInt32(tmp)
+                        tmp = ChannelTree(I2).m_ChannelsCount + 1
+                        ChannelTree(I2).m_ChannelsCount = tmp
                         ChannelTree(I2).m_StructSize += ChannelTree(I2).m_StructSizePerChannel
                         ReDim ChannelTree(I2).m_ChannelsInTree(tmp)
 
@@ -359,7 +357,6 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
 
                         '-------------Add a Node
                         TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Add(New TreeNode(TempString))
-                        Dim SourceNode As TreeNode = TreeView_ChannelTree.SelectedNode
                         Dim DestinationNode As TreeNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes.Count - 1)
                         DestinationNode.Remove()
                         ' The new node is moved from the end of the folder's children to index
@@ -382,7 +379,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                     TreeView_ChannelTree.SelectedNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1)
                 End If
             End If
-            If Not (back) Then
+            If Not (ChannelSelected) Then
                 If (I2 < Convert.ToInt32(HeaderTree.m_ItemCount)) Then
                     Dim SourceNode As TreeNode
                     Dim DestinationNode As TreeNode
@@ -394,7 +391,7 @@ Partial Public Class form_progedit : Inherits System.Windows.Forms.Form
                     TreeView_ChannelTree.SelectedNode = SourceNode
                 End If
             Else
-                If (IC < Convert.ToInt32(ChannelTree(I2).m_ChannelsCount)) Then
+                If (IC < ChannelTree(I2).m_ChannelsCount) Then
                     Dim SourceNode As TreeNode
                     Dim DestinationNode As TreeNode
                     SourceNode = TreeView_ChannelTree.Nodes(0).Nodes(I2 - 1).Nodes(IC - 1)

@@ -77,7 +77,7 @@ Partial Public Class form_progedit
             System.Array.Copy(ChannelTree(selected_node_folder).m_ChannelsInTree, selected_node_entry, ChannelTree(selected_node_folder).m_ChannelsInTree, selected_node_entry + 1, (entries_count_old + 1 + i - selected_node_entry))
             ChannelTree(selected_node_folder).m_ChannelsCount = entries_count_old + 1 + i
             ' The folder's struct size grows by one per-channel record for each added channel.
-            ChannelTree(selected_node_folder).m_StructSize = Convert.ToInt32(ChannelTree(selected_node_folder).m_StructSize) + empty_m_StructSize_TreePerChannel
+            ChannelTree(selected_node_folder).m_StructSize = ChannelTree(selected_node_folder).m_StructSize + empty_m_StructSize_TreePerChannel
             ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_Freq = Str2Int(t_freq.Text)
             ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_LNB = Convert.ToUInt16(t_LNB.Text)
             ChannelTree(selected_node_folder).m_ChannelsInTree(selected_node_entry).m_NID = Convert.ToUInt32(t_NID.Text)
@@ -143,7 +143,7 @@ Partial Public Class form_progedit
         entries_count_old = TreeView_ChannelTree.SelectedNode.GetNodeCount(True)
         selected_node_folder = TreeView_ChannelTree.SelectedNode.Parent.Index + 1
         entries_count_old_folder = TreeView_ChannelTree.SelectedNode.Parent.GetNodeCount(True)
-        t_str = "Stehe auf Node:" & Str(selected_node_folder) & "/" & Str(selected_node_entry) & "mitBezeichnung:" & TreeView_ChannelTree.SelectedNode.Parent.Text.ToString() & "/" & TreeView_ChannelTree.SelectedNode.Text.ToString() & "Anzahl ist:" & Str(entries_count_old_folder) & "/" & entries_count_old
+        t_str = "Stehe auf Node:" & Str(selected_node_folder) & "/" & Str(selected_node_entry) & "mitBezeichnung:" & TreeView_ChannelTree.SelectedNode.Parent.Text & "/" & TreeView_ChannelTree.SelectedNode.Text & "Anzahl ist:" & Str(entries_count_old_folder) & "/" & entries_count_old
         MsgBox(t_str, MsgBoxStyle.Information)
     End Function
 
@@ -333,7 +333,6 @@ Partial Public Class form_progedit
     Private Sub bt_treefolder_add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_treefolder_add.Click
         'Add
         Dim i As Integer
-        Dim ii As Integer
         Dim selected_node_folder As Integer
         If HeaderTree.m_Type = LIST_TYPE.LT_DYNAMIC Then
             MsgBox("*Dynamic channel list trees* are *readonly* !" & vbLf & "Arrange allowed only in *favorite channeltrees !")
@@ -383,14 +382,13 @@ Partial Public Class form_progedit
         End If
 
         i = HeaderTree.m_ItemCount + 1
-        ii = 0
         HeaderTree.m_ItemCount = i
         Dim temp(i) As TChannelTreeInfoStruct
         ' Copies slots 0 to selected_node_folder - 1 unchanged; the new folder takes slot
         ' selected_node_folder.
         System.Array.Copy(ChannelTree, temp, selected_node_folder)
 
-        ReDim temp(selected_node_folder).m_ChannelsInTree(ii)
+        ReDim temp(selected_node_folder).m_ChannelsInTree(0)
         temp(selected_node_folder).m_Caption = Mid(t_treefolder.Text & New String(vbNullChar, 64), 1, 64)
         temp(selected_node_folder).m_StructSizePerFolder = empty_m_StructSize_TreePerFolder
         temp(selected_node_folder).m_StructSizePerChannel = empty_m_StructSize_TreePerChannel

@@ -2,12 +2,11 @@ Partial Public Class form_progedit
     Inherits System.Windows.Forms.Form
 
     Private Sub c_type_dyn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles c_type_dyn.Click
-        Dim msg As String, answer As Object
+        Dim answer As Object
         ' The prompt appears only when the tree is not already dynamic. Clicking while already
         ' dynamic changes nothing.
         If HeaderTree.m_Type <> LIST_TYPE.LT_DYNAMIC Then
-            msg = "Dynamic calculator is integrated in ProgDVB and cannot manipulate at this time." & vbLf & "Do you really want to calculate this by yourself ?"
-            answer = MsgBox(msg, MsgBoxStyle.YesNo, _
+            answer = MsgBox("Dynamic calculator is integrated in ProgDVB and cannot manipulate at this time." & vbLf & "Do you really want to calculate this by yourself ?", MsgBoxStyle.YesNo, _
                             "ProgEdit - Warning")
             ' Any answer but Yes leaves the tree type and all controls as they were.
             If answer <> MsgBoxResult.Yes Then
@@ -153,7 +152,7 @@ Partial Public Class form_progedit
                 bt_down.Enabled = True
                 bt_left.Enabled = True
                 bt_right.Enabled = True
-                t_treefolder.Text = CStr(TreeView_ChannelTree.SelectedNode.Parent.Text)
+                t_treefolder.Text = TreeView_ChannelTree.SelectedNode.Parent.Text
                 ' Folder node indices are 0-based, but ChannelTree is 1-based, hence the + 1.
                 n2pos = TreeView_ChannelTree.SelectedNode.Parent.Index + 1
             Else
@@ -164,7 +163,7 @@ Partial Public Class form_progedit
                 bt_down.Enabled = True
                 bt_left.Enabled = True
                 bt_right.Enabled = True
-                t_treefolder.Text = CStr(TreeView_ChannelTree.SelectedNode.Text)
+                t_treefolder.Text = TreeView_ChannelTree.SelectedNode.Text
                 n2pos = TreeView_ChannelTree.SelectedNode.Index + 1
             End If
             If TreeView_ChannelTree.SelectedNode.Parent.Text <> HeaderTree.m_Caption Then
@@ -210,13 +209,13 @@ Partial Public Class form_progedit
     End Sub
 
     Private Sub bt_treefolder_new_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_treefolder_new.Click
-        Dim t As String
+        Dim tree_name As String
         Dim n As Integer
 
-        t = InputBox("Please input the name of new channel list tree:", "ProgEdit - New Channel List Tree")
+        tree_name = InputBox("Please input the name of new channel list tree:", "ProgEdit - New Channel List Tree")
         ' InputBox returns an empty string when the user cancels or enters nothing, so the default
         ' name is used.
-        If t = "" Then t = "ProgEdit"
+        If tree_name = "" Then tree_name = "ProgEdit"
 
 
         'new header and empty trees
@@ -270,15 +269,15 @@ Partial Public Class form_progedit
         c_channeltype_Radio.Checked = True
         c_channeltype_Other.Checked = True
         ' The caption is padded with NUL characters to 64; a longer name is cut to 64.
-        HeaderTree.m_Caption = Mid(t + New String(ControlChars.NullChar, 64), 1, 64)
+        HeaderTree.m_Caption = Mid(tree_name + New String(ControlChars.NullChar, 64), 1, 64)
         ' Names shorter than 5 characters get five NULs in front, so the Mid calls below always
         ' have enough characters. For example, "TV" becomes 7 characters, Last4 becomes NUL NUL
         ' "TV", and Last5 becomes NUL NUL NUL "TV".
-        If Len(t) < 5 Then t = New String(ControlChars.NullChar, 5) + t
+        If Len(tree_name) < 5 Then tree_name = New String(ControlChars.NullChar, 5) + tree_name
         ' For "Sports", Last4 is "orts" and Last5 is "ports". Each is padded with NULs to 64
         ' characters.
-        HeaderTree.m_Caption_Last4 = Mid(t, 1 + Len(t) - 4, 4) + New String(ControlChars.NullChar, 60)
-        HeaderTree.m_Caption_Last5 = Mid(t, 1 + Len(t) - 5, 5) + New String(ControlChars.NullChar, 59)
+        HeaderTree.m_Caption_Last4 = Mid(tree_name, 1 + Len(tree_name) - 4, 4) + New String(ControlChars.NullChar, 60)
+        HeaderTree.m_Caption_Last5 = Mid(tree_name, 1 + Len(tree_name) - 5, 5) + New String(ControlChars.NullChar, 59)
         ' Slots 0 to 500 are allocated, and the count of used positions starts at 0.
         ReDim HeaderTree.m_SatPosition(500)
         For n = 1 To 500
@@ -403,7 +402,7 @@ Partial Public Class form_progedit
             If (Channel(ind).m_DeviceID_m_DllID) = Nothing Then
                 t_DLLID.Text = ""
             Else
-                t_DLLID.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(CStr(Channel(ind).m_DeviceID_m_DllID)))
+                t_DLLID.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(Channel(ind).m_DeviceID_m_DllID))
             End If
             t_Port.Text = CStr(Channel(ind).m_Port)
             t_MultiCast.Text = Channel(ind).m_MulticastGroup1.ToString("D3") & "." & Channel(ind).m_MulticastGroup2.ToString("D3") & "." & Channel(ind).m_MulticastGroup3.ToString("D3") & "." & Channel(ind).m_MulticastGroup4.ToString("D3")
@@ -415,7 +414,7 @@ Partial Public Class form_progedit
             RetrieveLSType()
             t_stype.Text = CStr(Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_SubType)
 
-            t_lng.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(CStr(Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_Language)))
+            t_lng.Text = UTF8Lib.GetString(UnicodeLib.GetBytes(Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_Language))
 
             t_cpid.Text = CStr(Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_compostion_page_id_PageNumber)
             t_ancpid.Text = CStr(Channel(ind).m_LngStreams(t_LngStreams.SelectedIndex).m_ancillary_page_id_MagazineNumber)
