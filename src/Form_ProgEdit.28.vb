@@ -118,19 +118,19 @@ Partial Public Class form_progedit
                         textline = Replace(textline, vbTab, ";")
 
                         '1.Filmtitel vor DoubleQuotes
-                        Dim film3_before As String = Replace(Mid(textline, 1, InStr(1, textline, """", CompareMethod.Binary) - 1), vbTab, ";")
-                        film3_before = Replace(film3_before, vbTab, ";")
+                        Dim text_before_quote As String = Replace(Mid(textline, 1, InStr(1, textline, """", CompareMethod.Binary) - 1), vbTab, ";")
+                        text_before_quote = Replace(text_before_quote, vbTab, ";")
                         ' Spaces become separators only before the first quote, so spaces inside
                         ' quoted provider and channel names are kept.
-                        film3_before = Replace(film3_before, " ", ";")
+                        text_before_quote = Replace(text_before_quote, " ", ";")
 
                         'den Text nach den 2 Double-Quotes finden
-                        Dim film3_after As String = Replace(Mid(textline, InStr(1, textline, """", CompareMethod.Binary)), """", ";")
-                        film3_after = Replace(film3_after, ";"";", ";")
-                        film3_after = Replace(film3_after, "; ;", ";")
+                        Dim text_from_quote As String = Replace(Mid(textline, InStr(1, textline, """", CompareMethod.Binary)), """", ";")
+                        text_from_quote = Replace(text_from_quote, ";"";", ";")
+                        text_from_quote = Replace(text_from_quote, "; ;", ";")
 
                         'den Film vor dem Trenner zusammensetzen
-                        textline = ";" & film3_before & film3_after & ";"
+                        textline = ";" & text_before_quote & text_from_quote & ";"
 
                         'nochmals alle überschüssigen Strichpunke beseitigen
                         textline = Replace(textline, "; ;", ";")
