@@ -33,8 +33,8 @@ Partial Public Class form_progedit
         Dim textline As String
         Dim progIndex As Integer
         Dim progNetID As Integer
-        Dim progBoxID As Integer
-        Dim progHoleID As Integer
+        Dim progTID As Integer
+        Dim progSID As Integer
         Dim progSatNumber As Integer
 
         Dim progProviderLabel As String
@@ -146,10 +146,10 @@ Partial Public Class form_progedit
                         progNetID = Int(Mid(textline, 1, InStr(1, textline, ";") - 1))
                         textline = Mid(textline, InStr(textline, ";") + 1)
 
-                        progBoxID = Int(Mid(textline, 1, InStr(1, textline, ";") - 1))
+                        progTID = Int(Mid(textline, 1, InStr(1, textline, ";") - 1))
                         textline = Mid(textline, InStr(textline, ";") + 1)
 
-                        progHoleID = Int(Mid(textline, 1, InStr(1, textline, ";") - 1))
+                        progSID = Int(Mid(textline, 1, InStr(1, textline, ";") - 1))
                         textline = Mid(textline, InStr(textline, ";") + 1)
 
                         progSatNumber = Int(Mid(textline, 1, InStr(1, textline, ";") - 1))
@@ -165,8 +165,8 @@ Partial Public Class form_progedit
 
 
                             If (Convert.ToInt32(Channel(w).m_ID.m_NID) = progNetID) And _
-                               (Convert.ToInt32(Channel(w).m_ID.m_TID) = progBoxID) And _
-                               (Convert.ToInt32(Channel(w).m_ID.m_SID) = progHoleID) Then
+                               (Convert.ToInt32(Channel(w).m_ID.m_TID) = progTID) And _
+                               (Convert.ToInt32(Channel(w).m_ID.m_SID) = progSID) Then
 
                                 ' Names are cut or padded with NUL to exactly 64 characters for
                                 ' the caption and 32 for the provider label.
