@@ -199,14 +199,14 @@ Partial Public Class form_progedit
                 Dim tr_fec As Short
 
                 Dim progServiceID As Integer
-                Dim tr_lnbkhz As Integer
+                Dim tr_onid As Integer
                 Dim tr_symbolrate As Integer
 
                 Dim set_loading As Boolean
                 Dim set_sat4channel As Boolean
                 Dim set_trans4channel As Boolean
 
-                Dim pos_bracket_last As Integer
+                Dim tr_id As Integer
 
                 Dim progPointerD As Object
                 Dim sat_number As Integer
@@ -247,11 +247,11 @@ Partial Public Class form_progedit
                         progServiceType = CShort(System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1), 16))
 
                         For w = 1 To Convert.ToInt32(Header.m_ItemCount)
-                            ' tr_lnbkhz holds the transponder's onid and pos_bracket_last its id.
+                            ' tr_onid holds the transponder's onid and tr_id its id.
                             ' Together with service_id they are compared with NID, TID and SID.
                             ' Only the caption is replaced here, never the provider label.
-                            If (System.Convert.ToInt32(Channel(w).m_ID.m_NID) = System.Convert.ToInt32(tr_lnbkhz)) And _
-                               (System.Convert.ToInt32(Channel(w).m_ID.m_TID) = System.Convert.ToInt32(pos_bracket_last)) And _
+                            If (System.Convert.ToInt32(Channel(w).m_ID.m_NID) = System.Convert.ToInt32(tr_onid)) And _
+                               (System.Convert.ToInt32(Channel(w).m_ID.m_TID) = System.Convert.ToInt32(tr_id)) And _
                                (System.Convert.ToInt32(Channel(w).m_ID.m_SID) = System.Convert.ToInt32(progServiceID)) Then
 
                                 Channel(w).m_Caption = Mid(channel_name & New String(Chr(0), 64), 1, 64)
@@ -296,10 +296,10 @@ Partial Public Class form_progedit
                         ' The leading space keeps " id=""" from matching inside " onid=""". id and
                         ' onid are hexadecimal, and the attributes must follow in this order.
                         textline = Mid(textline, InStr(1, LCase(textline), " id=""") + 5, Len(textline))
-                        pos_bracket_last = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1), 16)
+                        tr_id = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1), 16)
 
                         textline = Mid(textline, InStr(1, LCase(textline), " onid=""") + 7, Len(textline))
-                        tr_lnbkhz = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1), 16)
+                        tr_onid = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1), 16)
 
                         textline = Mid(textline, InStr(1, LCase(textline), " frequency=""") + 12, Len(textline))
                         sat_number = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1))
