@@ -190,10 +190,10 @@ Partial Public Class form_progedit
                 Dim channel_name As String
                 Dim progSatName As String
 
-                Dim get_ptc_unicable As Boolean
+                Dim tr_not_horizontal As Boolean
 
                 Dim progFrontendDiseqc As Short
-                Dim progFrontendPolar As Short
+                Dim tr_inversion As Short
                 Dim progSatID As Short
                 Dim progServiceType As Short
                 Dim tr_fec As Short
@@ -209,7 +209,7 @@ Partial Public Class form_progedit
                 Dim tr_id As Integer
 
                 Dim progPointerD As Object
-                Dim sat_number As Integer
+                Dim tr_frequency As Integer
 
                 ' The tag checks work line by line with flags. Closing tags are tested before the
                 ' channel line and opening tags after it, so a <channel line counts only inside an
@@ -302,10 +302,10 @@ Partial Public Class form_progedit
                         tr_onid = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1), 16)
 
                         textline = Mid(textline, InStr(1, LCase(textline), " frequency=""") + 12, Len(textline))
-                        sat_number = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1))
+                        tr_frequency = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1))
 
                         textline = Mid(textline, InStr(1, LCase(textline), " inversion=""") + 12, Len(textline))
-                        progFrontendPolar = CShort(Str2Int(Mid(textline, 1, InStr(1, textline, """") - 1)))
+                        tr_inversion = CShort(Str2Int(Mid(textline, 1, InStr(1, textline, """") - 1)))
 
                         textline = Mid(textline, InStr(1, LCase(textline), " symbol_rate=""") + 14, Len(textline))
                         tr_symbolrate = CInt(Str2Int(Mid(textline, 1, InStr(1, textline, """") - 1)))
@@ -315,9 +315,9 @@ Partial Public Class form_progedit
 
                         textline = Mid(textline, InStr(1, LCase(textline), " polarization=""") + 15, Len(textline))
                         If Str2Int(Mid(textline, 1, InStr(1, textline, """") - 1)) > 0 Then
-                            get_ptc_unicable = True
+                            tr_not_horizontal = True
                         Else
-                            get_ptc_unicable = False
+                            tr_not_horizontal = False
                         End If
 
                     End If
