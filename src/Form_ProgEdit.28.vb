@@ -29,7 +29,6 @@ Partial Public Class form_progedit
         Dim datafile_typ As String
         Dim fs As FileStream
 
-        Dim fnetto As String
         Dim textline As String
         Dim progIndex As Integer
         Dim progNetID As Integer
@@ -105,8 +104,6 @@ Partial Public Class form_progedit
                 Do While sr.Peek() <> -1
 
                     textline = sr.ReadLine
-
-                    fnetto = textline
 
                     ' Lines starting with "#" and blank lines are skipped. Each other line is
                     ' normalised to ";index;NID;TID;SID;sat;provider;name;". For example, 12 1
@@ -188,7 +185,6 @@ Partial Public Class form_progedit
                 Dim sr As StreamReader = New StreamReader(fs, System.Text.Encoding.Default)
 
                 Dim channel_name As String
-                Dim progSatName As String
 
                 Dim tr_not_horizontal As Boolean
 
@@ -208,7 +204,6 @@ Partial Public Class form_progedit
 
                 Dim tr_id As Integer
 
-                Dim progPointerD As Object
                 Dim tr_frequency As Integer
 
                 ' The tag checks work line by line with flags. Closing tags are tested before the
@@ -217,7 +212,6 @@ Partial Public Class form_progedit
                 Do While sr.Peek() <> -1
 
                     textline = sr.ReadLine
-                    progPointerD = textline
                     ' Tabs become spaces so the searches for attributes with a leading space, such
                     ' as " name=""", also find tab-separated attributes.
                     textline = Replace(textline, vbTab, " ")
@@ -282,8 +276,6 @@ Partial Public Class form_progedit
                         'get provider name
                         textline = Mid(textline, InStr(1, LCase(textline), " name=""") + 7, Len(textline))
                         progSatID = CShort(Str2Int(Mid(textline, 1, InStr(1, textline, """") - 1)))
-
-                        progSatName = Mid(textline, 1, InStr(1, textline, """") - 1)
 
                         textline = Mid(textline, InStr(1, LCase(textline), " diseqc=""") + 9, Len(textline))
                         progFrontendDiseqc = CShort(Str2Int(Mid(textline, 1, InStr(1, textline, """") - 1)))
