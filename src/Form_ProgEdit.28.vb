@@ -244,9 +244,9 @@ Partial Public Class form_progedit
                             ' tr_onid holds the transponder's onid and tr_id its id.
                             ' Together with service_id they are compared with NID, TID and SID.
                             ' Only the caption is replaced here, never the provider label.
-                            If (System.Convert.ToInt32(Channel(w).m_ID.m_NID) = System.Convert.ToInt32(tr_onid)) And _
-                               (System.Convert.ToInt32(Channel(w).m_ID.m_TID) = System.Convert.ToInt32(tr_id)) And _
-                               (System.Convert.ToInt32(Channel(w).m_ID.m_SID) = System.Convert.ToInt32(progServiceID)) Then
+                            If (System.Convert.ToInt32(Channel(w).m_ID.m_NID) = tr_onid) And _
+                               (System.Convert.ToInt32(Channel(w).m_ID.m_TID) = tr_id) And _
+                               (System.Convert.ToInt32(Channel(w).m_ID.m_SID) = progServiceID) Then
 
                                 Channel(w).m_Caption = Mid(channel_name & New String(Chr(0), 64), 1, 64)
                                 Exit For
@@ -404,7 +404,7 @@ Partial Public Class form_progedit
 
                     ' File length = header size + item count × the size of entry 1. For example,
                     ' 20 + 100 × 200 = 20020.
-                    Header.m_FileLength = System.Convert.ToUInt32(System.Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize))
+                    Header.m_FileLength = System.Convert.ToUInt32(System.Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize)
                     l_fileposition.Text = "/ " & System.Convert.ToString(Header.m_FileLength)
                     l_fileposition.Refresh()
                 End If
@@ -416,7 +416,7 @@ Partial Public Class form_progedit
                 Header.m_HeaderSize = System.Convert.ToUInt32(input)
 
                 If Int(Channel(1).m_StructSize) > -1 Then
-                    Header.m_FileLength = System.Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize))
+                    Header.m_FileLength = System.Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize)
                     l_fileposition.Text = "/ " & System.Convert.ToString(Header.m_FileLength)
                     l_fileposition.Refresh()
                 End If
@@ -486,11 +486,11 @@ Partial Public Class form_progedit
 
                 ' The header size passes through Int16 here, so it must stay at or below 32767.
                 ' Folder and per-channel sizes are taken from entry 1.
-                HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + Convert.ToInt32(ChannelTree(1).m_StructSizePerFolder) * Convert.ToInt32(HeaderTree.m_ItemCount))
+                HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + ChannelTree(1).m_StructSizePerFolder * Convert.ToInt32(HeaderTree.m_ItemCount))
                 ' Tree length = header + folders × folder size + the sum of each folder's channels
                 ' × channel size. For example, 2222 + 2 × 100 + (3 + 5) × 50 = 2822.
                 For folder = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
-                    HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + Convert.ToInt32(ChannelTree(1).m_StructSizePerChannel) * Convert.ToInt32(ChannelTree(folder).m_ChannelsCount))
+                    HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + ChannelTree(1).m_StructSizePerChannel * ChannelTree(folder).m_ChannelsCount)
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next folder
 
@@ -499,9 +499,9 @@ Partial Public Class form_progedit
             Else
                 HeaderTree.m_HeaderSize = System.Convert.ToUInt32(input)
 
-                HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + Convert.ToInt32(ChannelTree(1).m_StructSizePerFolder) * Convert.ToInt32(HeaderTree.m_ItemCount))
+                HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + ChannelTree(1).m_StructSizePerFolder * Convert.ToInt32(HeaderTree.m_ItemCount))
                 For folder = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
-                    HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + Convert.ToInt32(ChannelTree(1).m_StructSizePerChannel) * Convert.ToInt32(ChannelTree(folder).m_ChannelsCount))
+                    HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + ChannelTree(1).m_StructSizePerChannel * ChannelTree(folder).m_ChannelsCount)
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next folder
 
