@@ -247,14 +247,14 @@ Partial Public Class form_progedit
     Public Function CommandExportChannelList(ByVal ExportFile As String)
         Dim Zeile2Write As String
         Dim iRow As Integer
-        Dim iCurCol As Integer
+        Dim iCurRow As Integer
         Dim new_file As FileStream
         ' FileMode.Create replaces any existing file of that name.
         new_file = New FileStream(ExportFile, FileMode.Create)
         Using objWriter As New StreamWriter(new_file)
         iRow = Convert.ToInt32(Header.m_ItemCount)
         ' Rows cover slots 1 to m_ItemCount, so the template slot 0 is never exported.
-        For iCurCol = 1 To iRow
+        For iCurRow = 1 To iRow
             Zeile2Write = ""
             Dim i As Int32
             ' Fields are written in Start_ExportField order, up to 100, and stop at the first
@@ -263,154 +263,154 @@ Partial Public Class form_progedit
                 If Start_ExportField(i) = Nothing Then Exit For
                 If Start_ExportField(i) = "#" Then
                     ' "#" writes the 1-based row position, not a stored channel number.
-                    Zeile2Write = Zeile2Write & iCurCol & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & iCurRow & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Typ" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_ServiceStatus).ToString("D2") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_ServiceStatus).ToString("D2") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Ch #" Then
-                    Zeile2Write = Zeile2Write & Channel(iCurCol).m_ChannelNumber.ToString("D5") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Channel(iCurRow).m_ChannelNumber.ToString("D5") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Caption" Then
                     ' Text fields are stored NUL-padded, so the NULs are removed before writing.
-                    Zeile2Write = Zeile2Write & Replace(Convert.ToString(Channel(iCurCol).m_Caption), Chr(0), "") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Replace(Convert.ToString(Channel(iCurRow).m_Caption), Chr(0), "") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Service" Then
-                    Zeile2Write = Zeile2Write & Replace(Convert.ToString(Channel(iCurCol).m_ServiceLabel), Chr(0), "") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Replace(Convert.ToString(Channel(iCurRow).m_ServiceLabel), Chr(0), "") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Provider" Then
-                    Zeile2Write = Zeile2Write & Replace(Convert.ToString(Channel(iCurCol).m_ProviderLabel), Chr(0), "") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Replace(Convert.ToString(Channel(iCurRow).m_ProviderLabel), Chr(0), "") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Network" Then
-                    Zeile2Write = Zeile2Write & Replace(Convert.ToString(Channel(iCurCol).m_NetworkName), Chr(0), "") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Replace(Convert.ToString(Channel(iCurRow).m_NetworkName), Chr(0), "") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "SatPos" Then
                     ' Pads to five digits, for example 192 becomes 00192. The padding assumes the
                     ' value has at most five characters.
-                    Zeile2Write = Zeile2Write & New String("0", 5 - Len(Convert.ToString(Channel(iCurCol).m_ID.m_SatPosition))) & Convert.ToString(Channel(iCurCol).m_ID.m_SatPosition) & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & New String("0", 5 - Len(Convert.ToString(Channel(iCurRow).m_ID.m_SatPosition))) & Convert.ToString(Channel(iCurRow).m_ID.m_SatPosition) & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "LNB" Then
-                    Zeile2Write = Zeile2Write & Channel(iCurCol).m_ID.m_LNB.ToString("D2") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Channel(iCurRow).m_ID.m_LNB.ToString("D2") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Freq" Then
-                    Zeile2Write = Zeile2Write & Channel(iCurCol).m_ID.m_Freq.ToString("D2") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Channel(iCurRow).m_ID.m_Freq.ToString("D2") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Polar" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_Polar).ToString("D1") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_Polar).ToString("D1") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Sym.Rate" Then
-                    Zeile2Write = Zeile2Write & Channel(iCurCol).m_SybleRate.ToString("D8") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Channel(iCurRow).m_SybleRate.ToString("D8") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "FEC" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_FEC).ToString("D3") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_FEC).ToString("D3") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "SID" Then
                     ' "D5" zero-pads to five digits, for example 28 becomes 00028.
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_ID.m_SID).ToString("D5") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_ID.m_SID).ToString("D5") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "TID" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_ID.m_TID).ToString("D5") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_ID.m_TID).ToString("D5") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "NID" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_ID.m_NID).ToString("D5") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_ID.m_NID).ToString("D5") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "QAM" Then
                     ' Pads the value to ten characters with leading zeros.
-                    Zeile2Write = Zeile2Write & New String("0", 10 - Len(Convert.ToString(Channel(iCurCol).m_Qam))) & Convert.ToString(Channel(iCurCol).m_Qam) & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & New String("0", 10 - Len(Convert.ToString(Channel(iCurRow).m_Qam))) & Convert.ToString(Channel(iCurRow).m_Qam) & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Udat" Then
-                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurCol).m_IsCanUpdate).ToString & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurRow).m_IsCanUpdate).ToString & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Cryp" Then
-                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurCol).m_Crypted).ToString & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurRow).m_Crypted).ToString & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "AVC" Then
-                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurCol).m_bIsAvcVideo).ToString & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurRow).m_bIsAvcVideo).ToString & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "DVB-S2" Then
-                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurCol).m_bIsDVB_S2).ToString & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurRow).m_bIsDVB_S2).ToString & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Adult" Then
-                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurCol).m_bAdultChannel).ToString & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Convert.ToInt16(Channel(iCurRow).m_bAdultChannel).ToString & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "PMT" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_PMT_PID).ToString("D5") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_PMT_PID).ToString("D5") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "VID" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_VideoPid).ToString("D5") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_VideoPid).ToString("D5") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "PCR" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_ID.m_PCR).ToString("D5") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_ID.m_PCR).ToString("D5") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "AC3" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_AC3_PID).ToString("D5") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_AC3_PID).ToString("D5") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "TXT" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_TeletextPid).ToString("D5") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_TeletextPid).ToString("D5") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "ECM" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_ECM_PID).ToString("D5") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_ECM_PID).ToString("D5") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "SUBID" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_DeviceID_m_SubID).ToString("D4") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_DeviceID_m_SubID).ToString("D4") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "TYPE" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_DeviceID_m_Type).ToString("D1") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_DeviceID_m_Type).ToString("D1") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "DLLID" Then
                     ' The value's text is encoded as UTF-16 and then decoded as UTF-8, and the
                     ' NULs are dropped. For ASCII text, "AB" becomes the bytes 41 00 42 00, which
                     ' decode to "A", NUL, "B", NUL, and then to "AB".
-                    Zeile2Write = Zeile2Write & Replace(UTF8Lib.GetString(UnicodeLib.GetBytes(Channel(iCurCol).m_DeviceID_m_DllID.ToString)), Chr(0), "") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Replace(UTF8Lib.GetString(UnicodeLib.GetBytes(Channel(iCurRow).m_DeviceID_m_DllID.ToString)), Chr(0), "") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "CurAPID" Then
                     ' m_CurrentAudio indexes m_LngStreams, so it must lie within that array's
                     ' bounds.
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_LngStreams(Convert.ToInt16(Channel(iCurCol).m_CurrentAudio)).m_Pid).ToString("D5") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_LngStreams(Convert.ToInt16(Channel(iCurRow).m_CurrentAudio)).m_Pid).ToString("D5") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "ChTyp" Then
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurCol).m_Service_Type).ToString("D2") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_Service_Type).ToString("D2") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Action" Then
-                    Zeile2Write = Zeile2Write & Channel(iCurCol).m_Action.ToString & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Channel(iCurRow).m_Action.ToString & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "ChInTree" Then
                     ' Comparing with Nothing tests for the default value of the field's type.
-                    If Channel(iCurCol).m_ChInTree = Nothing Then
+                    If Channel(iCurRow).m_ChInTree = Nothing Then
                         Zeile2Write = Zeile2Write & "0" & Start_ExportSeparator
                     Else
                         Zeile2Write = Zeile2Write & "1" & Start_ExportSeparator
