@@ -246,15 +246,13 @@ Partial Public Class form_progedit
 #Region "Export ChannelList"
     Public Function CommandExportChannelList(ByVal ExportFile As String)
         Dim Zeile2Write As String
-        Dim iRow As Integer
         Dim iCurRow As Integer
         Dim new_file As FileStream
         ' FileMode.Create replaces any existing file of that name.
         new_file = New FileStream(ExportFile, FileMode.Create)
         Using objWriter As New StreamWriter(new_file)
-        iRow = Convert.ToInt32(Header.m_ItemCount)
         ' Rows cover slots 1 to m_ItemCount, so the template slot 0 is never exported.
-        For iCurRow = 1 To iRow
+        For iCurRow = 1 To Convert.ToInt32(Header.m_ItemCount)
             Zeile2Write = ""
             Dim i As Int32
             ' Fields are written in Start_ExportField order, up to 100, and stop at the first
