@@ -135,14 +135,14 @@ Partial Public Class form_progedit
     Public Function ReadDefaultParameter()
         Dim zeile As String
         Dim i As Integer
-        Dim new_file As FileStream
+        Dim ini_file As FileStream
 
         ' If the file is missing, the start-up fields keep the values they already have.
         If Dir(DefaultValueFileName) = "" Then
             Exit Function
         Else
             Try
-                new_file = New FileStream(DefaultValueFileName, FileMode.Open, FileAccess.Read)
+                ini_file = New FileStream(DefaultValueFileName, FileMode.Open, FileAccess.Read)
             Catch ex As Exception
                 GroupBox_ChannelProperties.Show()
                 listview_channel.Show()
@@ -152,7 +152,7 @@ Partial Public Class form_progedit
                 Exit Function
             End Try
             ' Encoding.Default is the system ANSI code page.
-            Using objReader As New StreamReader(new_file, System.Text.Encoding.Default)
+            Using objReader As New StreamReader(ini_file, System.Text.Encoding.Default)
             Do While (objReader.Peek <> -1)
                 zeile = objReader.ReadLine()
                 ' Before any start_exportfield line has been read, a "#" line is skipped as a
