@@ -274,19 +274,19 @@ Partial Public Class form_progedit
                 End If
                 If Start_ExportField(i) = "Caption" Then
                     ' Text fields are stored NUL-padded, so the NULs are removed before writing.
-                    Zeile2Write = Zeile2Write & Replace(Convert.ToString(Channel(iCurRow).m_Caption), Chr(0), "") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Replace(Channel(iCurRow).m_Caption, Chr(0), "") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Service" Then
-                    Zeile2Write = Zeile2Write & Replace(Convert.ToString(Channel(iCurRow).m_ServiceLabel), Chr(0), "") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Replace(Channel(iCurRow).m_ServiceLabel, Chr(0), "") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Provider" Then
-                    Zeile2Write = Zeile2Write & Replace(Convert.ToString(Channel(iCurRow).m_ProviderLabel), Chr(0), "") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Replace(Channel(iCurRow).m_ProviderLabel, Chr(0), "") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "Network" Then
-                    Zeile2Write = Zeile2Write & Replace(Convert.ToString(Channel(iCurRow).m_NetworkName), Chr(0), "") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Replace(Channel(iCurRow).m_NetworkName, Chr(0), "") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "SatPos" Then
@@ -395,7 +395,7 @@ Partial Public Class form_progedit
                 If Start_ExportField(i) = "CurAPID" Then
                     ' m_CurrentAudio indexes m_LngStreams, so it must lie within that array's
                     ' bounds.
-                    Zeile2Write = Zeile2Write & CInt(Channel(iCurRow).m_LngStreams(Convert.ToInt16(Channel(iCurRow).m_CurrentAudio)).m_Pid).ToString("D5") & Start_ExportSeparator
+                    Zeile2Write = Zeile2Write & Channel(iCurRow).m_LngStreams(Convert.ToInt16(Channel(iCurRow).m_CurrentAudio)).m_Pid.ToString("D5") & Start_ExportSeparator
                     Continue For
                 End If
                 If Start_ExportField(i) = "ChTyp" Then
