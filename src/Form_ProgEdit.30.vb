@@ -14,7 +14,7 @@ Partial Public Class form_progedit
 		Dim fs As New System.IO.FileStream(ExportFile, System.IO.FileMode.Create)
         Using sw As New System.IO.StreamWriter(fs)
 
-		Dim BTNO As Integer = 1
+		Dim bouquet_entry_no As Integer = 1
 		Dim i As Integer
 		Dim j As Integer
 
@@ -42,8 +42,8 @@ Partial Public Class form_progedit
 									' The counter rises only for exported channels that use this
 									' field, numbering them across all groups from 1. Lines for
 									' channels that were not found do not advance it.
-									CH_Line_String = CH_Line_String & CStr(BTNO) & Start_ExportSeparator
-									BTNO += 1
+									CH_Line_String = CH_Line_String & CStr(bouquet_entry_no) & Start_ExportSeparator
+									bouquet_entry_no += 1
 								ElseIf Start_ExportField(k) = "Bouqet_Name" Then
 									' Stored strings contain NUL characters, which are removed so
 									' they do not end up in the text file.
