@@ -406,11 +406,11 @@ Partial Public Class form_progedit
 		''' </summary>
 		Public Function clear_allfields(ByVal text As String, ByVal form_object As System.Windows.Forms.Control.ControlCollection)
 
-			Dim frm_description As System.Windows.Forms.Control
+			Dim field_control As System.Windows.Forms.Control
 
-			For Each frm_description In form_object
-				If frm_description.Name.StartsWith(text) Then
-					frm_description.Text = ("")
+			For Each field_control In form_object
+				If field_control.Name.StartsWith(text) Then
+					field_control.Text = ("")
 				End If
 			Next
         End Function
