@@ -401,15 +401,15 @@ Partial Public Class form_progedit
 		End Function
 
 		''' <summary>
-		''' Clears the text of controls whose name starts with text, case-sensitive. Only direct
+		''' Clears the text of controls whose name starts with name_prefix, case-sensitive. Only direct
 		''' children of the collection are visited, not controls nested deeper.
 		''' </summary>
-		Public Function clear_allfields(ByVal text As String, ByVal form_object As System.Windows.Forms.Control.ControlCollection)
+		Public Function clear_allfields(ByVal name_prefix As String, ByVal form_object As System.Windows.Forms.Control.ControlCollection)
 
 			Dim field_control As System.Windows.Forms.Control
 
 			For Each field_control In form_object
-				If field_control.Name.StartsWith(text) Then
+				If field_control.Name.StartsWith(name_prefix) Then
 					field_control.Text = ("")
 				End If
 			Next
