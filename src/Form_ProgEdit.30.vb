@@ -125,7 +125,7 @@ Partial Public Class form_progedit
 								ElseIf Start_ExportField(k) = "CurAPID" Then
 									' The PID comes from the language stream whose index is
 									' m_CurrentAudio.
-									CH_Line_String = CH_Line_String & Convert.ToInt32(Channel(l).m_LngStreams(Convert.ToInt16(Channel(l).m_CurrentAudio)).m_Pid).ToString("D5") & Start_ExportSeparator
+									CH_Line_String = CH_Line_String & Channel(l).m_LngStreams(Convert.ToInt16(Channel(l).m_CurrentAudio)).m_Pid.ToString("D5") & Start_ExportSeparator
 								ElseIf Start_ExportField(k) = "ChTyp" Then
 									CH_Line_String = CH_Line_String & Convert.ToInt16(Channel(l).m_Service_Type).ToString("D2") & Start_ExportSeparator
 								ElseIf Start_ExportField(k) = "Action" Then
@@ -319,7 +319,7 @@ Partial Public Class form_progedit
                 ' ran, a True read from the text boxes carries over and is not overridden by the
                 ' stored PIDs.
                 If Convert.ToInt32(Channel(database_No).m_VideoPid) > 0 Then Is_Video = True
-                If Convert.ToInt32(Channel(database_No).m_LngStreams(Convert.ToInt16(Channel(database_No).m_CurrentAudio)).m_Pid) > 0 Then Is_Radio = True
+                If Channel(database_No).m_LngStreams(Convert.ToInt16(Channel(database_No).m_CurrentAudio)).m_Pid > 0 Then Is_Radio = True
 
                 For j = 0 To 39
 
@@ -360,7 +360,7 @@ Partial Public Class form_progedit
             If set_database_Service_Type And database_No > 0 Then
 
                 If Convert.ToInt32(Channel(database_No).m_VideoPid) > 0 Then Is_Video = True
-                If Convert.ToInt32(Channel(database_No).m_LngStreams(Convert.ToInt16(Channel(database_No).m_CurrentAudio)).m_Pid) > 0 Then Is_Radio = True
+                If Channel(database_No).m_LngStreams(Convert.ToInt16(Channel(database_No).m_CurrentAudio)).m_Pid > 0 Then Is_Radio = True
 
                 ' Unlike the two sections above, this loop leaves m_Crypted unchanged. Encryption
                 ' does not affect the service type, since free and encrypted branches set the same
