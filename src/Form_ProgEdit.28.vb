@@ -29,12 +29,11 @@ Partial Public Class form_progedit
         Dim datafile_typ As String
         Dim fs As FileStream
 
-        Dim fnetto As String
         Dim textline As String
         Dim progIndex As Integer
         Dim progNetID As Integer
-        Dim progBoxID As Integer
-        Dim progHoleID As Integer
+        Dim progTID As Integer
+        Dim progSID As Integer
         Dim progSatNumber As Integer
 
         Dim progProviderLabel As String
@@ -106,8 +105,6 @@ Partial Public Class form_progedit
 
                     textline = sr.ReadLine
 
-                    fnetto = textline
-
                     ' Lines starting with "#" and blank lines are skipped. Each other line is
                     ' normalised to ";index;NID;TID;SID;sat;provider;name;". For example, 12 1
                     ' 1019 28006 1 "Prov" "Chan" becomes ;12;1;1019;28006;1;Prov;Chan; after the
@@ -118,19 +115,19 @@ Partial Public Class form_progedit
                         textline = Replace(textline, vbTab, ";")
 
                         '1.Filmtitel vor DoubleQuotes
-                        Dim film3_before As String = Replace(Mid(textline, 1, InStr(1, textline, """", CompareMethod.Binary) - 1), vbTab, ";")
-                        film3_before = Replace(film3_before, vbTab, ";")
+                        Dim text_before_quote As String = Replace(Mid(textline, 1, InStr(1, textline, """", CompareMethod.Binary) - 1), vbTab, ";")
+                        text_before_quote = Replace(text_before_quote, vbTab, ";")
                         ' Spaces become separators only before the first quote, so spaces inside
                         ' quoted provider and channel names are kept.
-                        film3_before = Replace(film3_before, " ", ";")
+                        text_before_quote = Replace(text_before_quote, " ", ";")
 
                         'den Text nach den 2 Double-Quotes finden
-                        Dim film3_after As String = Replace(Mid(textline, InStr(1, textline, """", CompareMethod.Binary)), """", ";")
-                        film3_after = Replace(film3_after, ";"";", ";")
-                        film3_after = Replace(film3_after, "; ;", ";")
+                        Dim text_from_quote As String = Replace(Mid(textline, InStr(1, textline, """", CompareMethod.Binary)), """", ";")
+                        text_from_quote = Replace(text_from_quote, ";"";", ";")
+                        text_from_quote = Replace(text_from_quote, "; ;", ";")
 
                         'den Film vor dem Trenner zusammensetzen
-                        textline = ";" & film3_before & film3_after & ";"
+                        textline = ";" & text_before_quote & text_from_quote & ";"
 
                         'nochmals alle überschüssigen Strichpunke beseitigen
                         textline = Replace(textline, "; ;", ";")
@@ -146,10 +143,10 @@ Partial Public Class form_progedit
                         progNetID = Int(Mid(textline, 1, InStr(1, textline, ";") - 1))
                         textline = Mid(textline, InStr(textline, ";") + 1)
 
-                        progBoxID = Int(Mid(textline, 1, InStr(1, textline, ";") - 1))
+                        progTID = Int(Mid(textline, 1, InStr(1, textline, ";") - 1))
                         textline = Mid(textline, InStr(textline, ";") + 1)
 
-                        progHoleID = Int(Mid(textline, 1, InStr(1, textline, ";") - 1))
+                        progSID = Int(Mid(textline, 1, InStr(1, textline, ";") - 1))
                         textline = Mid(textline, InStr(textline, ";") + 1)
 
                         progSatNumber = Int(Mid(textline, 1, InStr(1, textline, ";") - 1))
@@ -165,8 +162,8 @@ Partial Public Class form_progedit
 
 
                             If (Convert.ToInt32(Channel(w).m_ID.m_NID) = progNetID) And _
-                               (Convert.ToInt32(Channel(w).m_ID.m_TID) = progBoxID) And _
-                               (Convert.ToInt32(Channel(w).m_ID.m_SID) = progHoleID) Then
+                               (Convert.ToInt32(Channel(w).m_ID.m_TID) = progTID) And _
+                               (Convert.ToInt32(Channel(w).m_ID.m_SID) = progSID) Then
 
                                 ' Names are cut or padded with NUL to exactly 64 characters for
                                 ' the caption and 32 for the provider label.
@@ -188,28 +185,26 @@ Partial Public Class form_progedit
                 Dim sr As StreamReader = New StreamReader(fs, System.Text.Encoding.Default)
 
                 Dim channel_name As String
-                Dim progSatName As String
 
-                Dim get_ptc_unicable As Boolean
+                Dim tr_not_horizontal As Boolean
 
                 Dim progFrontendDiseqc As Short
-                Dim progFrontendPolar As Short
+                Dim tr_inversion As Short
                 Dim progSatID As Short
                 Dim progServiceType As Short
                 Dim tr_fec As Short
 
                 Dim progServiceID As Integer
-                Dim tr_lnbkhz As Integer
+                Dim tr_onid As Integer
                 Dim tr_symbolrate As Integer
 
                 Dim set_loading As Boolean
                 Dim set_sat4channel As Boolean
                 Dim set_trans4channel As Boolean
 
-                Dim pos_bracket_last As Integer
+                Dim tr_id As Integer
 
-                Dim progPointerD As Object
-                Dim sat_number As Integer
+                Dim tr_frequency As Integer
 
                 ' The tag checks work line by line with flags. Closing tags are tested before the
                 ' channel line and opening tags after it, so a <channel line counts only inside an
@@ -217,7 +212,6 @@ Partial Public Class form_progedit
                 Do While sr.Peek() <> -1
 
                     textline = sr.ReadLine
-                    progPointerD = textline
                     ' Tabs become spaces so the searches for attributes with a leading space, such
                     ' as " name=""", also find tab-separated attributes.
                     textline = Replace(textline, vbTab, " ")
@@ -247,12 +241,12 @@ Partial Public Class form_progedit
                         progServiceType = CShort(System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1), 16))
 
                         For w = 1 To Convert.ToInt32(Header.m_ItemCount)
-                            ' tr_lnbkhz holds the transponder's onid and pos_bracket_last its id.
+                            ' tr_onid holds the transponder's onid and tr_id its id.
                             ' Together with service_id they are compared with NID, TID and SID.
                             ' Only the caption is replaced here, never the provider label.
-                            If (System.Convert.ToInt32(Channel(w).m_ID.m_NID) = System.Convert.ToInt32(tr_lnbkhz)) And _
-                               (System.Convert.ToInt32(Channel(w).m_ID.m_TID) = System.Convert.ToInt32(pos_bracket_last)) And _
-                               (System.Convert.ToInt32(Channel(w).m_ID.m_SID) = System.Convert.ToInt32(progServiceID)) Then
+                            If (System.Convert.ToInt32(Channel(w).m_ID.m_NID) = tr_onid) And _
+                               (System.Convert.ToInt32(Channel(w).m_ID.m_TID) = tr_id) And _
+                               (System.Convert.ToInt32(Channel(w).m_ID.m_SID) = progServiceID) Then
 
                                 Channel(w).m_Caption = Mid(channel_name & New String(Chr(0), 64), 1, 64)
                                 Exit For
@@ -283,8 +277,6 @@ Partial Public Class form_progedit
                         textline = Mid(textline, InStr(1, LCase(textline), " name=""") + 7, Len(textline))
                         progSatID = CShort(Str2Int(Mid(textline, 1, InStr(1, textline, """") - 1)))
 
-                        progSatName = Mid(textline, 1, InStr(1, textline, """") - 1)
-
                         textline = Mid(textline, InStr(1, LCase(textline), " diseqc=""") + 9, Len(textline))
                         progFrontendDiseqc = CShort(Str2Int(Mid(textline, 1, InStr(1, textline, """") - 1)))
 
@@ -296,16 +288,16 @@ Partial Public Class form_progedit
                         ' The leading space keeps " id=""" from matching inside " onid=""". id and
                         ' onid are hexadecimal, and the attributes must follow in this order.
                         textline = Mid(textline, InStr(1, LCase(textline), " id=""") + 5, Len(textline))
-                        pos_bracket_last = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1), 16)
+                        tr_id = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1), 16)
 
                         textline = Mid(textline, InStr(1, LCase(textline), " onid=""") + 7, Len(textline))
-                        tr_lnbkhz = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1), 16)
+                        tr_onid = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1), 16)
 
                         textline = Mid(textline, InStr(1, LCase(textline), " frequency=""") + 12, Len(textline))
-                        sat_number = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1))
+                        tr_frequency = System.Convert.ToInt32(Mid(textline, 1, InStr(1, textline, """") - 1))
 
                         textline = Mid(textline, InStr(1, LCase(textline), " inversion=""") + 12, Len(textline))
-                        progFrontendPolar = CShort(Str2Int(Mid(textline, 1, InStr(1, textline, """") - 1)))
+                        tr_inversion = CShort(Str2Int(Mid(textline, 1, InStr(1, textline, """") - 1)))
 
                         textline = Mid(textline, InStr(1, LCase(textline), " symbol_rate=""") + 14, Len(textline))
                         tr_symbolrate = CInt(Str2Int(Mid(textline, 1, InStr(1, textline, """") - 1)))
@@ -315,9 +307,9 @@ Partial Public Class form_progedit
 
                         textline = Mid(textline, InStr(1, LCase(textline), " polarization=""") + 15, Len(textline))
                         If Str2Int(Mid(textline, 1, InStr(1, textline, """") - 1)) > 0 Then
-                            get_ptc_unicable = True
+                            tr_not_horizontal = True
                         Else
-                            get_ptc_unicable = False
+                            tr_not_horizontal = False
                         End If
 
                     End If
@@ -412,7 +404,7 @@ Partial Public Class form_progedit
 
                     ' File length = header size + item count × the size of entry 1. For example,
                     ' 20 + 100 × 200 = 20020.
-                    Header.m_FileLength = System.Convert.ToUInt32(System.Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize))
+                    Header.m_FileLength = System.Convert.ToUInt32(System.Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize)
                     l_fileposition.Text = "/ " & System.Convert.ToString(Header.m_FileLength)
                     l_fileposition.Refresh()
                 End If
@@ -424,7 +416,7 @@ Partial Public Class form_progedit
                 Header.m_HeaderSize = System.Convert.ToUInt32(input)
 
                 If Int(Channel(1).m_StructSize) > -1 Then
-                    Header.m_FileLength = System.Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Convert.ToInt32(Channel(1).m_StructSize))
+                    Header.m_FileLength = System.Convert.ToUInt32(Convert.ToInt32(Header.m_HeaderSize) + Convert.ToInt32(Header.m_ItemCount) * Channel(1).m_StructSize)
                     l_fileposition.Text = "/ " & System.Convert.ToString(Header.m_FileLength)
                     l_fileposition.Refresh()
                 End If
@@ -494,11 +486,11 @@ Partial Public Class form_progedit
 
                 ' The header size passes through Int16 here, so it must stay at or below 32767.
                 ' Folder and per-channel sizes are taken from entry 1.
-                HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + Convert.ToInt32(ChannelTree(1).m_StructSizePerFolder) * Convert.ToInt32(HeaderTree.m_ItemCount))
+                HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + ChannelTree(1).m_StructSizePerFolder * Convert.ToInt32(HeaderTree.m_ItemCount))
                 ' Tree length = header + folders × folder size + the sum of each folder's channels
                 ' × channel size. For example, 2222 + 2 × 100 + (3 + 5) × 50 = 2822.
                 For folder = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
-                    HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + Convert.ToInt32(ChannelTree(1).m_StructSizePerChannel) * Convert.ToInt32(ChannelTree(folder).m_ChannelsCount))
+                    HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + ChannelTree(1).m_StructSizePerChannel * ChannelTree(folder).m_ChannelsCount)
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next folder
 
@@ -507,9 +499,9 @@ Partial Public Class form_progedit
             Else
                 HeaderTree.m_HeaderSize = System.Convert.ToUInt32(input)
 
-                HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + Convert.ToInt32(ChannelTree(1).m_StructSizePerFolder) * Convert.ToInt32(HeaderTree.m_ItemCount))
+                HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt16(HeaderTree.m_HeaderSize) + ChannelTree(1).m_StructSizePerFolder * Convert.ToInt32(HeaderTree.m_ItemCount))
                 For folder = 1 To Convert.ToInt32(HeaderTree.m_ItemCount)
-                    HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + Convert.ToInt32(ChannelTree(1).m_StructSizePerChannel) * Convert.ToInt32(ChannelTree(folder).m_ChannelsCount))
+                    HeaderTree.m_FileLength = System.Convert.ToUInt32(Convert.ToInt32(HeaderTree.m_FileLength) + ChannelTree(1).m_StructSizePerChannel * ChannelTree(folder).m_ChannelsCount)
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next folder
 

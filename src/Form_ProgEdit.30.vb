@@ -14,7 +14,7 @@ Partial Public Class form_progedit
 		Dim fs As New System.IO.FileStream(ExportFile, System.IO.FileMode.Create)
         Using sw As New System.IO.StreamWriter(fs)
 
-		Dim BTNO As Integer = 1
+		Dim bouquet_entry_no As Integer = 1
 		Dim i As Integer
 		Dim j As Integer
 
@@ -42,8 +42,8 @@ Partial Public Class form_progedit
 									' The counter rises only for exported channels that use this
 									' field, numbering them across all groups from 1. Lines for
 									' channels that were not found do not advance it.
-									CH_Line_String = CH_Line_String & CStr(BTNO) & Start_ExportSeparator
-									BTNO += 1
+									CH_Line_String = CH_Line_String & CStr(bouquet_entry_no) & Start_ExportSeparator
+									bouquet_entry_no += 1
 								ElseIf Start_ExportField(k) = "Bouqet_Name" Then
 									' Stored strings contain NUL characters, which are removed so
 									' they do not end up in the text file.
@@ -125,7 +125,7 @@ Partial Public Class form_progedit
 								ElseIf Start_ExportField(k) = "CurAPID" Then
 									' The PID comes from the language stream whose index is
 									' m_CurrentAudio.
-									CH_Line_String = CH_Line_String & Convert.ToInt32(Channel(l).m_LngStreams(Convert.ToInt16(Channel(l).m_CurrentAudio)).m_Pid).ToString("D5") & Start_ExportSeparator
+									CH_Line_String = CH_Line_String & Channel(l).m_LngStreams(Convert.ToInt16(Channel(l).m_CurrentAudio)).m_Pid.ToString("D5") & Start_ExportSeparator
 								ElseIf Start_ExportField(k) = "ChTyp" Then
 									CH_Line_String = CH_Line_String & Convert.ToInt16(Channel(l).m_Service_Type).ToString("D2") & Start_ExportSeparator
 								ElseIf Start_ExportField(k) = "Action" Then
@@ -319,7 +319,7 @@ Partial Public Class form_progedit
                 ' ran, a True read from the text boxes carries over and is not overridden by the
                 ' stored PIDs.
                 If Convert.ToInt32(Channel(database_No).m_VideoPid) > 0 Then Is_Video = True
-                If Convert.ToInt32(Channel(database_No).m_LngStreams(Convert.ToInt16(Channel(database_No).m_CurrentAudio)).m_Pid) > 0 Then Is_Radio = True
+                If Channel(database_No).m_LngStreams(Convert.ToInt16(Channel(database_No).m_CurrentAudio)).m_Pid > 0 Then Is_Radio = True
 
                 For j = 0 To 39
 
@@ -360,7 +360,7 @@ Partial Public Class form_progedit
             If set_database_Service_Type And database_No > 0 Then
 
                 If Convert.ToInt32(Channel(database_No).m_VideoPid) > 0 Then Is_Video = True
-                If Convert.ToInt32(Channel(database_No).m_LngStreams(Convert.ToInt16(Channel(database_No).m_CurrentAudio)).m_Pid) > 0 Then Is_Radio = True
+                If Channel(database_No).m_LngStreams(Convert.ToInt16(Channel(database_No).m_CurrentAudio)).m_Pid > 0 Then Is_Radio = True
 
                 ' Unlike the two sections above, this loop leaves m_Crypted unchanged. Encryption
                 ' does not affect the service type, since free and encrypted branches set the same
@@ -401,16 +401,16 @@ Partial Public Class form_progedit
 		End Function
 
 		''' <summary>
-		''' Clears the text of controls whose name starts with text, case-sensitive. Only direct
+		''' Clears the text of controls whose name starts with name_prefix, case-sensitive. Only direct
 		''' children of the collection are visited, not controls nested deeper.
 		''' </summary>
-		Public Function clear_allfields(ByVal text As String, ByVal form_object As System.Windows.Forms.Control.ControlCollection)
+		Public Function clear_allfields(ByVal name_prefix As String, ByVal form_object As System.Windows.Forms.Control.ControlCollection)
 
-			Dim frm_description As System.Windows.Forms.Control
+			Dim field_control As System.Windows.Forms.Control
 
-			For Each frm_description In form_object
-				If frm_description.Name.StartsWith(text) Then
-					frm_description.Text = ("")
+			For Each field_control In form_object
+				If field_control.Name.StartsWith(name_prefix) Then
+					field_control.Text = ("")
 				End If
 			Next
         End Function
