@@ -15,7 +15,7 @@ Partial Public Class form_progedit
         Dim startindexer As Integer
         ' Every return path gives back this value, which is never assigned, so the function result
         ' is always Nothing.
-        Dim receiver As Object = Nothing
+        Dim return_value As Object = Nothing
         Dim input As String
         Dim inputtmp As Byte
         ' The record size of the first channel identifies the current format; any size not listed,
@@ -26,7 +26,7 @@ Partial Public Class form_progedit
             ' record size could be read; the label shows unknown and nothing is changed.
             If Err.Number <> 0 Then
                 l_ProgDVB_Version.Text = "ProgDVB Ver" & vbLf & "unknown"
-                Return receiver
+                Return return_value
             End If
             inputtmp = 1
         ElseIf Channel(1).m_StructSize = 868 Then
@@ -52,7 +52,7 @@ Partial Public Class form_progedit
             , "ProgEdit - ProgDVB Version Changer for channellist", inputtmp)
             ' Cancel or an empty answer leaves all sizes unchanged.
             If input = "" Then
-                Return receiver
+                Return return_value
             Else
                 input = Str2Int(input)
                 If Int(input) < 1 Or Int(input) > 5 Then
@@ -61,7 +61,7 @@ Partial Public Class form_progedit
                     "Only Typ 1 - 5 are allowed !", _
                     MsgBoxStyle.Information, _
                     "ProgEdit - ProgDVB Version Changer for channellist")
-                    Return receiver
+                    Return return_value
                 End If
             End If
         Else
@@ -272,10 +272,10 @@ Partial Public Class form_progedit
                 Next
                 empty_HeaderSize_Tree = Int(l_headersize_tree.Text)
             End If
-            Return receiver
+            Return return_value
         Else
             empty_HeaderSize_Tree = Int(l_headersize_tree.Text)
-            Return receiver
+            Return return_value
         End If
     End Function
 
