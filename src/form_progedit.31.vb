@@ -12,7 +12,7 @@ Partial Public Class form_progedit
         ' Every later error is skipped until On Error GoTo 0 runs, and the Err.Number checks below
         ' read whatever error was raised since this point.
         On Error Resume Next
-        Dim startindexer As Integer
+        Dim item_index As Integer
         ' Every return path gives back this value, which is never assigned, so the function result
         ' is always Nothing.
         Dim return_value As Object = Nothing
@@ -191,16 +191,16 @@ Partial Public Class form_progedit
                 On Error GoTo 0
                 ' Every channel record gets the same size from the label; with an item count of 0
                 ' the loop does not run.
-                For startindexer = 1 To Header.m_ItemCount
-                    Channel(startindexer).m_StructSize = l_structure.Text
+                For item_index = 1 To Header.m_ItemCount
+                    Channel(item_index).m_StructSize = l_structure.Text
                 Next
                 Header.m_FileLength = Header.m_HeaderSize + (Header.m_ItemCount * Channel(1).m_StructSize)
                 l_fileposition.Text = "/ " & Header.m_FileLength
                 l_fileposition.Refresh()
                 empty_m_StructSize = Int(l_structure.Text)
             Else
-                For startindexer = 1 To Header.m_ItemCount
-                    Channel(startindexer).m_StructSize = l_structure.Text
+                For item_index = 1 To Header.m_ItemCount
+                    Channel(item_index).m_StructSize = l_structure.Text
                 Next
                 Header.m_FileLength = Header.m_HeaderSize + (Header.m_ItemCount * Channel(1).m_StructSize)
                 l_fileposition.Text = "/ " & Header.m_FileLength
@@ -218,28 +218,28 @@ Partial Public Class form_progedit
                 ' per-channel size for each channel in every folder. For version 3 with 10 folders
                 ' and 50 channels in all: 2206 + 136 * 10 + 29 * 50 = 5016.
                 HeaderTree.m_FileLength = HeaderTree.m_HeaderSize + (ChannelTree(1).m_StructSizePerFolder * HeaderTree.m_ItemCount)
-                For startindexer = 1 To HeaderTree.m_ItemCount
+                For item_index = 1 To HeaderTree.m_ItemCount
                     ' Each folder record grows with its channel count. For version 3, a folder
                     ' with 5 channels gives 136 + 29 * 5 = 281.
-                    ChannelTree(startindexer).m_StructSize = Int(l_structure_tree.Text) + _
-                    (Int(Str2Int(l_structure_treeperchannel.Text)) * Int(ChannelTree(startindexer).m_ChannelsCount))
-                    ChannelTree(startindexer).m_StructSizePerFolder = Int(l_structure_tree.Text)
-                    ChannelTree(startindexer).m_StructSizePerChannel = Int(Str2Int(l_structure_treeperchannel.Text))
+                    ChannelTree(item_index).m_StructSize = Int(l_structure_tree.Text) + _
+                    (Int(Str2Int(l_structure_treeperchannel.Text)) * Int(ChannelTree(item_index).m_ChannelsCount))
+                    ChannelTree(item_index).m_StructSizePerFolder = Int(l_structure_tree.Text)
+                    ChannelTree(item_index).m_StructSizePerChannel = Int(Str2Int(l_structure_treeperchannel.Text))
                     ' The per-channel size comes from folder 1 for every folder, which holds
                     ' because the loop gives all folders the same value.
-                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * (ChannelTree(startindexer).m_ChannelsCount))
+                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * (ChannelTree(item_index).m_ChannelsCount))
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next
                 empty_m_StructSize_TreePerFolder = Int(l_structure_tree.Text)
                 empty_m_StructSize_TreePerChannel = Int(Str2Int(l_structure_treeperchannel.Text))
             Else
                 HeaderTree.m_FileLength = HeaderTree.m_HeaderSize + (ChannelTree(1).m_StructSizePerFolder * HeaderTree.m_ItemCount)
-                For startindexer = 1 To HeaderTree.m_ItemCount
-                    ChannelTree(startindexer).m_StructSize = Int(l_structure_tree.Text) + _
-                    (Int(Str2Int(l_structure_treeperchannel.Text)) * Int(ChannelTree(startindexer).m_ChannelsCount))
-                    ChannelTree(startindexer).m_StructSizePerFolder = Int(l_structure_tree.Text)
-                    ChannelTree(startindexer).m_StructSizePerChannel = Int(Str2Int(l_structure_treeperchannel.Text))
-                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * (ChannelTree(startindexer).m_ChannelsCount))
+                For item_index = 1 To HeaderTree.m_ItemCount
+                    ChannelTree(item_index).m_StructSize = Int(l_structure_tree.Text) + _
+                    (Int(Str2Int(l_structure_treeperchannel.Text)) * Int(ChannelTree(item_index).m_ChannelsCount))
+                    ChannelTree(item_index).m_StructSizePerFolder = Int(l_structure_tree.Text)
+                    ChannelTree(item_index).m_StructSizePerChannel = Int(Str2Int(l_structure_treeperchannel.Text))
+                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * (ChannelTree(item_index).m_ChannelsCount))
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next
                 empty_m_StructSize_TreePerFolder = Int(l_structure_tree.Text)
@@ -258,16 +258,16 @@ Partial Public Class form_progedit
                 ' l_fileposition_Tree keeps.
                 HeaderTree.m_HeaderSize = l_headersize_tree.Text
                 HeaderTree.m_FileLength = HeaderTree.m_HeaderSize + (ChannelTree(1).m_StructSizePerFolder * HeaderTree.m_ItemCount)
-                For startindexer = 1 To HeaderTree.m_ItemCount
-                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(startindexer).m_ChannelsCount)
+                For item_index = 1 To HeaderTree.m_ItemCount
+                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(item_index).m_ChannelsCount)
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next
                 empty_HeaderSize_Tree = Int(l_headersize_tree.Text)
             Else
                 HeaderTree.m_HeaderSize = l_headersize_tree.Text
                 HeaderTree.m_FileLength = HeaderTree.m_HeaderSize + (ChannelTree(1).m_StructSizePerFolder * HeaderTree.m_ItemCount)
-                For startindexer = 1 To HeaderTree.m_ItemCount
-                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(startindexer).m_ChannelsCount)
+                For item_index = 1 To HeaderTree.m_ItemCount
+                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(item_index).m_ChannelsCount)
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next
                 empty_HeaderSize_Tree = Int(l_headersize_tree.Text)
