@@ -17,7 +17,7 @@ Partial Public Class form_progedit
         ' is always Nothing.
         Dim return_value As Object = Nothing
         Dim input As String
-        Dim inputtmp As Byte
+        Dim detected_type As Byte
         ' The record size of the first channel identifies the current format; any size not listed,
         ' including 886, is treated as type 5.
         If Channel(1).m_StructSize = 863 Then
@@ -28,15 +28,15 @@ Partial Public Class form_progedit
                 l_ProgDVB_Version.Text = "ProgDVB Ver" & vbLf & "unknown"
                 Return return_value
             End If
-            inputtmp = 1
+            detected_type = 1
         ElseIf Channel(1).m_StructSize = 868 Then
-            inputtmp = 2
+            detected_type = 2
         ElseIf Channel(1).m_StructSize = 876 Then
-            inputtmp = 3
+            detected_type = 3
         ElseIf Channel(1).m_StructSize = 884 Then
-            inputtmp = 4
+            detected_type = 4
         Else
-            inputtmp = 5
+            detected_type = 5
         End If
         If ask = True Then
             ' The detected type is the default answer, so pressing OK unchanged reapplies the
@@ -49,7 +49,7 @@ Partial Public Class form_progedit
             "4 = for ProgDVB versions  4.83 - 5.06" & vbLf & _
             "5 = for ProgDVB versions  5.07 - 5.xx" & vbLf & _
             "Which version of ProgDVB do you want to use:" _
-            , "ProgEdit - ProgDVB Version Changer for channellist", inputtmp)
+            , "ProgEdit - ProgDVB Version Changer for channellist", detected_type)
             ' Cancel or an empty answer leaves all sizes unchanged.
             If input = "" Then
                 Return return_value
@@ -67,7 +67,7 @@ Partial Public Class form_progedit
         Else
             ' Without asking, the detected type is applied again, which rewrites every size and
             ' length from the labels.
-            input = inputtmp
+            input = detected_type
         End If
         ' The String input is compared as a number, so "1" and 1 match.
         If input = 1 Then
