@@ -165,7 +165,7 @@ Partial Public Class form_progedit
                 ' The header size is read back from the label text, so the label value is the one
                 ' kept in the header.
                 Header.m_HeaderSize = l_headersize.Text
-                If Int(Channel(1).m_StructSize) > -1 Then
+                If Channel(1).m_StructSize > -1 Then
                     ' File length is the header plus one fixed-size record per channel. For
                     ' version 3 with 100 channels: 20 + 100 * 876 = 87620.
                     Header.m_FileLength = Header.m_HeaderSize + (Header.m_ItemCount * Channel(1).m_StructSize)
@@ -175,7 +175,7 @@ Partial Public Class form_progedit
                 empty_HeaderSize = l_headersize.Text
             Else
                 Header.m_HeaderSize = l_headersize.Text
-                If Int(Channel(1).m_StructSize) > -1 Then
+                If Channel(1).m_StructSize > -1 Then
                     Header.m_FileLength = Header.m_HeaderSize + (Header.m_ItemCount * Channel(1).m_StructSize)
                     l_fileposition.Text = "/ " & Header.m_FileLength
                     l_fileposition.Refresh()
@@ -186,7 +186,7 @@ Partial Public Class form_progedit
             empty_HeaderSize = Int(l_headersize.Text)
         End If
 
-        If Int(Channel(1).m_StructSize) > -1 Then
+        If Channel(1).m_StructSize > -1 Then
             If Err.Number = 0 Then
                 On Error GoTo 0
                 ' Every channel record gets the same size from the label; with an item count of 0
@@ -211,7 +211,7 @@ Partial Public Class form_progedit
             empty_m_StructSize = Int(l_structure.Text)
         End If
 
-        If Int(ChannelTree(1).m_StructSize) > -1 And Int(ChannelTree(1).m_ChannelsCount) > -1 Then
+        If ChannelTree(1).m_StructSize > -1 And ChannelTree(1).m_ChannelsCount > -1 Then
             If Err.Number = 0 Then
                 On Error GoTo 0
                 ' Tree file length is the header, plus one folder record per folder, plus the
@@ -222,7 +222,7 @@ Partial Public Class form_progedit
                     ' Each folder record grows with its channel count. For version 3, a folder
                     ' with 5 channels gives 136 + 29 * 5 = 281.
                     ChannelTree(item_index).m_StructSize = Int(l_structure_tree.Text) + _
-                    (Int(Str2Int(l_structure_treeperchannel.Text)) * Int(ChannelTree(item_index).m_ChannelsCount))
+                    (Int(Str2Int(l_structure_treeperchannel.Text)) * ChannelTree(item_index).m_ChannelsCount)
                     ChannelTree(item_index).m_StructSizePerFolder = Int(l_structure_tree.Text)
                     ChannelTree(item_index).m_StructSizePerChannel = Int(Str2Int(l_structure_treeperchannel.Text))
                     ' The per-channel size comes from folder 1 for every folder, which holds
@@ -236,7 +236,7 @@ Partial Public Class form_progedit
                 HeaderTree.m_FileLength = HeaderTree.m_HeaderSize + (ChannelTree(1).m_StructSizePerFolder * HeaderTree.m_ItemCount)
                 For item_index = 1 To HeaderTree.m_ItemCount
                     ChannelTree(item_index).m_StructSize = Int(l_structure_tree.Text) + _
-                    (Int(Str2Int(l_structure_treeperchannel.Text)) * Int(ChannelTree(item_index).m_ChannelsCount))
+                    (Int(Str2Int(l_structure_treeperchannel.Text)) * ChannelTree(item_index).m_ChannelsCount)
                     ChannelTree(item_index).m_StructSizePerFolder = Int(l_structure_tree.Text)
                     ChannelTree(item_index).m_StructSizePerChannel = Int(Str2Int(l_structure_treeperchannel.Text))
                     HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * (ChannelTree(item_index).m_ChannelsCount))
