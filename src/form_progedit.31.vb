@@ -12,12 +12,12 @@ Partial Public Class form_progedit
         ' Every later error is skipped until On Error GoTo 0 runs, and the Err.Number checks below
         ' read whatever error was raised since this point.
         On Error Resume Next
-        Dim startindexer As Integer
+        Dim item_index As Integer
         ' Every return path gives back this value, which is never assigned, so the function result
         ' is always Nothing.
-        Dim receiver As Object = Nothing
+        Dim return_value As Object = Nothing
         Dim input As String
-        Dim inputtmp As Byte
+        Dim detected_type As Byte
         ' The record size of the first channel identifies the current format; any size not listed,
         ' including 886, is treated as type 5.
         If Channel(1).m_StructSize = 863 Then
@@ -26,17 +26,17 @@ Partial Public Class form_progedit
             ' record size could be read; the label shows unknown and nothing is changed.
             If Err.Number <> 0 Then
                 l_ProgDVB_Version.Text = "ProgDVB Ver" & vbLf & "unknown"
-                Return receiver
+                Return return_value
             End If
-            inputtmp = 1
+            detected_type = 1
         ElseIf Channel(1).m_StructSize = 868 Then
-            inputtmp = 2
+            detected_type = 2
         ElseIf Channel(1).m_StructSize = 876 Then
-            inputtmp = 3
+            detected_type = 3
         ElseIf Channel(1).m_StructSize = 884 Then
-            inputtmp = 4
+            detected_type = 4
         Else
-            inputtmp = 5
+            detected_type = 5
         End If
         If ask = True Then
             ' The detected type is the default answer, so pressing OK unchanged reapplies the
@@ -49,10 +49,10 @@ Partial Public Class form_progedit
             "4 = for ProgDVB versions  4.83 - 5.06" & vbLf & _
             "5 = for ProgDVB versions  5.07 - 5.xx" & vbLf & _
             "Which version of ProgDVB do you want to use:" _
-            , "ProgEdit - ProgDVB Version Changer for channellist", inputtmp)
+            , "ProgEdit - ProgDVB Version Changer for channellist", detected_type)
             ' Cancel or an empty answer leaves all sizes unchanged.
             If input = "" Then
-                Return receiver
+                Return return_value
             Else
                 input = Str2Int(input)
                 If Int(input) < 1 Or Int(input) > 5 Then
@@ -61,13 +61,13 @@ Partial Public Class form_progedit
                     "Only Typ 1 - 5 are allowed !", _
                     MsgBoxStyle.Information, _
                     "ProgEdit - ProgDVB Version Changer for channellist")
-                    Return receiver
+                    Return return_value
                 End If
             End If
         Else
             ' Without asking, the detected type is applied again, which rewrites every size and
             ' length from the labels.
-            input = inputtmp
+            input = detected_type
         End If
         ' The String input is compared as a number, so "1" and 1 match.
         If input = 1 Then
@@ -165,7 +165,7 @@ Partial Public Class form_progedit
                 ' The header size is read back from the label text, so the label value is the one
                 ' kept in the header.
                 Header.m_HeaderSize = l_headersize.Text
-                If Int(Channel(1).m_StructSize) > -1 Then
+                If Channel(1).m_StructSize > -1 Then
                     ' File length is the header plus one fixed-size record per channel. For
                     ' version 3 with 100 channels: 20 + 100 * 876 = 87620.
                     Header.m_FileLength = Header.m_HeaderSize + (Header.m_ItemCount * Channel(1).m_StructSize)
@@ -175,7 +175,7 @@ Partial Public Class form_progedit
                 empty_HeaderSize = l_headersize.Text
             Else
                 Header.m_HeaderSize = l_headersize.Text
-                If Int(Channel(1).m_StructSize) > -1 Then
+                If Channel(1).m_StructSize > -1 Then
                     Header.m_FileLength = Header.m_HeaderSize + (Header.m_ItemCount * Channel(1).m_StructSize)
                     l_fileposition.Text = "/ " & Header.m_FileLength
                     l_fileposition.Refresh()
@@ -186,21 +186,21 @@ Partial Public Class form_progedit
             empty_HeaderSize = Int(l_headersize.Text)
         End If
 
-        If Int(Channel(1).m_StructSize) > -1 Then
+        If Channel(1).m_StructSize > -1 Then
             If Err.Number = 0 Then
                 On Error GoTo 0
                 ' Every channel record gets the same size from the label; with an item count of 0
                 ' the loop does not run.
-                For startindexer = 1 To Header.m_ItemCount
-                    Channel(startindexer).m_StructSize = l_structure.Text
+                For item_index = 1 To Header.m_ItemCount
+                    Channel(item_index).m_StructSize = l_structure.Text
                 Next
                 Header.m_FileLength = Header.m_HeaderSize + (Header.m_ItemCount * Channel(1).m_StructSize)
                 l_fileposition.Text = "/ " & Header.m_FileLength
                 l_fileposition.Refresh()
                 empty_m_StructSize = Int(l_structure.Text)
             Else
-                For startindexer = 1 To Header.m_ItemCount
-                    Channel(startindexer).m_StructSize = l_structure.Text
+                For item_index = 1 To Header.m_ItemCount
+                    Channel(item_index).m_StructSize = l_structure.Text
                 Next
                 Header.m_FileLength = Header.m_HeaderSize + (Header.m_ItemCount * Channel(1).m_StructSize)
                 l_fileposition.Text = "/ " & Header.m_FileLength
@@ -211,35 +211,35 @@ Partial Public Class form_progedit
             empty_m_StructSize = Int(l_structure.Text)
         End If
 
-        If Int(ChannelTree(1).m_StructSize) > -1 And Int(ChannelTree(1).m_ChannelsCount) > -1 Then
+        If ChannelTree(1).m_StructSize > -1 And ChannelTree(1).m_ChannelsCount > -1 Then
             If Err.Number = 0 Then
                 On Error GoTo 0
                 ' Tree file length is the header, plus one folder record per folder, plus the
                 ' per-channel size for each channel in every folder. For version 3 with 10 folders
                 ' and 50 channels in all: 2206 + 136 * 10 + 29 * 50 = 5016.
                 HeaderTree.m_FileLength = HeaderTree.m_HeaderSize + (ChannelTree(1).m_StructSizePerFolder * HeaderTree.m_ItemCount)
-                For startindexer = 1 To HeaderTree.m_ItemCount
+                For item_index = 1 To HeaderTree.m_ItemCount
                     ' Each folder record grows with its channel count. For version 3, a folder
                     ' with 5 channels gives 136 + 29 * 5 = 281.
-                    ChannelTree(startindexer).m_StructSize = Int(l_structure_tree.Text) + _
-                    (Int(Str2Int(l_structure_treeperchannel.Text)) * Int(ChannelTree(startindexer).m_ChannelsCount))
-                    ChannelTree(startindexer).m_StructSizePerFolder = Int(l_structure_tree.Text)
-                    ChannelTree(startindexer).m_StructSizePerChannel = Int(Str2Int(l_structure_treeperchannel.Text))
+                    ChannelTree(item_index).m_StructSize = Int(l_structure_tree.Text) + _
+                    (Int(Str2Int(l_structure_treeperchannel.Text)) * ChannelTree(item_index).m_ChannelsCount)
+                    ChannelTree(item_index).m_StructSizePerFolder = Int(l_structure_tree.Text)
+                    ChannelTree(item_index).m_StructSizePerChannel = Int(Str2Int(l_structure_treeperchannel.Text))
                     ' The per-channel size comes from folder 1 for every folder, which holds
                     ' because the loop gives all folders the same value.
-                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * (ChannelTree(startindexer).m_ChannelsCount))
+                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * (ChannelTree(item_index).m_ChannelsCount))
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next
                 empty_m_StructSize_TreePerFolder = Int(l_structure_tree.Text)
                 empty_m_StructSize_TreePerChannel = Int(Str2Int(l_structure_treeperchannel.Text))
             Else
                 HeaderTree.m_FileLength = HeaderTree.m_HeaderSize + (ChannelTree(1).m_StructSizePerFolder * HeaderTree.m_ItemCount)
-                For startindexer = 1 To HeaderTree.m_ItemCount
-                    ChannelTree(startindexer).m_StructSize = Int(l_structure_tree.Text) + _
-                    (Int(Str2Int(l_structure_treeperchannel.Text)) * Int(ChannelTree(startindexer).m_ChannelsCount))
-                    ChannelTree(startindexer).m_StructSizePerFolder = Int(l_structure_tree.Text)
-                    ChannelTree(startindexer).m_StructSizePerChannel = Int(Str2Int(l_structure_treeperchannel.Text))
-                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * (ChannelTree(startindexer).m_ChannelsCount))
+                For item_index = 1 To HeaderTree.m_ItemCount
+                    ChannelTree(item_index).m_StructSize = Int(l_structure_tree.Text) + _
+                    (Int(Str2Int(l_structure_treeperchannel.Text)) * ChannelTree(item_index).m_ChannelsCount)
+                    ChannelTree(item_index).m_StructSizePerFolder = Int(l_structure_tree.Text)
+                    ChannelTree(item_index).m_StructSizePerChannel = Int(Str2Int(l_structure_treeperchannel.Text))
+                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * (ChannelTree(item_index).m_ChannelsCount))
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next
                 empty_m_StructSize_TreePerFolder = Int(l_structure_tree.Text)
@@ -258,24 +258,24 @@ Partial Public Class form_progedit
                 ' l_fileposition_Tree keeps.
                 HeaderTree.m_HeaderSize = l_headersize_tree.Text
                 HeaderTree.m_FileLength = HeaderTree.m_HeaderSize + (ChannelTree(1).m_StructSizePerFolder * HeaderTree.m_ItemCount)
-                For startindexer = 1 To HeaderTree.m_ItemCount
-                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(startindexer).m_ChannelsCount)
+                For item_index = 1 To HeaderTree.m_ItemCount
+                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(item_index).m_ChannelsCount)
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next
                 empty_HeaderSize_Tree = Int(l_headersize_tree.Text)
             Else
                 HeaderTree.m_HeaderSize = l_headersize_tree.Text
                 HeaderTree.m_FileLength = HeaderTree.m_HeaderSize + (ChannelTree(1).m_StructSizePerFolder * HeaderTree.m_ItemCount)
-                For startindexer = 1 To HeaderTree.m_ItemCount
-                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(startindexer).m_ChannelsCount)
+                For item_index = 1 To HeaderTree.m_ItemCount
+                    HeaderTree.m_FileLength = HeaderTree.m_FileLength + (ChannelTree(1).m_StructSizePerChannel * ChannelTree(item_index).m_ChannelsCount)
                     l_fileposition_Tree.Text = "/ " & HeaderTree.m_FileLength.ToString
                 Next
                 empty_HeaderSize_Tree = Int(l_headersize_tree.Text)
             End If
-            Return receiver
+            Return return_value
         Else
             empty_HeaderSize_Tree = Int(l_headersize_tree.Text)
-            Return receiver
+            Return return_value
         End If
     End Function
 
