@@ -371,7 +371,7 @@ Partial Public Class form_progedit
 
 #Region " retrieveLS - apply stream "
 
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles t_LngStreams.SelectedIndexChanged
+    Private Sub t_LngStreams_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles t_LngStreams.SelectedIndexChanged
         RetrieveLSType()
         ' ind 0 means no channel is loaded (or Add is filling the streams), so the stream fields
         ' are left as they are.

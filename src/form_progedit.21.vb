@@ -549,7 +549,7 @@ Partial Public Class form_progedit
         End If
     End Sub
 
-    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles t_LngStreams.KeyPress
+    Private Sub t_LngStreams_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles t_LngStreams.KeyPress
         If Asc(e.KeyChar) = Keys.Return Then
             o_audio.Select()
             e.Handled = True
@@ -639,7 +639,7 @@ Partial Public Class form_progedit
     ''' Runs on KeyUp, so holding a key down triggers its action once, on release, rather than once
     ''' per auto-repeat.
     ''' </summary>
-    Private Sub listview_channel_Press(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles listview_channel.KeyUp
+    Private Sub listview_channel_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles listview_channel.KeyUp
         ' KeyData carries the modifier bits, so only a bare A selects all; Ctrl+A or Shift+A does
         ' not match here.
         If e.KeyData = Keys.A Then
